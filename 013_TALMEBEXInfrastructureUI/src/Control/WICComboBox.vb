@@ -1,0 +1,182 @@
+Namespace Control
+
+    ''' <summary>
+    ''' Combo box of a code list. MyList holds every code, MyActiveList only the codes that may be
+    ''' chosen now. While read-only the combo shows MyList and takes no input, so any stored code
+    ''' displays; while editable it offers MyActiveList plus the code it currently shows, so an
+    ''' inactive code already stored is kept.
+    ''' </summary>
+    Public Class WICComboBox
+        Inherits ComboBox
+
+        Private Const WM_KEYDOWN As Integer = &H100
+        Private Const WM_CHAR As Integer = &H102
+        Private Const WM_LBUTTONDOWN As Integer = &H201
+        Private Const WM_LBUTTONDBLCLK As Integer = &H203
+        Private Const WM_MOUSEWHEEL As Integer = &H20A
+
+        Private _readOnly As Boolean
+        Private _myList As IList
+        Private _myActiveList As IList
+        Private _allowNull As Boolean
+        Private _type As AcceptedType = AcceptedType.All
+
+        ''' <summary>
+        ''' Raised when NullableValue changes, so a binding can write it.
+        ''' </summary>
+        Public Event NullableValueChanged As EventHandler
+
+        ''' <summary>
+        ''' True while the combo only displays its value.
+        ''' </summary>
+        Public Property [ReadOnly]() As Boolean
+            Get
+                Return _readOnly
+            End Get
+            Set(ByVal value As Boolean)
+                If _readOnly <> value Then
+                    _readOnly = value
+                    ApplyList()
+                End If
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Every code, inactive ones included.
+        ''' </summary>
+        Public Property MyList() As IList
+            Get
+                Return _myList
+            End Get
+            Set(ByVal value As IList)
+                _myList = value
+                ApplyList()
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The codes that may be chosen.
+        ''' </summary>
+        Public Property MyActiveList() As IList
+            Get
+                Return _myActiveList
+            End Get
+            Set(ByVal value As IList)
+                _myActiveList = value
+                ApplyList()
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True when the selection may be emptied with Delete or Backspace.
+        ''' </summary>
+        Public Property AllowNull() As Boolean
+            Get
+                Return _allowNull
+            End Get
+            Set(ByVal value As Boolean)
+                _allowNull = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The kind of value the combo holds.
+        ''' </summary>
+        Public Property Type() As AcceptedType
+            Get
+                Return _type
+            End Get
+            Set(ByVal value As AcceptedType)
+                _type = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The selected value, or Nothing when nothing (or an empty value) is selected.
+        ''' </summary>
+        Public Property NullableValue() As Object
+            Get
+                If Me.SelectedIndex < 0 Then
+                    Return Nothing
+                End If
+                Dim value As Object = Me.SelectedValue
+                If value Is Nothing OrElse TypeOf value Is DBNull Then
+                    Return Nothing
+                End If
+                Return value
+            End Get
+            Set(ByVal value As Object)
+                If value Is Nothing OrElse TypeOf value Is DBNull Then
+                    Me.SelectedIndex = -1
+                Else
+                    Me.SelectedValue = value
+                End If
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Puts the list for the current mode in place and shows the bound value again.
+        ''' </summary>
+        Private Sub ApplyList()
+            Dim list As IList = If(_readOnly OrElse _myActiveList Is Nothing, _myList, _myActiveList)
+            If list Is Nothing Then
+                Exit Sub
+            End If
+            Dim current As Object = Me.SelectedItem
+            Dim currentValue As Object = Me.SelectedValue
+            If list Is _myActiveList AndAlso current IsNot Nothing AndAlso Not HasValue(_myActiveList, currentValue) Then
+                ' The stored code is not active: it stays selectable next to the active ones.
+                Dim withCurrent As New ArrayList(_myActiveList)
+                withCurrent.Add(current)
+                list = withCurrent
+            End If
+            Me.DataSource = list
+            If currentValue IsNot Nothing Then
+                Me.SelectedValue = currentValue
+            End If
+            For Each b As Binding In Me.DataBindings
+                b.ReadValue()
+            Next
+        End Sub
+
+        Private Function HasValue(ByVal list As IList, ByVal value As Object) As Boolean
+            For Each item As Object In list
+                If Object.Equals(Me.FilterItemOnProperty(item, Me.ValueMember), value) Then
+                    Return True
+                End If
+            Next
+            Return False
+        End Function
+
+        Protected Overrides Sub OnSelectedValueChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedValueChanged(e)
+            RaiseEvent NullableValueChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            If _allowNull AndAlso Not _readOnly AndAlso (e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Back) Then
+                Me.SelectedIndex = -1
+                e.Handled = True
+            End If
+            MyBase.OnKeyDown(e)
+        End Sub
+
+        ''' <summary>
+        ''' A read-only combo takes no keys, clicks or wheel turns (Tab still moves on).
+        ''' </summary>
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            If _readOnly Then
+                Select Case m.Msg
+                    Case WM_KEYDOWN, WM_CHAR, WM_MOUSEWHEEL
+                        Exit Sub
+                    Case WM_LBUTTONDOWN, WM_LBUTTONDBLCLK
+                        Me.Focus()
+                        Exit Sub
+                End Select
+            End If
+            MyBase.WndProc(m)
+        End Sub
+
+    End Class
+
+End Namespace

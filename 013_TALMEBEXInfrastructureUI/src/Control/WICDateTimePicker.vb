@@ -1,0 +1,341 @@
+Namespace Control
+
+    ''' <summary>
+    ''' Date picker that can hold no date: NullableValue Nothing shows an empty box. A value below
+    ''' MinDate (such as Date.MinValue from the designer) also counts as no date. While read-only the
+    ''' picker takes no input.
+    ''' </summary>
+    Public Class WICDateTimePicker
+        Inherits DateTimePicker
+
+        ''' <summary>
+        ''' What kind of date the picker edits.
+        ''' </summary>
+        Public Enum DateTypes
+            DateAndTime
+            CurrentDate
+            dtDate
+            DateTime
+            Standard
+            [Optional]
+            DateOnly
+        End Enum
+
+        ''' <summary>
+        ''' How the picker's value is bound.
+        ''' </summary>
+        Public Enum BindTypes
+            UseDateOnly
+            [Date]
+            StringWithOffset
+            Binded
+            Normal
+            Offset
+            DateOnly
+            NormalBind
+        End Enum
+
+        Private _isNull As Boolean
+        Private _settingValue As Boolean
+        Private _customFormat As String
+        Private _readOnly As Boolean
+        Private _canBeNull As Boolean
+        Private _useTime As Boolean
+        Private _bindType As BindTypes
+        Private _dateType As DateTypes
+        Private _incompleteDate As Boolean
+        Private _suppressValidation As Boolean
+        Private _useUTC As Boolean
+        Private _usingShortDate As Boolean
+        Private _dateOnly As Date
+        Private _dateAsSaved As DateTimeOffset
+        Private _nullableDateAsSaved As Nullable(Of DateTimeOffset)
+        Private _offset As DateTimeOffset
+
+        ''' <summary>
+        ''' Raised when NullableValue (and NullableOffset) change, so bindings can write them.
+        ''' </summary>
+        Public Event NullableValueChanged As EventHandler
+        Public Event NullableOffsetChanged As EventHandler
+
+        Public Sub New()
+            MyBase.Format = DateTimePickerFormat.Custom
+            _customFormat = MyBase.CustomFormat
+        End Sub
+
+        ''' <summary>
+        ''' The date shown, or Nothing when the box is empty. Without UseTime only the date part is
+        ''' returned.
+        ''' </summary>
+        Public Property NullableValue() As Nullable(Of Date)
+            Get
+                If _isNull Then
+                    Return Nothing
+                End If
+                Return If(_useTime, MyBase.Value, MyBase.Value.Date)
+            End Get
+            Set(ByVal value As Nullable(Of Date))
+                If value.HasValue AndAlso value.Value >= Me.MinDate AndAlso value.Value <= Me.MaxDate Then
+                    SetValue(value.Value, False)
+                Else
+                    SetValue(MyBase.Value, True)
+                End If
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The shown date as a DateTimeOffset, or Nothing when the box is empty.
+        ''' </summary>
+        Public Property NullableOffset() As Nullable(Of DateTimeOffset)
+            Get
+                Dim value As Nullable(Of Date) = Me.NullableValue
+                If Not value.HasValue Then
+                    Return Nothing
+                End If
+                Return New DateTimeOffset(value.Value)
+            End Get
+            Set(ByVal value As Nullable(Of DateTimeOffset))
+                If value.HasValue Then
+                    Me.NullableValue = value.Value.DateTime
+                Else
+                    Me.NullableValue = Nothing
+                End If
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The shown date; a date outside MinDate..MaxDate empties the box.
+        ''' </summary>
+        Public Shadows Property Value() As Date
+            Get
+                Return MyBase.Value
+            End Get
+            Set(ByVal value As Date)
+                Me.NullableValue = value
+            End Set
+        End Property
+
+        Public Shadows Property CustomFormat() As String
+            Get
+                Return _customFormat
+            End Get
+            Set(ByVal value As String)
+                _customFormat = value
+                ApplyFormat()
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' An empty color keeps the current one.
+        ''' </summary>
+        Public Shadows Property CalendarForeColor() As Color
+            Get
+                Return MyBase.CalendarForeColor
+            End Get
+            Set(ByVal value As Color)
+                If Not value.IsEmpty Then
+                    MyBase.CalendarForeColor = value
+                End If
+            End Set
+        End Property
+
+        Public Shadows Property CalendarMonthBackground() As Color
+            Get
+                Return MyBase.CalendarMonthBackground
+            End Get
+            Set(ByVal value As Color)
+                If Not value.IsEmpty Then
+                    MyBase.CalendarMonthBackground = value
+                End If
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True while the picker only displays its date.
+        ''' </summary>
+        Public Property [ReadOnly]() As Boolean
+            Get
+                Return _readOnly
+            End Get
+            Set(ByVal value As Boolean)
+                _readOnly = value
+                MyBase.Enabled = Not value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True when Delete or Backspace may empty the box.
+        ''' </summary>
+        Public Property CanBeNull() As Boolean
+            Get
+                Return _canBeNull
+            End Get
+            Set(ByVal value As Boolean)
+                _canBeNull = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True when the time of day is part of the value.
+        ''' </summary>
+        Public Property UseTime() As Boolean
+            Get
+                Return _useTime
+            End Get
+            Set(ByVal value As Boolean)
+                _useTime = value
+            End Set
+        End Property
+
+        Public Property BindType() As BindTypes
+            Get
+                Return _bindType
+            End Get
+            Set(ByVal value As BindTypes)
+                _bindType = value
+            End Set
+        End Property
+
+        Public Property DateType() As DateTypes
+            Get
+                Return _dateType
+            End Get
+            Set(ByVal value As DateTypes)
+                _dateType = value
+            End Set
+        End Property
+
+        Public Property IncompleteDate() As Boolean
+            Get
+                Return _incompleteDate
+            End Get
+            Set(ByVal value As Boolean)
+                _incompleteDate = value
+            End Set
+        End Property
+
+        Public Property SuppressValidation() As Boolean
+            Get
+                Return _suppressValidation
+            End Get
+            Set(ByVal value As Boolean)
+                _suppressValidation = value
+            End Set
+        End Property
+
+        Public Property UseUTC() As Boolean
+            Get
+                Return _useUTC
+            End Get
+            Set(ByVal value As Boolean)
+                _useUTC = value
+            End Set
+        End Property
+
+        Public Property UsingShortDate() As Boolean
+            Get
+                Return _usingShortDate
+            End Get
+            Set(ByVal value As Boolean)
+                _usingShortDate = value
+            End Set
+        End Property
+
+        Public Property DateOnly() As Date
+            Get
+                Return _dateOnly
+            End Get
+            Set(ByVal value As Date)
+                _dateOnly = value
+            End Set
+        End Property
+
+        Public Property DateAsSaved() As DateTimeOffset
+            Get
+                Return _dateAsSaved
+            End Get
+            Set(ByVal value As DateTimeOffset)
+                _dateAsSaved = value
+            End Set
+        End Property
+
+        Public Property NullableDateAsSaved() As Nullable(Of DateTimeOffset)
+            Get
+                Return _nullableDateAsSaved
+            End Get
+            Set(ByVal value As Nullable(Of DateTimeOffset))
+                _nullableDateAsSaved = value
+            End Set
+        End Property
+
+        Public Property Offset() As DateTimeOffset
+            Get
+                Return _offset
+            End Get
+            Set(ByVal value As DateTimeOffset)
+                _offset = value
+            End Set
+        End Property
+
+        Private Sub SetValue(ByVal value As Date, ByVal isNull As Boolean)
+            Dim changed As Boolean = (isNull <> _isNull) OrElse (Not isNull AndAlso value <> MyBase.Value)
+            _settingValue = True
+            Try
+                _isNull = isNull
+                MyBase.Value = value
+                ApplyFormat()
+            Finally
+                _settingValue = False
+            End Try
+            If changed Then
+                OnNullableValueChanged()
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' An empty box shows a blank format; otherwise the custom format is shown.
+        ''' </summary>
+        Private Sub ApplyFormat()
+            MyBase.CustomFormat = If(_isNull, " ", _customFormat)
+        End Sub
+
+        Private Sub OnNullableValueChanged()
+            RaiseEvent NullableValueChanged(Me, EventArgs.Empty)
+            RaiseEvent NullableOffsetChanged(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>
+        ''' A date picked by the user fills an empty box.
+        ''' </summary>
+        Protected Overrides Sub OnValueChanged(ByVal eventargs As EventArgs)
+            If Not _settingValue Then
+                _isNull = False
+                ApplyFormat()
+                MyBase.OnValueChanged(eventargs)
+                OnNullableValueChanged()
+            Else
+                MyBase.OnValueChanged(eventargs)
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Closing the calendar on an empty box takes the date it shows.
+        ''' </summary>
+        Protected Overrides Sub OnCloseUp(ByVal eventargs As EventArgs)
+            If _isNull Then
+                SetValue(MyBase.Value, False)
+            End If
+            MyBase.OnCloseUp(eventargs)
+        End Sub
+
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            If _canBeNull AndAlso (e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Back) Then
+                Me.NullableValue = Nothing
+                e.Handled = True
+            End If
+            MyBase.OnKeyDown(e)
+        End Sub
+
+    End Class
+
+End Namespace
