@@ -1,5 +1,5 @@
 ' Stands in for the vendor-management server. An in-process server: it keeps its data in memory,
-' loads it at start from the seed file (VendorManagementSeed.xml beside this assembly), merges the
+' loads it at start from the seed file (VendorManagementSeed.xml in the program's folder), merges the
 ' program's saves into it and works out the read-only projections from the stored rows. Saves last
 ' for the run only.
 
@@ -29,9 +29,9 @@ Namespace Global.TALMEBEX.VendorManagementProxyService
         Private ReadOnly _lock As New Object
         Private ReadOnly _data As VendorManagementData
 
-        ''' <summary>Loads VendorManagementSeed.xml from the folder of this assembly.</summary>
+        ''' <summary>Loads VendorManagementSeed.xml from the program's folder, where the build copies it.</summary>
         Public Sub New()
-            Me.New(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(VendorManagementServer).Assembly.Location), "VendorManagementSeed.xml"))
+            Me.New(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VendorManagementSeed.xml"))
         End Sub
 
         Public Sub New(ByVal seedFile As String)
@@ -573,9 +573,10 @@ Namespace Global.TALMEBEX.VendorManagementProxyService
                 ' The status as of the end of the given day.
                 Dim asOf As Nullable(Of Date) = Nothing
                 If statusAsOfDate.HasValue Then asOf = statusAsOfDate.Value.Date.AddDays(1).AddTicks(-1)
+                ' A status ID is the code's number or Guid in the seed.
                 Dim statusCodes As List(Of String) = (From s In If(statusCodeIds, String.Empty).Split(","c) Where s.Trim().Length > 0
-                                                      Let id = ParseGuid(s)
-                                                      Let code = _data.Codes.FirstOrDefault(Function(c) c.Category = StatusCategory AndAlso id.HasValue AndAlso c.ID = id.Value)
+                                                      Let code = _data.Codes.FirstOrDefault(Function(c) c.Category = StatusCategory AndAlso
+                                                          ((c.Number.HasValue AndAlso c.Number.Value.ToString(CultureInfo.InvariantCulture) = s.Trim()) OrElse String.Equals(c.ID.ToString(), s.Trim(), StringComparison.OrdinalIgnoreCase)))
                                                       Select If(code Is Nothing, Nothing, Trimmed(code.Code))).ToList()
                 Dim rows As New List(Of SearchVendorDataset)
                 For Each v As Vendor In _data.Vendors
@@ -666,12 +667,6 @@ Namespace Global.TALMEBEX.VendorManagementProxyService
 
         Private Shared Function Contains(ByVal value As String, ByVal part As String) As Boolean
             Return value IsNot Nothing AndAlso value.IndexOf(part.Trim(), StringComparison.OrdinalIgnoreCase) >= 0
-        End Function
-
-        Private Shared Function ParseGuid(ByVal text As String) As Nullable(Of Guid)
-            Dim id As Guid
-            If Guid.TryParse(text.Trim(), id) Then Return id
-            Return Nothing
         End Function
 
 #End Region
