@@ -18,6 +18,10 @@ Partial Public Class cRoutineMonitoringAction
     Public Overridable Property TicklerIn As Nullable(Of Boolean)
     Public Overridable Property InsertStfpID As Guid
     Public Overridable Property InsertDt As Date
+    ''' <summary>
+    ''' Whether the action carries sanctions; Nothing when not answered.
+    ''' </summary>
+    Public Overridable Property SASanctionsIn As Nullable(Of Boolean)
 
 #End Region
 
@@ -61,6 +65,7 @@ Partial Public Class cRoutineMonitoringAction
         cNew.TicklerIn = Me.TicklerIn
         cNew.InsertStfpID = Me.InsertStfpID
         cNew.InsertDt = Me.InsertDt
+        cNew.SASanctionsIn = Me.SASanctionsIn
         Return cNew
     End Function
 

@@ -37,6 +37,7 @@ Public Class cVendor
     Private _GeneralStorePhoneNr As String
     Private _GeneralStoreAreaCd As String
     Private _RemoteIssuerIn As Boolean?
+    Private _FNSWICID As String
     Private _cVendorInvestigationList As New ClientList(Of cVendorInvestigation)
     Private _cVendorInvestigationDeletedList As New ClientList(Of cVendorInvestigation)
     Private _cVendorContactList As New ClientList(Of cVendorContact)
@@ -257,6 +258,18 @@ Public Class cVendor
         End Get
         Set(ByVal value As Boolean?)
             _RemoteIssuerIn = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The vendor's WIC identifier with FNS.
+    ''' </summary>
+    Public Overridable Property FNSWICID() As String
+        Get
+            Return _FNSWICID
+        End Get
+        Set(ByVal value As String)
+            _FNSWICID = value
         End Set
     End Property
 
@@ -1400,6 +1413,7 @@ Public Class cVendor
         clone.GeneralStorePhoneNr = _GeneralStorePhoneNr
         clone.GeneralStoreAreaCd = _GeneralStoreAreaCd
         clone.RemoteIssuerIn = _RemoteIssuerIn
+        clone.FNSWICID = _FNSWICID
         For Each item As cVendorInvestigation In _cVendorInvestigationList
             clone.cVendorInvestigationList.Add(item.CloneMe())
         Next

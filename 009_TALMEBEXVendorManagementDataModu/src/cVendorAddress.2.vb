@@ -29,22 +29,4 @@ Partial Public Class cVendorAddress
         End If
 
     End Sub
-    ''' <summary>
-    ''' The vendor link is the only default set here, so all address text fields stay Nothing
-    ''' until assigned.
-    ''' </summary>
-    Private Sub SetDefaultValues(ByVal parentGuid As Guid)
-        Vend_ID = parentGuid
-    End Sub
-    Private Sub SetKey()
-        Me.ID = Guid.NewGuid
-    End Sub
-    Private Sub SetInsertStamps()
-        Me.InsertStfpID = Guid.NewGuid
-        Me.InsertDt = Now
-    End Sub
-    Private Sub SetModifyStamps()
-        Me.ModifyDt = Now
-        Me.ModifyStfpID = Guid.NewGuid
-    End Sub
 End Class

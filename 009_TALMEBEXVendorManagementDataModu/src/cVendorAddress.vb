@@ -9,7 +9,7 @@ Imports TALMEBEX.VendorManagementController.Interface.BusinessEntities
 ''' </summary>
 <System.Serializable()> _
 <Microsoft.Practices.EnterpriseLibrary.Validation.Validators.HasSelfValidation()> _
-Public Class cVendorAddress
+Partial Public Class cVendorAddress
     Inherits cWICBusinessObject
 
 #Region "Fields"
@@ -569,6 +569,8 @@ Public Class cVendorAddress
     Private _ZipCode As String
     Private _ZipPlus4 As String
     Private _CountyNm As String
+    Private _LocationDescription As String
+    Private _NoDistinctPhyAddrIn As Nullable(Of Boolean)
     Private _InsertStfpID As System.Guid
     Private _InsertDt As System.DateTime
     Private _ModifyStfpID As System.Guid
@@ -703,6 +705,37 @@ Public Class cVendorAddress
         End Set
     End Property
 
+    Public Overridable Property LocationDescription() As String
+        Get
+            Return _LocationDescription
+        End Get
+        Set(ByVal value As String)
+            _LocationDescription = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Set on a physical address that is not a separate location; Nothing when not answered.
+    ''' </summary>
+    Public Overridable Property NoDistinctPhyAddrIn() As Nullable(Of Boolean)
+        Get
+            Return _NoDistinctPhyAddrIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            _NoDistinctPhyAddrIn = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' True when the address type trims to "P", the physical address, the only type the
+    ''' no-distinct-physical-address flag applies to.
+    ''' </summary>
+    Public ReadOnly Property PhysicalType() As Boolean
+        Get
+            Return (Not AddressTypeCd Is Nothing AndAlso AddressTypeCd.Trim = "P")
+        End Get
+    End Property
+
     Public Overridable Property InsertStfpID() As System.Guid
         Get
             Return _InsertStfpID
@@ -757,7 +790,7 @@ Public Class cVendorAddress
     ''' </summary>
     Public Overridable Function CloneMe() As cVendorAddress
 
-        Return New cVendorAddress With {.ID = Me._ID, .Vend_ID = Me._Vend_ID, .AddressTypeCd = Me._AddressTypeCd, .AddressUseCd = Me._AddressUseCd, .StreetAddrLine1 = Me._StreetAddrLine1, .StreetAddrLine2 = Me._StreetAddrLine2, .Location = Me._Location, .Suite = Me._Suite, .POBox = Me._POBox, .City = Me._City, .State = Me._State, .ZipCode = Me._ZipCode, .ZipPlus4 = Me._ZipPlus4, .CountyNm = Me._CountyNm, .InsertStfpID = Me._InsertStfpID, .InsertDt = Me._InsertDt, .ModifyStfpID = Me._ModifyStfpID, .ModifyDt = Me._ModifyDt}
+        Return New cVendorAddress With {.ID = Me._ID, .Vend_ID = Me._Vend_ID, .AddressTypeCd = Me._AddressTypeCd, .AddressUseCd = Me._AddressUseCd, .StreetAddrLine1 = Me._StreetAddrLine1, .StreetAddrLine2 = Me._StreetAddrLine2, .Location = Me._Location, .Suite = Me._Suite, .POBox = Me._POBox, .City = Me._City, .State = Me._State, .ZipCode = Me._ZipCode, .ZipPlus4 = Me._ZipPlus4, .CountyNm = Me._CountyNm, .LocationDescription = Me._LocationDescription, .NoDistinctPhyAddrIn = Me._NoDistinctPhyAddrIn, .InsertStfpID = Me._InsertStfpID, .InsertDt = Me._InsertDt, .ModifyStfpID = Me._ModifyStfpID, .ModifyDt = Me._ModifyDt}
 
     End Function
 

@@ -282,6 +282,22 @@ Public Class cVendorFeedbackAction
 
 #End Region
 
+#Region "Sanctions"
+  ''' <summary>
+  ''' Whether the action carries sanctions; Nothing when not answered.
+  ''' </summary>
+  Private _SASanctionsIn As System.Nullable(Of System.Boolean)
+  Public Overridable Property SASanctionsIn() As System.Nullable(Of System.Boolean)
+    Get
+      Return _SASanctionsIn
+    End Get
+    Set(ByVal Value As System.Nullable(Of System.Boolean))
+      _SASanctionsIn = Value
+    End Set
+  End Property
+
+#End Region
+
 #Region "Helper methods"
   ''' <summary>
   ''' RemoveUnchanged always returns the opposite of this.
@@ -310,6 +326,7 @@ Public Class cVendorFeedbackAction
     _destObj.TicklerIn = Me._TicklerIn
     _destObj.InsertStfpID = Me._InsertStfpID
     _destObj.InsertDt = Me._InsertDt
+    _destObj.SASanctionsIn = Me._SASanctionsIn
     Return _destObj
   End Function
 #End Region

@@ -32,6 +32,9 @@ Public Class cVendorInvActViolation
     Private _Details As String
     Private _InsertStfpID As Guid
     Private _InsertDt As Date
+    Private _PatternEstablishedIn As Nullable(Of Boolean)
+    Private _NotificationSentIn As Nullable(Of Boolean)
+    Private _DocumentedNonNotificationIn As Nullable(Of Boolean)
 
     Public Sub New()
     End Sub
@@ -117,6 +120,37 @@ Public Class cVendorInvActViolation
         End Set
     End Property
 
+    ''' <summary>
+    ''' Whether the violation established a pattern; Nothing when not answered. The two flags below
+    ''' record whether the vendor was notified, or why not.
+    ''' </summary>
+    Public Overridable Property PatternEstablishedIn() As Nullable(Of Boolean)
+        Get
+            Return _PatternEstablishedIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            _PatternEstablishedIn = value
+        End Set
+    End Property
+
+    Public Overridable Property NotificationSentIn() As Nullable(Of Boolean)
+        Get
+            Return _NotificationSentIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            _NotificationSentIn = value
+        End Set
+    End Property
+
+    Public Overridable Property DocumentedNonNotificationIn() As Nullable(Of Boolean)
+        Get
+            Return _DocumentedNonNotificationIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            _DocumentedNonNotificationIn = value
+        End Set
+    End Property
+
     Public Overridable Function CheckIfSaveNeeded() As Boolean
         Dim blnResult As Boolean
         blnResult = isNew OrElse isChanged
@@ -141,6 +175,9 @@ Public Class cVendorInvActViolation
         myObj.Details = _Details
         myObj.InsertStfpID = _InsertStfpID
         myObj.InsertDt = _InsertDt
+        myObj.PatternEstablishedIn = _PatternEstablishedIn
+        myObj.NotificationSentIn = _NotificationSentIn
+        myObj.DocumentedNonNotificationIn = _DocumentedNonNotificationIn
 
         Return myObj
     End Function

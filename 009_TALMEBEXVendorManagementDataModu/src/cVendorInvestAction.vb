@@ -21,6 +21,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Validation.Validators
     Private _TicklerIn As Boolean
     Private _InsertStfpID As Guid
     Private _InsertDt As Date
+    Private _SASanctionsIn As Nullable(Of Boolean)
     Private _isAudit As Boolean
 #End Region
 
@@ -128,6 +129,18 @@ Imports Microsoft.Practices.EnterpriseLibrary.Validation.Validators
         End Set
     End Property
 
+    ''' <summary>
+    ''' Whether the action carries sanctions; Nothing when not answered.
+    ''' </summary>
+    Public Overridable Property SASanctionsIn() As Nullable(Of Boolean)
+        Get
+            Return Me._SASanctionsIn
+        End Get
+        Set(ByVal Value As Nullable(Of Boolean))
+            Me._SASanctionsIn = Value
+        End Set
+    End Property
+
     Public Overridable Function CheckIfSaveNeeded() As Boolean
         Return Me.isNew OrElse Me.isChanged
 
@@ -154,6 +167,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Validation.Validators
             .TicklerIn = Me._TicklerIn
             .InsertStfpID = Me._InsertStfpID
             .InsertDt = Me._InsertDt
+            .SASanctionsIn = Me._SASanctionsIn
         End With
 
         Return clonedObj

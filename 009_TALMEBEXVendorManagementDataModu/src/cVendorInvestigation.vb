@@ -37,6 +37,14 @@ Public Class cVendorInvestigation
     Private _CMPAssessmentAmt As Nullable(Of Decimal)
     Private _CMPDisqMonthNr As Nullable(Of Byte)
     Private _OutsideOrgCd As String
+    Private _SNAPSanctionCd As String
+    Private _WICSanctionCd As String
+    Private _ReferredToSNAPDt As Nullable(Of DateTimeOffset)
+    Private _ReferredToSNAPDtAsSaved As Nullable(Of DateTimeOffset)
+    Private _ReferredToSNAPDtDate As Nullable(Of Date)
+    Private _ReferredToWICDt As Nullable(Of DateTimeOffset)
+    Private _ReferredToWICDtAsSaved As Nullable(Of DateTimeOffset)
+    Private _ReferredToWICDtDate As Nullable(Of Date)
 
 
     ''' <summary>
@@ -307,6 +315,93 @@ Public Class cVendorInvestigation
         End Set
     End Property
 
+    ''' <summary>
+    ''' The SNAP sanction that goes with a resulting sanction of SNAP.
+    ''' </summary>
+    Public Overridable Property SNAPSanctionCd() As String
+        Get
+            Return Me._SNAPSanctionCd
+        End Get
+        Set(ByVal Value As String)
+            Me._SNAPSanctionCd = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The WIC sanction that goes with a resulting sanction of WIC.
+    ''' </summary>
+    Public Overridable Property WICSanctionCd() As String
+        Get
+            Return Me._WICSanctionCd
+        End Get
+        Set(ByVal Value As String)
+            Me._WICSanctionCd = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The date the case was referred to SNAP, in local time. ReferredToSNAPDtAsSaved keeps the
+    ''' value as the service sent it, so an unedited date goes back unchanged; ReferredToSNAPDtDate is
+    ''' its date part.
+    ''' </summary>
+    Public Overridable Property ReferredToSNAPDt() As Nullable(Of DateTimeOffset)
+        Get
+            Return Me._ReferredToSNAPDt
+        End Get
+        Set(ByVal Value As Nullable(Of DateTimeOffset))
+            Me._ReferredToSNAPDt = Value
+        End Set
+    End Property
+
+    Public Overridable Property ReferredToSNAPDtAsSaved() As Nullable(Of DateTimeOffset)
+        Get
+            Return Me._ReferredToSNAPDtAsSaved
+        End Get
+        Set(ByVal Value As Nullable(Of DateTimeOffset))
+            Me._ReferredToSNAPDtAsSaved = Value
+        End Set
+    End Property
+
+    Public Overridable Property ReferredToSNAPDtDate() As Nullable(Of Date)
+        Get
+            Return Me._ReferredToSNAPDtDate
+        End Get
+        Set(ByVal Value As Nullable(Of Date))
+            Me._ReferredToSNAPDtDate = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The date the case was referred to WIC, with the same AsSaved and Date companions as
+    ''' ReferredToSNAPDt.
+    ''' </summary>
+    Public Overridable Property ReferredToWICDt() As Nullable(Of DateTimeOffset)
+        Get
+            Return Me._ReferredToWICDt
+        End Get
+        Set(ByVal Value As Nullable(Of DateTimeOffset))
+            Me._ReferredToWICDt = Value
+        End Set
+    End Property
+
+    Public Overridable Property ReferredToWICDtAsSaved() As Nullable(Of DateTimeOffset)
+        Get
+            Return Me._ReferredToWICDtAsSaved
+        End Get
+        Set(ByVal Value As Nullable(Of DateTimeOffset))
+            Me._ReferredToWICDtAsSaved = Value
+        End Set
+    End Property
+
+    Public Overridable Property ReferredToWICDtDate() As Nullable(Of Date)
+        Get
+            Return Me._ReferredToWICDtDate
+        End Get
+        Set(ByVal Value As Nullable(Of Date))
+            Me._ReferredToWICDtDate = Value
+        End Set
+    End Property
+
 #End Region
 
 #Region " Functions "
@@ -477,6 +572,14 @@ Public Class cVendorInvestigation
         rtnObj.CMPAssessmentAmt = _CMPAssessmentAmt
         rtnObj.CMPDisqMonthNr = _CMPDisqMonthNr
         rtnObj.OutsideOrgCd = _OutsideOrgCd
+        rtnObj.SNAPSanctionCd = _SNAPSanctionCd
+        rtnObj.WICSanctionCd = _WICSanctionCd
+        rtnObj.ReferredToSNAPDt = _ReferredToSNAPDt
+        rtnObj.ReferredToSNAPDtAsSaved = _ReferredToSNAPDtAsSaved
+        rtnObj.ReferredToSNAPDtDate = _ReferredToSNAPDtDate
+        rtnObj.ReferredToWICDt = _ReferredToWICDt
+        rtnObj.ReferredToWICDtAsSaved = _ReferredToWICDtAsSaved
+        rtnObj.ReferredToWICDtDate = _ReferredToWICDtDate
 
         Dim child As cCivilMoneyPenalty
         For Each child In Me._cCivilMoneyPenaltyList
@@ -994,9 +1097,41 @@ Public Class cVendorInvestigation
                 OnPropertyChanged("CmpDataEnabled")
                 OnPropertyChanged("CMPWaiverInReadonly")
                 OnPropertyChanged("CMPDisqMonthNr")
+                OnPropertyChanged("WICSanctionEnabled")
+                OnPropertyChanged("SNAPSanctionEnabled")
 
             End If
         End Set
+    End Property
+
+    ''' <summary>
+    ''' The WIC sanction as the screen binds it.
+    ''' </summary>
+    Public Property WICSanctionCdDisplay() As String
+        Get
+            Return Me.WICSanctionCd
+        End Get
+        Set(ByVal value As String)
+            Me.WICSanctionCd = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' A WIC sanction can be chosen only when the resulting sanction is WIC (compared trimmed).
+    ''' </summary>
+    Public ReadOnly Property WICSanctionEnabled() As Boolean
+        Get
+            Return Not String.IsNullOrEmpty(ResultingSanctionCd) AndAlso ResultingSanctionCd.Trim = "WIC"
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' A SNAP sanction can be chosen only when the resulting sanction is SNAP (compared trimmed).
+    ''' </summary>
+    Public ReadOnly Property SNAPSanctionEnabled() As Boolean
+        Get
+            Return Not String.IsNullOrEmpty(ResultingSanctionCd) AndAlso ResultingSanctionCd.Trim = "SNAP"
+        End Get
     End Property
 
     ''' <summary>

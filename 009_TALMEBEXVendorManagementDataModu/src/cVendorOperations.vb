@@ -653,6 +653,15 @@ Public Class cVendorOperations
     End Property
 
 
+    ''' <summary>
+    ''' A contractor can be named only when delivery or internet ordering is selected.
+    ''' </summary>
+    Public ReadOnly Property ContractorEnabled As Boolean
+        Get
+            Return (_OOODeliveryIn.HasValue AndAlso _OOODeliveryIn.Value) OrElse (_OOOInternetIn.HasValue AndAlso _OOOInternetIn.Value)
+        End Get
+    End Property
+
     Private _checkSameEachDay As Boolean
     Public Property CheckSameEachDay As Boolean
         Get
@@ -1018,6 +1027,15 @@ Public Class cVendorOperations
         newObject.TimeZone = _TimeZone
         newObject.ACHAcctTypeCd = _ACHAcctTypeCd
         newObject.APLTypeCd = _APLTypeCd
+        newObject.FoodDeliveryMethodCd = _FoodDeliveryMethodCd
+        newObject.RetailCategoryCd = _RetailCategoryCd
+        newObject.MobileVendorIn = _MobileVendorIn
+        newObject.OnlineVendorIn = _OnlineVendorIn
+        newObject.OOOInStoreIn = _OOOInStoreIn
+        newObject.OOODeliveryIn = _OOODeliveryIn
+        newObject.OOOCashierIn = _OOOCashierIn
+        newObject.OOOInternetIn = _OOOInternetIn
+        newObject.ContractorNm = _ContractorNm
         Return newObject
     End Function
 
@@ -1079,6 +1097,15 @@ Public Class cVendorOperations
     Private _TimeZone As String
     Private _ACHAcctTypeCd As String
     Private _APLTypeCd As String
+    Private _FoodDeliveryMethodCd As String
+    Private _RetailCategoryCd As String
+    Private _MobileVendorIn As Nullable(Of Boolean)
+    Private _OnlineVendorIn As Nullable(Of Boolean)
+    Private _OOOInStoreIn As Nullable(Of Boolean)
+    Private _OOODeliveryIn As Nullable(Of Boolean)
+    Private _OOOCashierIn As Nullable(Of Boolean)
+    Private _OOOInternetIn As Nullable(Of Boolean)
+    Private _ContractorNm As String
 
 
 #End Region
@@ -1490,6 +1517,93 @@ Public Class cVendorOperations
         End Get
         Set(ByVal value As String)
             Me._APLTypeCd = value
+        End Set
+    End Property
+    Public Overridable Property FoodDeliveryMethodCd() As String
+        Get
+            Return Me._FoodDeliveryMethodCd
+        End Get
+        Set(ByVal value As String)
+            Me._FoodDeliveryMethodCd = value
+        End Set
+    End Property
+
+    Public Overridable Property RetailCategoryCd() As String
+        Get
+            Return Me._RetailCategoryCd
+        End Get
+        Set(ByVal value As String)
+            Me._RetailCategoryCd = value
+        End Set
+    End Property
+
+    Public Overridable Property MobileVendorIn() As Nullable(Of Boolean)
+        Get
+            Return Me._MobileVendorIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            Me._MobileVendorIn = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Online ordering offered; the four OOO flags below are its ordering options (in store or curbside,
+    ''' delivery, cashier, internet). Nothing counts as not set.
+    ''' </summary>
+    Public Overridable Property OnlineVendorIn() As Nullable(Of Boolean)
+        Get
+            Return Me._OnlineVendorIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            Me._OnlineVendorIn = value
+        End Set
+    End Property
+
+    Public Overridable Property OOOInStoreIn() As Nullable(Of Boolean)
+        Get
+            Return Me._OOOInStoreIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            Me._OOOInStoreIn = value
+        End Set
+    End Property
+
+    Public Overridable Property OOODeliveryIn() As Nullable(Of Boolean)
+        Get
+            Return Me._OOODeliveryIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            Me._OOODeliveryIn = value
+        End Set
+    End Property
+
+    Public Overridable Property OOOCashierIn() As Nullable(Of Boolean)
+        Get
+            Return Me._OOOCashierIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            Me._OOOCashierIn = value
+        End Set
+    End Property
+
+    Public Overridable Property OOOInternetIn() As Nullable(Of Boolean)
+        Get
+            Return Me._OOOInternetIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            Me._OOOInternetIn = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The contractor that handles delivery or internet orders.
+    ''' </summary>
+    Public Overridable Property ContractorNm() As String
+        Get
+            Return Me._ContractorNm
+        End Get
+        Set(ByVal value As String)
+            Me._ContractorNm = value
         End Set
     End Property
 #End Region

@@ -25,6 +25,9 @@ Imports TALMEBEX.Infrastructure.Interface.WICExtensions
     Private _ModifyStfpID As Guid
     Private _ModifyDt As Date
     Private _Comments As String
+    Private _ParticipantAccessReasonCd As String
+    Private _AssessedForPartAccessIn As Nullable(Of Boolean)
+    Private _OtherTerminationReason As String
 
     ''' <summary>
     ''' The lists are created here, so they exist on every instance, including one built with
@@ -246,6 +249,42 @@ Imports TALMEBEX.Infrastructure.Interface.WICExtensions
         End Set
     End Property
 
+    ''' <summary>
+    ''' The participant access reason recorded with the status.
+    ''' </summary>
+    Public Overridable Property ParticipantAccessReasonCd() As String
+        Get
+            Return _ParticipantAccessReasonCd
+        End Get
+        Set(ByVal value As String)
+            _ParticipantAccessReasonCd = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Whether participant access was assessed; Nothing when not answered.
+    ''' </summary>
+    Public Overridable Property AssessedForPartAccessIn() As Nullable(Of Boolean)
+        Get
+            Return _AssessedForPartAccessIn
+        End Get
+        Set(ByVal value As Nullable(Of Boolean))
+            _AssessedForPartAccessIn = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Free text for a termination reason not in the code list.
+    ''' </summary>
+    Public Overridable Property OtherTerminationReason() As String
+        Get
+            Return _OtherTerminationReason
+        End Get
+        Set(ByVal value As String)
+            _OtherTerminationReason = value
+        End Set
+    End Property
+
     Public Overridable Property cVendorTerminationList() As MIL.ClientList(Of cVendorTermination)
         Get
             Return _cVendorTerminationList
@@ -392,6 +431,9 @@ Imports TALMEBEX.Infrastructure.Interface.WICExtensions
         clone.ModifyStfpID = _ModifyStfpID
         clone.ModifyDt = _ModifyDt
         clone.Comments = _Comments
+        clone.ParticipantAccessReasonCd = _ParticipantAccessReasonCd
+        clone.AssessedForPartAccessIn = _AssessedForPartAccessIn
+        clone.OtherTerminationReason = _OtherTerminationReason
         Dim termination As cVendorTermination
         For Each termination In _cVendorTerminationList
             clone.cVendorTerminationList.Add(termination.CloneMe())

@@ -16,6 +16,31 @@ Namespace Global.TALMEBEX.VendorManagement.DataModule.Interface.Services
     ''' </summary>
     Public Interface IVendorManagementDataModuleServices
 
+#Region "Events"
+        ''' <summary>
+        ''' Raised when the loaded vendor changes: after a load, a save or clearing the dataset.
+        ''' </summary>
+        Event VendorChanged As EventHandler(Of System.EventArgs)
+        ''' <summary>
+        ''' Raised before a vendor is sent to the server, so open screens can finish their work.
+        ''' </summary>
+        Event PerformScreenTask As EventHandler(Of System.EventArgs)
+#End Region
+
+#Region "Services"
+        ''' <summary>
+        ''' The services the data module works with, injected when it is built.
+        ''' </summary>
+        WriteOnly Property CodeService() As TALMEBEX.CodeController.Interface.Services.ICodeService
+        WriteOnly Property FoodRuleService() As TALMEBEX.FoodRuleController.Interface.Services.IFoodRuleService
+        WriteOnly Property PeerGroupService() As TALMEBEX.PeerGroupController.Interface.Services.IPeerGroupService
+        WriteOnly Property RootWorkItem() As Microsoft.Practices.CompositeUI.WorkItem
+        WriteOnly Property Service() As TALMEBEX.VendorManagementProxyService.IVendorManagementProxyService
+        WriteOnly Property SystemParameterService() As TALMEBEX.SystemParameterController.Interface.Services.ISystemParameterService
+        WriteOnly Property TranslatorService() As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService
+        WriteOnly Property VendorService() As TALMEBEX.VendorManagementController.Interface.Services.IVendorService
+#End Region
+
         ReadOnly Property Data() As cVendorDatasetEntity
 
         ReadOnly Property DataRSR() As cVendorRSRDatasetEntity
@@ -74,7 +99,11 @@ Namespace Global.TALMEBEX.VendorManagement.DataModule.Interface.Services
 
 #End Region
 #Region "Vendor Data Methods"
-        Sub GetVendor(ByVal id As Guid)
+        ''' <summary>
+        ''' Loads the vendor with this ID into Data and returns it as the Vendor property gives it,
+        ''' which is Nothing unless exactly one vendor is loaded.
+        ''' </summary>
+        Function GetVendor(ByVal id As Guid) As cVendor
 
         ''' <summary>
         ''' Both dates are non-nullable Date values, so callers must always supply a start and an
@@ -173,6 +202,12 @@ Namespace Global.TALMEBEX.VendorManagement.DataModule.Interface.Services
         Function IsAPLTypeUsed() As Nullable(Of Boolean)
         Function APLTypeDefault() As String
 
+#End Region
+#Region "CMP"
+        ''' <summary>
+        ''' The share of the average monthly redemption used to compute a civil money penalty.
+        ''' </summary>
+        Function CmpAverageMonthyRedemptionPercentage() As Decimal
 #End Region
 #Region "EBT Delivery Host"
         ''' <summary>
