@@ -6,7 +6,7 @@ Imports TALMEBEX
 ''' OriginalValues and shows times in local time.
 ''' </summary>
 Public Class ARFD4Translator
-    Inherits TALMEBEX.Infrastructure.Library.EntityTranslators.EntityMapperTranslator(Of [Interface].BusinessEntities.cARFD4, Services.VendorManagement.BusinessObjects.ARFD4)
+    Inherits TALMEBEX.Infrastructure.Library.EntityTranslators.EntityMapperTranslator(Of [Interface].BusinessEntities.cARFD4, TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD4)
 
 #Region " Vars "
     Private _stfpId As Guid
@@ -80,8 +80,8 @@ Public Class ARFD4Translator
 
 #End Region
 
-    Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cARFD4) As Services.VendorManagement.BusinessObjects.ARFD4
-        Dim target As New Services.VendorManagement.BusinessObjects.ARFD4
+    Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cARFD4) As TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD4
+        Dim target As New TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD4
         target.isNew = value.isNew
         target.isChanged = value.isChanged
         target.ID = value.ID
@@ -148,13 +148,13 @@ Public Class ARFD4Translator
 
         ' Both the current and the deleted child lists are sent, so removals reach the
         ' service. Neither list may be Nothing, because ToArray is called on each.
-        target.ARFE2List = service.Translate(Of Services.VendorManagement.BusinessObjects.ARFE2())(value.cARFE2List.ToArray)
-        target.ARFE2DeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.ARFE2())(value.cARFE2DeletedList.ToArray)
+        target.ARFE2List = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.ARFE2())(value.cARFE2List.ToArray)
+        target.ARFE2DeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.ARFE2())(value.cARFE2DeletedList.ToArray)
 
         Return target
     End Function
 
-    Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.ARFD4) As [Interface].BusinessEntities.cARFD4
+    Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD4) As [Interface].BusinessEntities.cARFD4
         Dim target As New [Interface].BusinessEntities.cARFD4
 
         ' After clearing, OriginalValues holds only the values loaded below, keyed by field

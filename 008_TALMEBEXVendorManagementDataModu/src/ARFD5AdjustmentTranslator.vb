@@ -5,7 +5,7 @@ Imports TALMEBEX
 ''' converted.
 ''' </summary>
 Public Class ARFD5AdjustmentTranslator
-    Inherits TALMEBEX.Infrastructure.Library.EntityTranslators.EntityMapperTranslator(Of [Interface].BusinessEntities.cARFD5Adjustment, Services.VendorManagement.BusinessObjects.ARFD5Adjustment)
+    Inherits TALMEBEX.Infrastructure.Library.EntityTranslators.EntityMapperTranslator(Of [Interface].BusinessEntities.cARFD5Adjustment, TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5Adjustment)
 
 #Region " Vars "
     Private _stfpId As Guid
@@ -83,8 +83,8 @@ Public Class ARFD5AdjustmentTranslator
     ''' Only the new and changed flags and the four data fields are carried. Nothing here adds
     ''' user or time stamps.
     ''' </summary>
-    Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cARFD5Adjustment) As Services.VendorManagement.BusinessObjects.ARFD5Adjustment
-        Dim target As New Services.VendorManagement.BusinessObjects.ARFD5Adjustment()
+    Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cARFD5Adjustment) As TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5Adjustment
+        Dim target As New TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5Adjustment()
         target.isNew = value.isNew
         target.isChanged = value.isChanged
         target.Vend_ID = value.Vend_ID
@@ -95,7 +95,7 @@ Public Class ARFD5AdjustmentTranslator
         Return target
     End Function
 
-    Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.ARFD5Adjustment) As [Interface].BusinessEntities.cARFD5Adjustment
+    Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5Adjustment) As [Interface].BusinessEntities.cARFD5Adjustment
         Dim target As New [Interface].BusinessEntities.cARFD5Adjustment
 
         ' After clearing, OriginalValues holds exactly the four loaded fields, keyed by field

@@ -5,7 +5,7 @@ Imports TALMEBEX
 ''' transmission and local transaction times may be Nothing, and only insert stamps are set.
 ''' </summary>
 Public Class ARFD5Translator
-    Inherits TALMEBEX.Infrastructure.Library.EntityTranslators.EntityMapperTranslator(Of [Interface].BusinessEntities.cARFD5, Services.VendorManagement.BusinessObjects.ARFD5)
+    Inherits TALMEBEX.Infrastructure.Library.EntityTranslators.EntityMapperTranslator(Of [Interface].BusinessEntities.cARFD5, TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5)
 
 #Region " Vars "
     Private _stfpId As Guid
@@ -76,8 +76,8 @@ Public Class ARFD5Translator
     End Function
 #End Region
 
-    Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cARFD5) As Services.VendorManagement.BusinessObjects.ARFD5
-        Dim target As New Services.VendorManagement.BusinessObjects.ARFD5
+    Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cARFD5) As TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5
+        Dim target As New TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5
         target.isNew = value.isNew
         target.isChanged = value.isChanged
         target.ID = value.ID
@@ -144,7 +144,7 @@ Public Class ARFD5Translator
         Return target
     End Function
 
-    Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.ARFD5) As [Interface].BusinessEntities.cARFD5
+    Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5) As [Interface].BusinessEntities.cARFD5
         Dim target As New [Interface].BusinessEntities.cARFD5
 
         target.OriginalValues.Clear()

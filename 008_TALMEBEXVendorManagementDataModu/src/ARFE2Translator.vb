@@ -9,7 +9,7 @@ Imports TALMEBEX.LoginController.Interface.Services
 ''' in it records each loaded value in OriginalValues.
 ''' </summary>
 Public Class ARFE2Translator
-   Inherits EntityMapperTranslator(Of cARFE2, Services.VendorManagement.BusinessObjects.ARFE2)
+   Inherits EntityMapperTranslator(Of cARFE2, TALMEBEX.Services.VendorManagement.BusinessObjects.ARFE2)
 
 #Region "Public Properties"
 
@@ -84,8 +84,8 @@ Public Class ARFE2Translator
 
 #Region " Overriden Members "
 
-     Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As cARFE2) As Services.VendorManagement.BusinessObjects.ARFE2
-         Dim _businessObject As New Services.VendorManagement.BusinessObjects.ARFE2
+     Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As cARFE2) As TALMEBEX.Services.VendorManagement.BusinessObjects.ARFE2
+         Dim _businessObject As New TALMEBEX.Services.VendorManagement.BusinessObjects.ARFE2
 
          _businessObject.isNew = value.isNew
          _businessObject.isChanged = value.isChanged
@@ -150,7 +150,7 @@ Public Class ARFE2Translator
      ''' Builds the client entity and records each loaded value under its property name, so later
      ''' edits can be compared against them.
      ''' </summary>
-     Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.ARFE2) As cARFE2
+     Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.ARFE2) As cARFE2
          Dim _entity As New cARFE2
 
          'Clear the default original value

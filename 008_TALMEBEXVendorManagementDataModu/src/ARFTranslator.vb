@@ -9,7 +9,7 @@ Imports TALMEBEX.LoginController.Interface.Services
 ''' deleted lists. Children are translated through the supplied translator service.
 ''' </summary>
 Public Class ARFTranslator
-   Inherits EntityMapperTranslator(Of cARF, Services.VendorManagement.BusinessObjects.ARF)
+   Inherits EntityMapperTranslator(Of cARF, TALMEBEX.Services.VendorManagement.BusinessObjects.ARF)
 
 #Region "Public"
      Public Overridable Property StfpID As Guid
@@ -80,8 +80,8 @@ Public Class ARFTranslator
 
 #Region " Overriden Members "
 
-     Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As cARF) As Services.VendorManagement.BusinessObjects.ARF
-         Dim _businessObject As New Services.VendorManagement.BusinessObjects.ARF
+     Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As cARF) As TALMEBEX.Services.VendorManagement.BusinessObjects.ARF
+         Dim _businessObject As New TALMEBEX.Services.VendorManagement.BusinessObjects.ARF
 
          _businessObject.isNew = value.isNew
          _businessObject.isChanged = value.isChanged
@@ -147,15 +147,15 @@ Public Class ARFTranslator
              _businessObject.SettlementDt = value.SettlementDt
          End If
          ' All four client lists must be non-Nothing, since ToArray is called on each.
-         _businessObject.ARFD5List = service.Translate(Of Services.VendorManagement.BusinessObjects.ARFD5())(value.cARFD5List.ToArray())
-         _businessObject.ARFD5DeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.ARFD5())(value.cARFD5DeletedList.ToArray())
-         _businessObject.ARFD4List = service.Translate(Of Services.VendorManagement.BusinessObjects.ARFD4())(value.cARFD4List.ToArray())
-         _businessObject.ARFD4DeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.ARFD4())(value.cARFD4DeletedList.ToArray())
+         _businessObject.ARFD5List = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5())(value.cARFD5List.ToArray())
+         _businessObject.ARFD5DeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD5())(value.cARFD5DeletedList.ToArray())
+         _businessObject.ARFD4List = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD4())(value.cARFD4List.ToArray())
+         _businessObject.ARFD4DeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.ARFD4())(value.cARFD4DeletedList.ToArray())
 
          Return _businessObject
      End Function
 
-     Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.ARF) As cARF
+     Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.ARF) As cARF
          Dim _entity As New cARF
 
          'Clear the default original value

@@ -14,7 +14,7 @@ Imports TALMEBEX.Infrastructure
 ''' its stored value untouched when the user did not edit it.
 ''' </summary>
 Public Class RoutineMonitoringBuyTransactionTranslator
-  Inherits EntityMapperTranslator(Of DataModule.Interface.BusinessEntities.cRoutineMonitoringBuyTransaction, Services.VendorManagement.BusinessObjects.RoutineMonitoringBuyTransaction)
+  Inherits EntityMapperTranslator(Of DataModule.Interface.BusinessEntities.cRoutineMonitoringBuyTransaction, TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringBuyTransaction)
 
 #Region " Constructors "
 
@@ -76,8 +76,8 @@ Public Class RoutineMonitoringBuyTransactionTranslator
 
 #Region "Business object to service object"
 
-Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As DataModule.Interface.BusinessEntities.cRoutineMonitoringBuyTransaction) As Services.VendorManagement.BusinessObjects.RoutineMonitoringBuyTransaction
-  Dim item As New Services.VendorManagement.BusinessObjects.RoutineMonitoringBuyTransaction()
+Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As DataModule.Interface.BusinessEntities.cRoutineMonitoringBuyTransaction) As TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringBuyTransaction
+  Dim item As New TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringBuyTransaction()
   item.isNew = value.isNew
   item.isChanged = value.isChanged
 
@@ -122,7 +122,7 @@ End Function
 #End Region
 
 #Region "Service object to business object"
-Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.RoutineMonitoringBuyTransaction) As DataModule.Interface.BusinessEntities.cRoutineMonitoringBuyTransaction
+Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringBuyTransaction) As DataModule.Interface.BusinessEntities.cRoutineMonitoringBuyTransaction
   Dim item As New DataModule.Interface.BusinessEntities.cRoutineMonitoringBuyTransaction()
   item.OriginalValues.Clear()
       item.ID = value.ID

@@ -13,7 +13,7 @@ Imports TALMEBEX.Infrastructure
 ''' Maps checklist entries both ways; new records get the current staff id and UTC insert time.
 ''' </summary>
 Public Class RoutineMonitoringChecklistTranslator
-  Inherits EntityMapperTranslator(Of DataModule.Interface.BusinessEntities.cRoutineMonitoringChecklist, Services.VendorManagement.BusinessObjects.RoutineMonitoringChecklist)
+  Inherits EntityMapperTranslator(Of DataModule.Interface.BusinessEntities.cRoutineMonitoringChecklist, TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringChecklist)
 
 #Region " Constructors "
 
@@ -79,8 +79,8 @@ Public Class RoutineMonitoringChecklistTranslator
 
 #Region "Business object to service object"
 
-Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As DataModule.Interface.BusinessEntities.cRoutineMonitoringChecklist) As Services.VendorManagement.BusinessObjects.RoutineMonitoringChecklist
-  Dim item As New Services.VendorManagement.BusinessObjects.RoutineMonitoringChecklist()
+Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As DataModule.Interface.BusinessEntities.cRoutineMonitoringChecklist) As TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringChecklist
+  Dim item As New TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringChecklist()
   item.isNew = value.isNew
   item.isChanged = value.isChanged
 
@@ -105,7 +105,7 @@ End Function
 #End Region
 
 #Region "Service object to business object"
-Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.RoutineMonitoringChecklist) As DataModule.Interface.BusinessEntities.cRoutineMonitoringChecklist
+Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringChecklist) As DataModule.Interface.BusinessEntities.cRoutineMonitoringChecklist
   Dim item As New DataModule.Interface.BusinessEntities.cRoutineMonitoringChecklist()
   ' Each value is recorded under its property name so later edits can be compared with what was
   ' loaded.

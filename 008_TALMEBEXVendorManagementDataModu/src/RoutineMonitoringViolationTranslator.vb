@@ -14,7 +14,7 @@ Imports TALMEBEX.Infrastructure
 ''' insert time.
 ''' </summary>
 Public Class RoutineMonitoringViolationTranslator
-  Inherits EntityMapperTranslator(Of DataModule.Interface.BusinessEntities.cRoutineMonitoringViolation, Services.VendorManagement.BusinessObjects.RoutineMonitoringViolation)
+  Inherits EntityMapperTranslator(Of DataModule.Interface.BusinessEntities.cRoutineMonitoringViolation, TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringViolation)
 
 #Region " Constructors "
 
@@ -84,8 +84,8 @@ Public Class RoutineMonitoringViolationTranslator
 
 #Region "Business object to service object"
 
-Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As DataModule.Interface.BusinessEntities.cRoutineMonitoringViolation) As Services.VendorManagement.BusinessObjects.RoutineMonitoringViolation
-  Dim item As New Services.VendorManagement.BusinessObjects.RoutineMonitoringViolation()
+Protected Overrides Function BusinessToService(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As DataModule.Interface.BusinessEntities.cRoutineMonitoringViolation) As TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringViolation
+  Dim item As New TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringViolation()
   item.isNew = value.isNew
   item.isChanged = value.isChanged
 
@@ -113,7 +113,7 @@ End Function
 #End Region
 
 #Region "Service object to business object"
-Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.RoutineMonitoringViolation) As DataModule.Interface.BusinessEntities.cRoutineMonitoringViolation
+Protected Overrides Function ServiceToBusiness(ByVal service As Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.RoutineMonitoringViolation) As DataModule.Interface.BusinessEntities.cRoutineMonitoringViolation
   Dim item As New DataModule.Interface.BusinessEntities.cRoutineMonitoringViolation()
   ' OriginalValues keys match the property names, giving a snapshot of the loaded state to
   ' compare edits against.

@@ -14,7 +14,7 @@ Imports TALMEBEX.Infrastructure.Library.EntityTranslators
 ''' Translates business object between client code (WIC and business entity) and service format
 ''' </summary>
 Public Class VendorInvestActivityTranslator
-    Inherits EntityMapperTranslator(Of cVendorInvestActivity, Services.VendorManagement.BusinessObjects.VendorInvestActivity)
+    Inherits EntityMapperTranslator(Of cVendorInvestActivity, TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestActivity)
 
 #Region "Private Variables"
     ''' <summary>
@@ -109,7 +109,7 @@ Public Class VendorInvestActivityTranslator
     ''' <param name="value">Business entity to be converted.</param>
     ''' <returns>WCF service class representing business entity passed in.</returns>
     ''' <remarks>This function has to be overridden when the property types do not match between the entity class and the proxy class.</remarks>
-    Protected Overrides Function BusinessToService(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As cVendorInvestActivity) As Services.VendorManagement.BusinessObjects.VendorInvestActivity
+    Protected Overrides Function BusinessToService(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As cVendorInvestActivity) As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestActivity
 
         Dim serviceObj As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestActivity = New TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestActivity
 
@@ -163,16 +163,16 @@ Public Class VendorInvestActivityTranslator
         ' ToArray is called on every list, including the deleted ones, so none may be Nothing; an
         ' empty list gives an empty array. Deleted items travel in their own lists, apart from the
         ' live ones.
-        serviceObj.VendorInvestFIList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorInvestFI())(value.cVendorInvestFIList.ToArray)
-        serviceObj.VendorInvestFIDeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorInvestFI())(value.cVendorInvestFIDeletedList.ToArray)
-        serviceObj.VendorInvestFoodList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorInvestFood())(value.cVendorInvestFoodList.ToArray)
-        serviceObj.VendorInvestFoodDeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorInvestFood())(value.cVendorInvestFoodDeletedList.ToArray)
-        serviceObj.VendorInvestActionList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorInvestAction())(value.cVendorInvestActionList.ToArray)
-        serviceObj.VendorInvestActionDeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorInvestAction())(value.cVendorInvestActionDeletedList.ToArray)
-        serviceObj.ComplianceBuyChecklistList = service.Translate(Of Services.VendorManagement.BusinessObjects.ComplianceBuyChecklist())(value.cComplianceBuyChecklistList.ToArray)
-        serviceObj.ComplianceBuyChecklistDeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.ComplianceBuyChecklist())(value.cComplianceBuyChecklistDeletedList.ToArray)
-        serviceObj.VendorInvActViolationList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorInvActViolation())(value.cVendorInvActViolationList.ToArray)
-        serviceObj.VendorInvActViolationDeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorInvActViolation())(value.cVendorInvActViolationDeletedList.ToArray)
+        serviceObj.VendorInvestFIList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestFI())(value.cVendorInvestFIList.ToArray)
+        serviceObj.VendorInvestFIDeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestFI())(value.cVendorInvestFIDeletedList.ToArray)
+        serviceObj.VendorInvestFoodList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestFood())(value.cVendorInvestFoodList.ToArray)
+        serviceObj.VendorInvestFoodDeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestFood())(value.cVendorInvestFoodDeletedList.ToArray)
+        serviceObj.VendorInvestActionList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestAction())(value.cVendorInvestActionList.ToArray)
+        serviceObj.VendorInvestActionDeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestAction())(value.cVendorInvestActionDeletedList.ToArray)
+        serviceObj.ComplianceBuyChecklistList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.ComplianceBuyChecklist())(value.cComplianceBuyChecklistList.ToArray)
+        serviceObj.ComplianceBuyChecklistDeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.ComplianceBuyChecklist())(value.cComplianceBuyChecklistDeletedList.ToArray)
+        serviceObj.VendorInvActViolationList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvActViolation())(value.cVendorInvActViolationList.ToArray)
+        serviceObj.VendorInvActViolationDeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvActViolation())(value.cVendorInvActViolationDeletedList.ToArray)
 
         Return serviceObj
 
@@ -185,7 +185,7 @@ Public Class VendorInvestActivityTranslator
     ''' <param name="value">Service class to be converted.</param>
     ''' <returns>Business entity representing service class passed in.</returns>
     ''' <remarks>This function has to be overridden when the property types do not match between the entity class and the proxy class.</remarks>
-    Protected Overrides Function ServiceToBusiness(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.VendorInvestActivity) As cVendorInvestActivity
+    Protected Overrides Function ServiceToBusiness(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestActivity) As cVendorInvestActivity
 
         Dim bizEntity As cVendorInvestActivity = New cVendorInvestActivity
 

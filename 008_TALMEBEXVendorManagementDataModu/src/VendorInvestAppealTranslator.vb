@@ -13,7 +13,7 @@ Imports TALMEBEX.Infrastructure.Library.EntityTranslators
 ''' Translates business object between client code (WIC and business entity) and service format
 ''' </summary>
 Public Class VendorInvestAppealTranslator
-    Inherits EntityMapperTranslator(Of cVendorInvestAppeal, Services.VendorManagement.BusinessObjects.VendorInvestAppeal)
+    Inherits EntityMapperTranslator(Of cVendorInvestAppeal, TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestAppeal)
 
 #Region "Private Variables"
     ''' <summary>
@@ -101,7 +101,7 @@ Public Class VendorInvestAppealTranslator
     ''' <param name="value">Business entity to be converted.</param>
     ''' <returns>WCF service class representing business entity passed in.</returns>
     ''' <remarks>This function has to be overridden when the property types do not match between the entity class and the proxy class.</remarks>
-    Protected Overrides Function BusinessToService(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As cVendorInvestAppeal) As Services.VendorManagement.BusinessObjects.VendorInvestAppeal
+    Protected Overrides Function BusinessToService(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As cVendorInvestAppeal) As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestAppeal
 
         Dim serviceObj As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestAppeal = New TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestAppeal
 
@@ -160,7 +160,7 @@ Public Class VendorInvestAppealTranslator
     ''' <param name="value">Service class to be converted.</param>
     ''' <returns>Business entity representing service class passed in.</returns>
     ''' <remarks>This function has to be overridden when the property types do not match between the entity class and the proxy class.</remarks>
-    Protected Overrides Function ServiceToBusiness(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.VendorInvestAppeal) As cVendorInvestAppeal
+    Protected Overrides Function ServiceToBusiness(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestAppeal) As cVendorInvestAppeal
 
         Dim bizEntity As cVendorInvestAppeal = New cVendorInvestAppeal
 

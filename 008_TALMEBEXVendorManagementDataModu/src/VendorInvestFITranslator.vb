@@ -13,7 +13,7 @@ Imports TALMEBEX.Infrastructure.Library.EntityTranslators
 ''' Translates business object between client code (WIC and business entity) and service format
 ''' </summary>
 Public Class VendorInvestFITranslator
-    Inherits EntityMapperTranslator(Of cVendorInvestFI, Services.VendorManagement.BusinessObjects.VendorInvestFI)
+    Inherits EntityMapperTranslator(Of cVendorInvestFI, TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestFI)
 
 #Region "Private Variables"
     ''' <summary>
@@ -99,7 +99,7 @@ Public Class VendorInvestFITranslator
     ''' <param name="value">Business entity to be converted.</param>
     ''' <returns>WCF service class representing business entity passed in.</returns>
     ''' <remarks>This function has to be overridden when the property types do not match between the entity class and the proxy class.</remarks>
-    Protected Overrides Function BusinessToService(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As cVendorInvestFI) As Services.VendorManagement.BusinessObjects.VendorInvestFI
+    Protected Overrides Function BusinessToService(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As cVendorInvestFI) As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestFI
 
         Dim serviceObj As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestFI = New TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestFI
 
@@ -143,7 +143,7 @@ Public Class VendorInvestFITranslator
     ''' <param name="value">Service class to be converted.</param>
     ''' <returns>Business entity representing service class passed in.</returns>
     ''' <remarks>This function has to be overridden when the property types do not match between the entity class and the proxy class.</remarks>
-    Protected Overrides Function ServiceToBusiness(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.VendorInvestFI) As cVendorInvestFI
+    Protected Overrides Function ServiceToBusiness(ByVal service As TALMEBEX.Infrastructure.Interface.Services.IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestFI) As cVendorInvestFI
 
         Dim bizEntity As cVendorInvestFI = New cVendorInvestFI
 

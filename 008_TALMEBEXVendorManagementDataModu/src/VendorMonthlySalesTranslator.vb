@@ -67,7 +67,7 @@ Return userName
 End Function
 
 
-Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorMonthlySales) As Services.VendorManagement.BusinessObjects.VendorMonthlySales
+Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorMonthlySales) As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorMonthlySales
 
  Dim tmpEntity As New VendorMonthlySales
 
@@ -98,7 +98,7 @@ End If
 Return tmpEntity
 End Function
 
-Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.VendorMonthlySales) As [Interface].BusinessEntities.cVendorMonthlySales
+Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorMonthlySales) As [Interface].BusinessEntities.cVendorMonthlySales
 
  Dim tmpCollection As New cVendorMonthlySales
 

@@ -69,7 +69,7 @@ Return userName
 End Function
 
 
-Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorNoticeofChange) As Services.VendorManagement.BusinessObjects.VendorNoticeofChange
+Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorNoticeofChange) As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorNoticeofChange
 
  Dim tmpEntity As New VendorNoticeofChange
 
@@ -113,7 +113,7 @@ End With
 Return tmpEntity
 End Function
 
-Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.VendorNoticeofChange) As [Interface].BusinessEntities.cVendorNoticeofChange
+Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorNoticeofChange) As [Interface].BusinessEntities.cVendorNoticeofChange
 
  Dim tmpCollection As New cVendorNoticeofChange
 

@@ -71,7 +71,7 @@ Return userName
 End Function
 
 
-Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorOperationsReadOnly) As Services.VendorManagement.BusinessObjects.VendorOperationsReadOnly
+Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorOperationsReadOnly) As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorOperationsReadOnly
 
  Dim tmpEntity As New VendorOperationsReadOnly
 
@@ -160,7 +160,7 @@ Else
 Return tmpEntity
 End Function
 
-Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.VendorOperationsReadOnly) As [Interface].BusinessEntities.cVendorOperationsReadOnly
+Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorOperationsReadOnly) As [Interface].BusinessEntities.cVendorOperationsReadOnly
 
  Dim tmpCollection As New cVendorOperationsReadOnly
 

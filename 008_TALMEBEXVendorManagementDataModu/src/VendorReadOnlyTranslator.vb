@@ -11,7 +11,7 @@ Imports TALMEBEX.LoginController.Interface.Services
 Public Class VendorReadOnlyTranslator
     Inherits Infrastructure.Library.EntityTranslators.EntityMapperTranslator(Of _
         [Interface].BusinessEntities.cVendorReadOnly,  _
-        Services.VendorManagement.BusinessObjects.VendorReadOnly)
+        TALMEBEX.Services.VendorManagement.BusinessObjects.VendorReadOnly)
 
     Private _stfpId As Guid
     Private _users As Dictionary(Of Guid, String)
@@ -77,8 +77,8 @@ Public Class VendorReadOnlyTranslator
     ''' Each of the four child lists is turned into an array and translated, so none of them may
     ''' be Nothing. Deleted items travel in their own lists alongside the live ones.
     ''' </summary>
-    Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorReadOnly) As Services.VendorManagement.BusinessObjects.VendorReadOnly
-        Dim svcVendorReadOnly As New Services.VendorManagement.BusinessObjects.VendorReadOnly
+    Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorReadOnly) As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorReadOnly
+        Dim svcVendorReadOnly As New TALMEBEX.Services.VendorManagement.BusinessObjects.VendorReadOnly
 
         'Metadata translation
         svcVendorReadOnly.isNew = value.isNew
@@ -126,22 +126,22 @@ Public Class VendorReadOnlyTranslator
         End If
 
         ' ''VendorStatusReadOnlyList
-        svcVendorReadOnly.VendorStatusReadOnlyList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorStatusReadOnly())(value.cVendorStatusReadOnlyList.ToArray())
+        svcVendorReadOnly.VendorStatusReadOnlyList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorStatusReadOnly())(value.cVendorStatusReadOnlyList.ToArray())
 
         ' ''VendorStatusReadOnlyDeletedList
-        svcVendorReadOnly.VendorStatusReadOnlyDeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorStatusReadOnly())(value.cVendorStatusReadOnlyDeletedList.ToArray())
+        svcVendorReadOnly.VendorStatusReadOnlyDeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorStatusReadOnly())(value.cVendorStatusReadOnlyDeletedList.ToArray())
 
         ' ''Vendor Operations Read Only
-        svcVendorReadOnly.VendorOperationsReadOnlyList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorOperationsReadOnly())(value.cVendorOperationsReadOnlyList.ToArray)
+        svcVendorReadOnly.VendorOperationsReadOnlyList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorOperationsReadOnly())(value.cVendorOperationsReadOnlyList.ToArray)
 
         ' ''Vendor Operations Read Only Deleted List
-        svcVendorReadOnly.VendorOperationsReadOnlyDeletedList = service.Translate(Of Services.VendorManagement.BusinessObjects.VendorOperationsReadOnly())(value.cVendorOperationsReadOnlyDeletedList.ToArray)
+        svcVendorReadOnly.VendorOperationsReadOnlyDeletedList = service.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.VendorOperationsReadOnly())(value.cVendorOperationsReadOnlyDeletedList.ToArray)
 
         Return svcVendorReadOnly
 
     End Function
 
-    Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.VendorReadOnly) As [Interface].BusinessEntities.cVendorReadOnly
+    Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorReadOnly) As [Interface].BusinessEntities.cVendorReadOnly
         Dim busVendorReadOnly As New [Interface].BusinessEntities.cVendorReadOnly()
         Dim vendorStatusReadOnlyArray As [Interface].BusinessEntities.cVendorStatusReadOnly()
         Dim vendorStatusReadOnlyDeletedArray As [Interface].BusinessEntities.cVendorStatusReadOnly()

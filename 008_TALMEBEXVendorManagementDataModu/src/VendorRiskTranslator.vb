@@ -11,7 +11,7 @@ Imports TALMEBEX.LoginController.Interface.Services
 Public Class VendorRiskTranslator
     Inherits Infrastructure.Library.EntityTranslators.EntityMapperTranslator(Of _
         [Interface].BusinessEntities.cVendorRisk,  _
-        Services.VendorManagement.BusinessObjects.VendorRisk)
+        TALMEBEX.Services.VendorManagement.BusinessObjects.VendorRisk)
 
     Private _stfpId As Guid
     Private _users As Dictionary(Of Guid, String)
@@ -75,8 +75,8 @@ Public Class VendorRiskTranslator
     ''' <summary>
     ''' A risk carries no child lists, so only its fields and audit stamps are mapped.
     ''' </summary>
-    Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorRisk) As Services.VendorManagement.BusinessObjects.VendorRisk
-        Dim svcVendorRiskType As New Services.VendorManagement.BusinessObjects.VendorRisk
+    Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As [Interface].BusinessEntities.cVendorRisk) As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorRisk
+        Dim svcVendorRiskType As New TALMEBEX.Services.VendorManagement.BusinessObjects.VendorRisk
 
         'Metadata translation
         svcVendorRiskType.isNew = value.isNew
@@ -120,7 +120,7 @@ Public Class VendorRiskTranslator
 
     End Function
 
-    Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As Services.VendorManagement.BusinessObjects.VendorRisk) As [Interface].BusinessEntities.cVendorRisk
+    Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorRisk) As [Interface].BusinessEntities.cVendorRisk
         Dim busVendorRisk As New [Interface].BusinessEntities.cVendorRisk()
         'Add Original values for concurrency check
         busVendorRisk.OriginalValues.Clear()

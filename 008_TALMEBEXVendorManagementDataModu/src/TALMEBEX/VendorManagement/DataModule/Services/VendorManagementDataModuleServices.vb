@@ -414,7 +414,7 @@ Public Class VendorManagementDataModuleServices
     End Function
     'Populates data for specific vendor from database when user selects a vendor from the list
     '  _data holds the current state of records that have been added or updated.
-    Sub GetVendor(ByVal id As System.Guid) Implements IVendorManagementDataModuleServices.GetVendor
+    Function GetVendor(ByVal id As System.Guid) As cVendor Implements IVendorManagementDataModuleServices.GetVendor
         Dim _d As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorDatasetEntity
         Dim _t As List(Of Infrastructure.Interface.Services.IEntityTranslator)
 
@@ -431,7 +431,8 @@ Public Class VendorManagementDataModuleServices
         ' still be in place.
         OnVendorChanged(id)
         RemoveTranslators(_t)
-    End Sub
+        Return Vendor
+    End Function
     Sub GetVendorRSR(ByVal id As System.Guid, ByVal StartDate As Date, ByVal EndDate As Date) Implements IVendorManagementDataModuleServices.GetVendorRSR
         Dim _d As TALMEBEX.Services.VendorManagement.BusinessObjects.VendorRSRDatasetEntity
         Dim _t As List(Of Infrastructure.Interface.Services.IEntityTranslator)
@@ -551,11 +552,11 @@ Public Class VendorManagementDataModuleServices
 
     End Function
 
-    Public Function InvestigationReasonIsKnown() As Boolean
+    Public Function InvestigationReasonIsKnown() As Boolean Implements IVendorManagementDataModuleServices.InvestigationReasonIsKnown
         Return False
     End Function
 
-    Public Function InvestigationStatusIsOnGoingOrCompleted() As Boolean
+    Public Function InvestigationStatusIsOnGoingOrCompleted() As Boolean Implements IVendorManagementDataModuleServices.InvestigationStatusIsOnGoingOrCompleted
         Return False
     End Function
 
@@ -586,14 +587,15 @@ Public Class VendorManagementDataModuleServices
 
     'Note: this sub is only called for adding/editing individual vendors, not for bulk changes
 
-    Sub SaveFI(_fiNum As String, _fientity As cFIDatasetEntity)
+    Sub SaveFI(_fiNum As String, _fientity As cFIDatasetEntity) Implements IVendorManagementDataModuleServices.SaveFI
 
         Dim _d As TALMEBEX.Services.VendorManagement.BusinessObjects.FIDatasetEntity
         Dim _t As List(Of Infrastructure.Interface.Services.IEntityTranslator)
 
         _t = RegisterFIDatasetTranslators()
         _d = _service.SaveFI(_fiNum, _translator.Translate(Of TALMEBEX.Services.VendorManagement.BusinessObjects.FIDatasetEntity)(_fientity))
-        _fientity = _translator.Translate(Of cFIDatasetEntity)(_d)
+        _fientity.cFIList.Clear()
+        _fientity.cFIList.AddRange(_translator.Translate(Of cFIDatasetEntity)(_d).cFIList)
         RemoveTranslators(_t)
 
     End Sub
@@ -980,7 +982,7 @@ Public Class VendorManagementDataModuleServices
     ''' <summary>
     ''' Sets the wholesaler Readonly list.
     ''' </summary>
-    Public Sub SetWholesalerReadonlyList()
+    Public Sub SetWholesalerReadonlyList() Implements IVendorManagementDataModuleServices.SetWholesalerReadonlyList
         ' Like the vendor list, this relies on the wholesaler translators already being registered
         ' by the caller.
         Dim _d As TALMEBEX.Services.VendorManagement.BusinessObjects.WholesalerDatasetReadOnlyEntity
@@ -1605,7 +1607,7 @@ Public Class VendorManagementDataModuleServices
 
         Return _ARFD4
     End Function
-    Public Function GetVendorIdLength() As Integer
+    Public Function GetVendorIdLength() As Integer Implements IVendorManagementDataModuleServices.GetVendorIdLength
         Dim vendorIdLength As Integer
         Dim vendorIDLen As SystemParameterController.Interface.BusinessEntities.cSystemParameter
         vendorIDLen = _systemParameterService.GetSystemParameter("System.VendorIDLength")
@@ -1618,7 +1620,7 @@ Public Class VendorManagementDataModuleServices
         End If
         Return vendorIdLength
     End Function
-    Public Function GetFormattedVendorId(vednorID As Integer) As String
+    Public Function GetFormattedVendorId(vednorID As Integer) As String Implements IVendorManagementDataModuleServices.GetFormattedVendorId
         Dim vendorIdLength As Integer
         Dim vendorCharLength As Integer
         vendorIdLength = Me.GetVendorIdLength
