@@ -68,8 +68,10 @@ Public Module Program
     ''' <summary>
     ''' The modules, in the order they load.
     ''' </summary>
-    Private Function Modules() As Assembly()
-        Return New Assembly() {}
+    Public Function Modules() As Assembly()
+        Return New Assembly() { _
+            GetType(TALMEBEX.VendorManagement.DataModule.ModuleInitializer).Assembly _
+        }
     End Function
 
     ''' <summary>

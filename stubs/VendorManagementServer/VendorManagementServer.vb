@@ -31,7 +31,7 @@ Namespace Global.TALMEBEX.VendorManagementProxyService
 
         ''' <summary>Loads VendorManagementSeed.xml from the program's folder, where the build copies it.</summary>
         Public Sub New()
-            Me.New(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VendorManagementSeed.xml"))
+            Me.New(IO.Path.Combine(IO.Path.GetDirectoryName(New Uri(GetType(VendorManagementServer).Assembly.CodeBase).LocalPath), "VendorManagementSeed.xml"))
         End Sub
 
         Public Sub New(ByVal seedFile As String)
