@@ -56,7 +56,7 @@ Public Class AlertsPresenter
             Return
         End If
 
-        Dim VendorDemographicDetails As cVendorDemographicDetail = Me.DataService.GetVendor(alert.VendorID)
+        Dim VendorDemographicDetails As cVendor = Me.DataService.GetVendor(alert.VendorID)
         Dim NodeName As String = String.Empty
 
         Select Case alert.Type
@@ -112,7 +112,7 @@ Public Class AlertsPresenter
             Return
         End If
 
-        Dim VendorDemographicDetails As cVendorDemographicDetail = Me.DataService.GetVendor(vendorID)
+        Dim VendorDemographicDetails As cVendor = Me.DataService.GetVendor(vendorID)
 
         Dim NodeName As String = "nodeVendorDemographics"
 

@@ -215,7 +215,7 @@ Public Class Basic
         grdSearchResults.DataSource = sr
 
         ' The list buttons are enabled only when rows come back. OnClear disables them again.
-        If sr.Count > 0 Then
+        If sr IsNot Nothing AndAlso sr.Count > 0 Then
             btnList.Enabled = True
             btnStateList.Enabled = True
         End If

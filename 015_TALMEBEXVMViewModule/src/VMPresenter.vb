@@ -524,15 +524,17 @@ Public MustInherit Class VMPresenter(Of TView)
     End Function
 
     ''' <summary>
-    ''' Makes a new vendor and opens its demographics screen. The command outlives the screen that
+    ''' Opens the demographics screen and makes a new vendor for it. The open screen is closed first,
+    ''' while the vendor loaded before is still there for its unsaved-changes check; the new screen
+    ''' binds when it loads, after the new vendor is made. The command outlives the screen that
     ''' added it, so it works through the root work item and the shared data service only.
     ''' </summary>
     Private Function NewVendorCommand() As EventHandler
         Dim root As WorkItem = WorkItem.RootWorkItem
         Dim data As IVendorManagementDataModuleServices = DataService
         Return Sub(sender As Object, e As System.EventArgs)
-                   data.CreateNewVendor()
                    root.EventTopics("SimulateNodeClick").Fire(sender, New NodeClickEventArgs(New NodeClickInfo("nodeVendorDemographics", String.Empty)), root, PublicationScope.Global)
+                   data.CreateNewVendor()
                End Sub
     End Function
 

@@ -70,7 +70,8 @@ Public Module Program
     ''' </summary>
     Public Function Modules() As Assembly()
         Return New Assembly() { _
-            GetType(TALMEBEX.VendorManagement.DataModule.ModuleInitializer).Assembly _
+            GetType(TALMEBEX.VendorManagement.DataModule.ModuleInitializer).Assembly, _
+            GetType(TALMEBEX.VendorManagement.Search.ModuleInitializer).Assembly _
         }
     End Function
 

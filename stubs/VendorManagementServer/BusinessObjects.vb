@@ -689,7 +689,7 @@ Namespace Global.TALMEBEX.Services.VendorManagement.BusinessObjects
     Public Class SurveyResultsDetail : Inherits ServiceEntityBase
         Public Property ID As Guid
         Public Property SR_ID As Guid
-        Public Property CPG_ID As Guid
+        Public Property CPG_ID As Guid?
         Public Property OLDCPG_ID As Guid?
         Public Property Sample As Short
         Public Property AvgPriceAmt As Decimal?

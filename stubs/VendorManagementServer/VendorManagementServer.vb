@@ -153,7 +153,7 @@ Namespace Global.TALMEBEX.VendorManagementProxyService
             row.PGStoreTypeCd = factors.PGStoreTypeCd
             row.WIC50Percent = factors.WIC50Percent
             Dim peerGroup As ReferenceCode = CodeById(PeerGroupCategory, factors.PG_ID)
-            If peerGroup IsNot Nothing Then row.PeerGroupNumber = peerGroup.Number
+            row.PeerGroupNumber = If(peerGroup IsNot Nothing AndAlso peerGroup.Number.HasValue, peerGroup.Number.Value, 0)
             Return row
         End Function
 
@@ -195,12 +195,13 @@ Namespace Global.TALMEBEX.VendorManagementProxyService
         End Function
 
         ''' <summary>
-        ''' The whole vendor tree, investigations newest first, with its violation summary and
-        ''' event history worked out.
+        ''' The whole vendor tree, investigations and operations newest first, with its violation
+        ''' summary and event history worked out.
         ''' </summary>
         Private Function ReadVendor(ByVal stored As Vendor) As Vendor
             Dim v As Vendor = Copy(stored)
             v.VendorInvestigationList = v.VendorInvestigationList.OrderByDescending(Function(i) i.RecordedDt).ToArray()
+            v.VendorOperationsList = v.VendorOperationsList.OrderByDescending(Function(o) o.RecordedDt).ThenByDescending(Function(o) o.InsertDt).ToArray()
             v.VendorViolationSummaryList = ViolationSummary(v)
             v.EventLogsList = EventLog(v)
             NameArfRows(v.ARFList)

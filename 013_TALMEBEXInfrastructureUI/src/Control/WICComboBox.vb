@@ -131,7 +131,7 @@ Namespace Control
                 list = withCurrent
             End If
             Me.DataSource = list
-            If currentValue IsNot Nothing Then
+            If currentValue IsNot Nothing AndAlso Not String.IsNullOrEmpty(Me.ValueMember) Then
                 Me.SelectedValue = currentValue
             End If
             For Each b As Binding In Me.DataBindings

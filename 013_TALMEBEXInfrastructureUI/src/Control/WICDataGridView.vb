@@ -16,6 +16,16 @@ Namespace Control
         Private _canAdd As Boolean = True
         Private _canEdit As Boolean = True
         Private _canDelete As Boolean = True
+        Private _boundSource As BindingSource
+        Private _addingNew As Boolean
+
+        ''' <summary>
+        ''' The grid shows the columns the screen gives it, none generated from the bound list.
+        ''' </summary>
+        Public Sub New()
+            MyBase.New()
+            Me.AutoGenerateColumns = False
+        End Sub
 
         ''' <summary>
         ''' Whether the current row passed validation.
@@ -117,7 +127,114 @@ Namespace Control
 
         Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
             _rowEditing = -1
+            If _boundSource IsNot Nothing Then
+                RemoveHandler _boundSource.DataSourceChanged, AddressOf OnBoundListReplaced
+                RemoveHandler _boundSource.DataMemberChanged, AddressOf OnBoundListReplaced
+                RemoveHandler _boundSource.AddingNew, AddressOf OnBoundAddingNew
+                RemoveHandler _boundSource.ListChanged, AddressOf OnBoundListChanged
+            End If
+            _boundSource = TryCast(Me.DataSource, BindingSource)
+            If _boundSource IsNot Nothing Then
+                AddHandler _boundSource.DataSourceChanged, AddressOf OnBoundListReplaced
+                AddHandler _boundSource.DataMemberChanged, AddressOf OnBoundListReplaced
+                AddHandler _boundSource.AddingNew, AddressOf OnBoundAddingNew
+                AddHandler _boundSource.ListChanged, AddressOf OnBoundListChanged
+            End If
             MyBase.OnDataSourceChanged(e)
+        End Sub
+
+        ''' <summary>
+        ''' The binding source the grid is bound to was given another list (its DataSource or
+        ''' DataMember set): the grid is bound again, so its columns take their values from the new
+        ''' list (the runtime maps the columns to the list's properties only on binding).
+        ''' </summary>
+        Private Sub OnBoundListReplaced(ByVal sender As Object, ByVal e As EventArgs)
+            Dim source As Object = Me.DataSource
+            Me.DataSource = Nothing
+            Me.DataSource = source
+        End Sub
+
+        ''' <summary>
+        ''' A check box whose change the screen committed at once leaves edit mode: a cell still in
+        ''' edit mode when the bound list is replaced makes the runtime end the edit on a record that
+        ''' is gone (Mono throws there).
+        ''' </summary>
+        Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
+            MyBase.OnCurrentCellDirtyStateChanged(e)
+            If TypeOf Me.CurrentCell Is DataGridViewCheckBoxCell AndAlso Me.IsCurrentCellInEditMode AndAlso Not Me.IsCurrentCellDirty Then
+                Me.EndEdit()
+            End If
+        End Sub
+
+        Private Sub OnBoundAddingNew(ByVal sender As Object, ByVal e As System.ComponentModel.AddingNewEventArgs)
+            _addingNew = True
+        End Sub
+
+        ''' <summary>
+        ''' A row added through the binding source's AddNew becomes the current record and row, as the
+        ''' framework's binding source makes the new item current (Mono's leaves the position as it was).
+        ''' </summary>
+        Private Sub OnBoundListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs)
+            If _addingNew AndAlso e.ListChangedType = System.ComponentModel.ListChangedType.ItemAdded Then
+                _addingNew = False
+                _boundSource.Position = e.NewIndex
+                Dim first As DataGridViewColumn = Me.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+                If Me.CurrentCell Is Nothing AndAlso first IsNot Nothing AndAlso e.NewIndex < Me.Rows.Count Then
+                    Me.CurrentCell = Me.Rows(e.NewIndex).Cells(first.Index)
+                End If
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' A drop-down column shows the text of the item its value stands for: the DisplayMember of
+        ''' the list item whose ValueMember equals the cell's value (the runtime shows the raw value).
+        ''' The screen's own CellFormatting handlers run afterwards.
+        ''' </summary>
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            Dim column As DataGridViewComboBoxColumn = Nothing
+            If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 Then
+                column = TryCast(Me.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+            End If
+            If column IsNot Nothing AndAlso e.Value IsNot Nothing AndAlso TypeOf column.DataSource Is IList _
+                AndAlso Not String.IsNullOrEmpty(column.ValueMember) AndAlso Not String.IsNullOrEmpty(column.DisplayMember) Then
+                For Each item As Object In DirectCast(column.DataSource, IList)
+                    Dim properties As System.ComponentModel.PropertyDescriptorCollection = System.ComponentModel.TypeDescriptor.GetProperties(item)
+                    If Object.Equals(properties(column.ValueMember).GetValue(item), e.Value) Then
+                        e.Value = properties(column.DisplayMember).GetValue(item)
+                        e.FormattingApplied = True
+                        Exit For
+                    End If
+                Next
+            End If
+            MyBase.OnCellFormatting(e)
+        End Sub
+
+        ''' <summary>
+        ''' A link column that shows its own text shows it on every row bound (Mono gives the text only
+        ''' to the rows that existed when the column was set up).
+        ''' </summary>
+        Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
+            For Each column As DataGridViewColumn In Me.Columns
+                Dim link As DataGridViewLinkColumn = TryCast(column, DataGridViewLinkColumn)
+                If link IsNot Nothing AndAlso link.UseColumnTextForLinkValue Then
+                    link.UseColumnTextForLinkValue = False
+                    link.UseColumnTextForLinkValue = True
+                End If
+            Next
+            MyBase.OnDataBindingComplete(e)
+        End Sub
+
+        ''' <summary>
+        ''' A column given its data property after the grid was bound takes its values from it: the
+        ''' grid is bound again (the runtime maps the columns to the list's properties only on binding).
+        ''' </summary>
+        Protected Overrides Sub OnColumnDataPropertyNameChanged(ByVal e As DataGridViewColumnEventArgs)
+            MyBase.OnColumnDataPropertyNameChanged(e)
+            If Me.DataSource IsNot Nothing Then
+                Dim source As Object = Me.DataSource
+                Me.DataSource = Nothing
+                Me.DataSource = source
+            End If
         End Sub
 
     End Class

@@ -29,6 +29,30 @@ Namespace Control
             Me.DataSourceNullValue = Nothing
         End Sub
 
+        ''' <summary>
+        ''' The control's value is about to be written to the current record. When the write changes
+        ''' the record, its binding source reports the current item as changed (ListChanged
+        ''' ItemChanged), as the framework's binding source does for records that do not report their
+        ''' own changes (Mono's does not), so the screens validate what was entered.
+        ''' </summary>
+        Protected Overrides Sub OnParse(ByVal cevent As ConvertEventArgs)
+            MyBase.OnParse(cevent)
+            Dim source As BindingSource = TryCast(Me.DataSource, BindingSource)
+            If source Is Nothing OrElse Me.BindingManagerBase Is Nothing OrElse Me.BindingManagerBase.Count = 0 Then Return
+            Dim item As Object = Me.BindingManagerBase.Current
+            Dim member As System.ComponentModel.PropertyDescriptor = System.ComponentModel.TypeDescriptor.GetProperties(item).Find(Me.BindingMemberInfo.BindingField, True)
+            If member Is Nothing OrElse member.IsReadOnly Then Return
+            Dim before As Object = member.GetValue(item)
+            Dim written As EventHandler = Nothing
+            written = Sub(sender As Object, e As EventArgs)
+                          member.RemoveValueChanged(item, written)
+                          If Not Object.Equals(before, member.GetValue(item)) Then
+                              source.ResetCurrentItem()
+                          End If
+                      End Sub
+            member.AddValueChanged(item, written)
+        End Sub
+
     End Class
 
 End Namespace

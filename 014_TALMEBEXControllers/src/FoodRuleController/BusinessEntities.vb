@@ -325,6 +325,13 @@ Namespace FoodRuleController.Interface.BusinessEntities
         Private _description As String
         Private _effectiveDt As Date
         Private _endDt As Nullable(Of Date)
+        Private _upc As String
+        Private _quantity As Nullable(Of Decimal)
+        Private _containerSizeCd As String
+        Private _fcId As Guid
+        Private _categoryName As String
+        Private _prodId As Guid
+        Private _cashValueVoucherIn As Nullable(Of Boolean)
 
         ''' <summary>
         ''' The detail product's ID.
@@ -377,6 +384,88 @@ Namespace FoodRuleController.Interface.BusinessEntities
             End Get
             Set(ByVal value As Nullable(Of Date))
                 _endDt = value
+            End Set
+        End Property
+
+        Public Property UPC() As String
+            Get
+                Return _upc
+            End Get
+            Set(ByVal value As String)
+                _upc = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' How many units of ContainerSizeCd the detail product holds (12 for a 12 oz box); the
+        ''' price divided by it is the unit price. Nothing when not recorded.
+        ''' </summary>
+        Public Property Quantity() As Nullable(Of Decimal)
+            Get
+                Return _quantity
+            End Get
+            Set(ByVal value As Nullable(Of Decimal))
+                _quantity = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The unit of Quantity, a Size Container code ("OZ", "GAL", ...).
+        ''' </summary>
+        Public Property ContainerSizeCd() As String
+            Get
+                Return _containerSizeCd
+            End Get
+            Set(ByVal value As String)
+                _containerSizeCd = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The food category's ID.
+        ''' </summary>
+        Public Property FC_ID() As Guid
+            Get
+                Return _fcId
+            End Get
+            Set(ByVal value As Guid)
+                _fcId = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The food category's name.
+        ''' </summary>
+        Public Property CategoryName() As String
+            Get
+                Return _categoryName
+            End Get
+            Set(ByVal value As String)
+                _categoryName = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The product's (sub-category's) ID.
+        ''' </summary>
+        Public Property Prod_ID() As Guid
+            Get
+                Return _prodId
+            End Get
+            Set(ByVal value As Guid)
+                _prodId = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The category's flag: True for a cash-value-voucher food.
+        ''' </summary>
+        Public Property CashValueVoucherIn() As Nullable(Of Boolean)
+            Get
+                Return _cashValueVoucherIn
+            End Get
+            Set(ByVal value As Nullable(Of Boolean))
+                _cashValueVoucherIn = value
             End Set
         End Property
 

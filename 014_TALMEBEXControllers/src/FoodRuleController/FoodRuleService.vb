@@ -174,7 +174,14 @@ Namespace FoodRuleController.Services
                 .PConID = ReferenceData.Guid(d.Parent, "id"),
                 .Description = ReferenceData.Text(d, "description"),
                 .EffectiveDt = ReferenceData.NullableDate(d, "effectiveDt").Value,
-                .EndDt = ReferenceData.NullableDate(d, "endDt")})
+                .EndDt = ReferenceData.NullableDate(d, "endDt"),
+                .UPC = ReferenceData.Text(d, "upc"),
+                .Quantity = ReferenceData.NullableDecimal(d, "quantity"),
+                .ContainerSizeCd = ReferenceData.Code(d, "sizeCd"),
+                .Prod_ID = ReferenceData.Guid(d.Parent.Parent, "id"),
+                .FC_ID = ReferenceData.Guid(d.Parent.Parent.Parent, "id"),
+                .CategoryName = ReferenceData.Text(d.Parent.Parent.Parent, "name"),
+                .CashValueVoucherIn = ReferenceData.NullableBoolean(d.Parent.Parent.Parent, "cashValueVoucher")})
         End Function
 
 #End Region
