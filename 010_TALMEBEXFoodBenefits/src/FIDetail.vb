@@ -26,6 +26,12 @@ Public Class FIDetail
         ' The form is hosted inside another control. WinForms will not add a top-level form to a
         ' Controls collection.
         Me.TopLevel = False
+        ' Under Mono a binding source whose data source is a type (or a source bound to one) drops
+        ' its data member, so each member is set again on an empty source; BindBindingSource chains them.
+        Me.bsFIList.DataSource = Nothing
+        Me.bsFIList.DataMember = "cFIList"
+        Me.bsFIVendor.DataSource = Nothing
+        Me.bsFIVendor.DataMember = "cFIVendorInfoList"
     End Sub
 
     Protected Overrides Sub OnShown(ByVal e As System.EventArgs)
@@ -58,11 +64,23 @@ Public Class FIDetail
     ''' rows of whichever cFI is current.
     ''' </summary>
     Private Sub BindBindingSource(ByVal _fiNum As Integer)
+        ' Under Mono a source chained to a list that turns empty reads a record that is gone, so the
+        ' vendor source lets go of the FI list while it changes.
+        bsFIVendor.DataSource = Nothing
         bsFIList.DataMember = "cFIList"
         bsFIList.DataSource = _presenter.GetFiVendor(_fiNum)
 
         bsFIVendor.DataMember = "cFIVendorInfoList"
         bsFIVendor.DataSource = bsFIList
+        ' Under Mono a binding to an empty list leaves its control showing the FI shown before, so
+        ' the controls bound to an empty source are cleared.
+        For Each source As BindingSource In New BindingSource() {bsFIList, bsFIVendor}
+            If source.Count = 0 Then
+                For Each b As Binding In source.CurrencyManager.Bindings
+                    b.Control.Text = String.Empty
+                Next
+            End If
+        Next
 
     End Sub
 
@@ -204,7 +222,8 @@ Public Class FIDetail
             CurrentFI.ProrationOverrideDisplay = _presenter.MyCodeDescription(112, CurrentFI.ProrationOverrideCd)
             CurrentFI.MailedReasonDisplay = _presenter.MyCodeDescription(86, CurrentFI.CheckMailedRsnCd)
 
-            Select Case CurrentFI.BankRejectCd.Trim
+            ' An FI never rejected has no code; Trim gives an empty string for it.
+            Select Case Trim(CurrentFI.BankRejectCd)
                 ' "00" shows a blank rejected code, so no code description is looked up for it.
                 Case "00"
                     CurrentFI.RejectedCodeDisplay = String.Empty

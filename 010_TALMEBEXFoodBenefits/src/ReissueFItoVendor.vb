@@ -31,6 +31,25 @@ Imports System.ComponentModel
         ' A form that is not top-level can be hosted as a child control, which is how this
         ' SmartPart is placed in its workspace.
         Me.TopLevel = False
+        ' Under Mono a binding source whose data source is a type (or a source bound to one) drops
+        ' its data member, so each member is set again on an empty source; BindBindingSource chains them.
+        Me.bsFIList.DataSource = Nothing
+        Me.bsFIList.DataMember = "cFIList"
+        Me.bsFIVendor.DataSource = Nothing
+        Me.bsFIVendor.DataMember = "cFIVendorInfoList"
+        ' Under Mono the labels' font is larger, and a label too small for its text shows none or
+        ' only part of it: the captions grow to their text, keeping their right edge, and the
+        ' values size themselves to the text they are given.
+        For Each c As Control In Me.Controls
+            Dim lbl As Label = TryCast(c, Label)
+            If lbl Is Nothing Then Continue For
+            If lbl.TextAlign = ContentAlignment.TopRight Then
+                Dim width As Integer = Math.Max(lbl.Width, lbl.PreferredWidth)
+                lbl.SetBounds(lbl.Right - width, lbl.Top, width, Math.Max(lbl.Height, lbl.PreferredHeight))
+            Else
+                lbl.AutoSize = True
+            End If
+        Next
 
     End Sub
 
@@ -93,10 +112,22 @@ Imports System.ComponentModel
     Private Sub BindBindingSource(ByVal _fiNum As Integer)
         ' DataMember is set before DataSource. bsFIVendor is chained to bsFIList again, so the
         ' vendor rows follow the current FI.
+        ' Under Mono a source chained to a list that turns empty reads a record that is gone, so the
+        ' vendor source lets go of the FI list while it changes.
+        bsFIVendor.DataSource = Nothing
         bsFIList.DataMember = "cFIList"
         bsFIList.DataSource = _presenter.GetFiVendor(_fiNum)
         bsFIVendor.DataMember = "cFIVendorInfoList"
         bsFIVendor.DataSource = bsFIList
+        ' Under Mono a binding to an empty list leaves its control showing the FI shown before, so
+        ' the controls bound to an empty source are cleared.
+        For Each source As BindingSource In New BindingSource() {bsFIList, bsFIVendor}
+            If source.Count = 0 Then
+                For Each b As Binding In source.CurrencyManager.Bindings
+                    b.Control.Text = String.Empty
+                Next
+            End If
+        Next
     End Sub
 
     Private Sub BindControls()

@@ -22,7 +22,6 @@ Public Class ReissueFItoVendorPresenter
     Private _systemParameterService As ISystemParameterService
     Private _reprintedFIs As ClientList(Of cFI) = New ClientList(Of cFI)
     Private _fiListString As New System.Text.StringBuilder()
-    Private _service As IVendorManagementService
     Private _errorService As ErrorMessageController.Interface.Services.IErrorMessageService
     Private _printCheckService As PrintCheckController.Interface.Services.IPrintCheckService
     Private _translator As IEntityTranslatorService

@@ -71,7 +71,8 @@ Public Module Program
     Public Function Modules() As Assembly()
         Return New Assembly() { _
             GetType(TALMEBEX.VendorManagement.DataModule.ModuleInitializer).Assembly, _
-            GetType(TALMEBEX.VendorManagement.Search.ModuleInitializer).Assembly _
+            GetType(TALMEBEX.VendorManagement.Search.ModuleInitializer).Assembly, _
+            GetType(TALMEBEX.FoodBenefits.ModuleInitializer).Assembly _
         }
     End Function
 

@@ -503,7 +503,12 @@ Namespace Control
             End If
             _currentlyEditing = False
             _currentlyAdding = True
+            ' A source the screen closed to new records (AllowNew False) still takes the record the
+            ' screen supplies through AddingNew when Add is clicked.
+            Dim allowNew As Boolean = _bindingSource.AllowNew
+            _bindingSource.AllowNew = True
             Dim added As Object = _bindingSource.AddNew()
+            _bindingSource.AllowNew = allowNew
             ' The new record becomes the current one (not every BindingSource moves to it itself).
             Dim index As Integer = _bindingSource.IndexOf(added)
             If index >= 0 Then

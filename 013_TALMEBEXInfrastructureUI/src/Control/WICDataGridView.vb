@@ -155,13 +155,13 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' A check box whose change the screen committed at once leaves edit mode: a cell still in
-        ''' edit mode when the bound list is replaced makes the runtime end the edit on a record that
-        ''' is gone (Mono throws there).
+        ''' A check box the user clicks is committed at once: the screens commit it when the cell
+        ''' turns dirty, which Mono never reports, and a cell left in edit mode breaks when the bound
+        ''' list is replaced.
         ''' </summary>
-        Protected Overrides Sub OnCurrentCellDirtyStateChanged(ByVal e As EventArgs)
-            MyBase.OnCurrentCellDirtyStateChanged(e)
-            If TypeOf Me.CurrentCell Is DataGridViewCheckBoxCell AndAlso Me.IsCurrentCellInEditMode AndAlso Not Me.IsCurrentCellDirty Then
+        Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellContentClick(e)
+            If TypeOf Me.CurrentCell Is DataGridViewCheckBoxCell AndAlso Me.IsCurrentCellInEditMode Then
                 Me.EndEdit()
             End If
         End Sub
@@ -178,10 +178,49 @@ Namespace Control
             If _addingNew AndAlso e.ListChangedType = System.ComponentModel.ListChangedType.ItemAdded Then
                 _addingNew = False
                 _boundSource.Position = e.NewIndex
-                Dim first As DataGridViewColumn = Me.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
-                If Me.CurrentCell Is Nothing AndAlso first IsNot Nothing AndAlso e.NewIndex < Me.Rows.Count Then
-                    Me.CurrentCell = Me.Rows(e.NewIndex).Cells(first.Index)
+                If Me.CurrentCell Is Nothing AndAlso e.NewIndex < Me.Rows.Count Then
+                    For Each cell As DataGridViewCell In Me.Rows(e.NewIndex).Cells
+                        If cell.Visible Then
+                            Me.CurrentCell = cell
+                            Exit For
+                        End If
+                    Next
                 End If
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' A value entered in a row of the bound list is reported as a change of that item (ListChanged
+        ''' ItemChanged), as the framework's binding source does for items that do not report their own
+        ''' changes (Mono's does not), so the screens validate what was entered. A pick in a drop-down
+        ''' column is stored as the ValueMember of the item picked (Mono stores the text shown).
+        ''' </summary>
+        Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
+                Dim column As DataGridViewComboBoxColumn = TryCast(Me.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+                Dim cell As DataGridViewCell = Me.Rows(e.RowIndex).Cells(e.ColumnIndex)
+                If column IsNot Nothing AndAlso cell.Value IsNot Nothing AndAlso TypeOf column.DataSource Is IList _
+                    AndAlso Not String.IsNullOrEmpty(column.ValueMember) AndAlso Not String.IsNullOrEmpty(column.DisplayMember) Then
+                    Dim picked As Object = Nothing
+                    For Each item As Object In DirectCast(column.DataSource, IList)
+                        Dim properties As System.ComponentModel.PropertyDescriptorCollection = System.ComponentModel.TypeDescriptor.GetProperties(item)
+                        If Object.Equals(properties(column.ValueMember).GetValue(item), cell.Value) Then
+                            picked = Nothing
+                            Exit For
+                        End If
+                        If picked Is Nothing AndAlso Object.Equals(properties(column.DisplayMember).GetValue(item), cell.Value) Then
+                            picked = properties(column.ValueMember).GetValue(item)
+                        End If
+                    Next
+                    If picked IsNot Nothing Then
+                        cell.Value = picked
+                        Return
+                    End If
+                End If
+            End If
+            MyBase.OnCellValueChanged(e)
+            If _boundSource IsNot Nothing AndAlso e.RowIndex >= 0 AndAlso e.RowIndex < _boundSource.Count Then
+                _boundSource.ResetItem(e.RowIndex)
             End If
         End Sub
 

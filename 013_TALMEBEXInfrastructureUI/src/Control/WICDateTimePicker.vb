@@ -313,6 +313,7 @@ Namespace Control
                 ApplyFormat()
                 MyBase.OnValueChanged(eventargs)
                 OnNullableValueChanged()
+                WriteBoundValue()
             Else
                 MyBase.OnValueChanged(eventargs)
             End If
@@ -324,6 +325,7 @@ Namespace Control
         Protected Overrides Sub OnCloseUp(ByVal eventargs As EventArgs)
             If _isNull Then
                 SetValue(MyBase.Value, False)
+                WriteBoundValue()
             End If
             MyBase.OnCloseUp(eventargs)
         End Sub
@@ -331,9 +333,22 @@ Namespace Control
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             If _canBeNull AndAlso (e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Back) Then
                 Me.NullableValue = Nothing
+                WriteBoundValue()
                 e.Handled = True
             End If
             MyBase.OnKeyDown(e)
+        End Sub
+
+        ''' <summary>
+        ''' A date the user picks or clears is written to the record at once, whatever the update mode
+        ''' of the binding (the screens bind the picker's value with Never and leave the write to it).
+        ''' </summary>
+        Private Sub WriteBoundValue()
+            For Each binding As Binding In Me.DataBindings
+                If binding.PropertyName = "NullableValue" OrElse binding.PropertyName = "NullableOffset" Then
+                    binding.WriteValue()
+                End If
+            Next
         End Sub
 
     End Class

@@ -10,30 +10,34 @@ Namespace Control
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String)
             MyBase.New(propertyName, dataSource, dataMember)
             Me.DataSourceNullValue = Nothing
+            CurrentRecordWatch.Watch(dataSource)
         End Sub
 
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String, ByVal formattingEnabled As Boolean)
             MyBase.New(propertyName, dataSource, dataMember, formattingEnabled)
             Me.DataSourceNullValue = Nothing
+            CurrentRecordWatch.Watch(dataSource)
         End Sub
 
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String, ByVal formattingEnabled As Boolean, _
                        ByVal dataSourceUpdateMode As DataSourceUpdateMode)
             MyBase.New(propertyName, dataSource, dataMember, formattingEnabled, dataSourceUpdateMode)
             Me.DataSourceNullValue = Nothing
+            CurrentRecordWatch.Watch(dataSource)
         End Sub
 
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String, ByVal formattingEnabled As Boolean, _
                        ByVal dataSourceUpdateMode As DataSourceUpdateMode, ByVal nullValue As Object, ByVal formatString As String)
             MyBase.New(propertyName, dataSource, dataMember, formattingEnabled, dataSourceUpdateMode, nullValue, formatString)
             Me.DataSourceNullValue = Nothing
+            CurrentRecordWatch.Watch(dataSource)
         End Sub
 
         ''' <summary>
         ''' The control's value is about to be written to the current record. When the write changes
-        ''' the record, its binding source reports the current item as changed (ListChanged
-        ''' ItemChanged), as the framework's binding source does for records that do not report their
-        ''' own changes (Mono's does not), so the screens validate what was entered.
+        ''' the record, its binding source reports the current item as changed (see CurrentRecordWatch),
+        ''' as the framework's binding source does for records that do not report their own changes
+        ''' (Mono's does not), so the screens validate what was entered.
         ''' </summary>
         Protected Overrides Sub OnParse(ByVal cevent As ConvertEventArgs)
             MyBase.OnParse(cevent)
@@ -44,14 +48,91 @@ Namespace Control
             If member Is Nothing OrElse member.IsReadOnly Then Return
             Dim before As Object = member.GetValue(item)
             Dim written As EventHandler = Nothing
+            Dim watch As CurrentRecordWatch = CurrentRecordWatch.Watch(source)
+            watch.Writing = Me
             written = Sub(sender As Object, e As EventArgs)
                           member.RemoveValueChanged(item, written)
+                          watch.Writing = Nothing
                           If Not Object.Equals(before, member.GetValue(item)) Then
-                              source.ResetCurrentItem()
+                              watch.Report(Me)
                           End If
                       End Sub
             member.AddValueChanged(item, written)
         End Sub
+
+        ''' <summary>
+        ''' Does for a binding source what the framework's binding source does and Mono's does not: a
+        ''' change of its current record, reported by the record (PropertyChanged) or written by a
+        ''' binding, is shown by every control bound to the source (except the binding writing) and
+        ''' reported as ListChanged ItemChanged and CurrentItemChanged.
+        ''' </summary>
+        Private Class CurrentRecordWatch
+
+            Private Shared ReadOnly _watches As New System.Runtime.CompilerServices.ConditionalWeakTable(Of BindingSource, CurrentRecordWatch)
+            Private Shared ReadOnly _onCurrentItemChanged As Reflection.MethodInfo = _
+                GetType(BindingSource).GetMethod("OnCurrentItemChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+            Private ReadOnly _source As BindingSource
+            Private _record As System.ComponentModel.INotifyPropertyChanged
+            Private _reporting As Boolean
+
+            ''' <summary>
+            ''' The binding whose value is being written to the record, if any.
+            ''' </summary>
+            Public Writing As Binding
+
+            ''' <summary>
+            ''' The watch of the data source when it is a binding source (one per source), else Nothing.
+            ''' </summary>
+            Public Shared Function Watch(ByVal dataSource As Object) As CurrentRecordWatch
+                Dim source As BindingSource = TryCast(dataSource, BindingSource)
+                If source Is Nothing Then Return Nothing
+                Return _watches.GetValue(source, Function(s) New CurrentRecordWatch(s))
+            End Function
+
+            Private Sub New(ByVal source As BindingSource)
+                _source = source
+                AddHandler source.CurrentChanged, AddressOf OnCurrentChanged
+                OnCurrentChanged(source, EventArgs.Empty)
+            End Sub
+
+            Private Sub OnCurrentChanged(ByVal sender As Object, ByVal e As EventArgs)
+                If _record IsNot Nothing Then
+                    RemoveHandler _record.PropertyChanged, AddressOf OnRecordChanged
+                    _record = Nothing
+                End If
+                If _source.Position >= 0 AndAlso _source.Position < _source.Count Then
+                    _record = TryCast(_source.Current, System.ComponentModel.INotifyPropertyChanged)
+                End If
+                If _record IsNot Nothing Then
+                    AddHandler _record.PropertyChanged, AddressOf OnRecordChanged
+                End If
+            End Sub
+
+            Private Sub OnRecordChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs)
+                Report(Writing)
+            End Sub
+
+            ''' <summary>
+            ''' Reports the current record as changed; a change made while reporting is part of it.
+            ''' </summary>
+            Public Sub Report(ByVal writing As Binding)
+                If _reporting Then Return
+                _reporting = True
+                Try
+                    _source.ResetCurrentItem()
+                    For Each binding As Binding In _source.CurrencyManager.Bindings
+                        If binding IsNot writing Then
+                            binding.ReadValue()
+                        End If
+                    Next
+                    _onCurrentItemChanged.Invoke(_source, New Object() {EventArgs.Empty})
+                Finally
+                    _reporting = False
+                End Try
+            End Sub
+
+        End Class
 
     End Class
 

@@ -110,19 +110,20 @@ Namespace Layout
         End Function
 
         ''' <summary>
-        ''' Next was clicked: moves to the next record, in browse mode.
+        ''' Next was clicked: moves to the next record, in browse mode. Browse mode comes first, so
+        ''' what the screen sets up for the record it moves to stays.
         ''' </summary>
         Protected Overridable Sub OnMoveNextItemClick()
-            Me.NavigatorControl.OnMoveNextItemClick()
             MakeReadOnly(True)
+            Me.NavigatorControl.OnMoveNextItemClick()
         End Sub
 
         ''' <summary>
-        ''' Previous was clicked: moves to the previous record, in browse mode.
+        ''' Previous was clicked: moves to the previous record, in browse mode (set first, as for Next).
         ''' </summary>
         Protected Overridable Sub OnMovePreviousItemClick()
-            Me.NavigatorControl.OnMovePreviousItemClick()
             MakeReadOnly(True)
+            Me.NavigatorControl.OnMovePreviousItemClick()
         End Sub
 
 #Region "Navigator events"
@@ -158,8 +159,8 @@ Namespace Layout
         End Sub
 
         Private Sub OnNavigatorSelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles baseNavigatorUserControl.cboNavigatorSelectedIndexChanged
-            Me.NavigatorControl.OnCboNavigatorSelectedIndexChanged()
             MakeReadOnly(True)
+            Me.NavigatorControl.OnCboNavigatorSelectedIndexChanged()
         End Sub
 
 #End Region
