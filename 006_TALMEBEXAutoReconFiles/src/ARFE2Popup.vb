@@ -99,7 +99,8 @@ Public Class ARFE2Popup
                 lblTraceNumberValue.Visible = False
 
                 ' on-line cases are summary cases - no vendor adjustments involved
-                grdE2Records.Columns.Remove(ColAdj)
+                ' The Adj column is hidden, not removed: the handlers and FormatView still read it.
+                ColAdj.Visible = False
                 grdE2Records.Columns.Remove(colItemDscAmt)
 
                 Dim col As New DataGridViewTextBoxColumn()
@@ -113,9 +114,8 @@ Public Class ARFE2Popup
                 colPurchasedUnits.Resizable = DataGridViewTriState.True
                 col.SortMode = DataGridViewColumnSortMode.Programmatic
                 col.Width = 50
-                ' E2GridColumn omits ColAdj, so its indexes match the grid after ColAdj is
-                ' removed. Index 4 places Req Units just before Units.
-                grdE2Records.Columns.Insert(E2GridColumn.Units, col)
+                ' Req Units goes just before Units.
+                grdE2Records.Columns.Insert(colPurchasedUnits.Index, col)
 
                 grpVendorAdjustment.Visible = False
             End If
@@ -507,6 +507,8 @@ Public Class ARFE2Popup
             ' reached the vendor list.
             adjustment = CurrentD4.VendorARFD4List(0)
             CurrentD4.VendorARFD4List.Clear()
+            ' The list does not report its changes; the source must learn that it is empty.
+            bsVendorAdjustment.ResetBindings(False)
             changesMade = True
             If _presenter.DataService.VendorRSR.cVendorAdjustmentList.Contains(adjustment) Then
                 _presenter.DataService.VendorRSR.cVendorAdjustmentList.Remove(adjustment)
@@ -553,6 +555,9 @@ Public Class ARFE2Popup
 
         If unitAccess IsNot Nothing AndAlso unitAccess.CanEdit Then
             If CurrentD4 IsNot Nothing Then
+                ' Under Mono a cell of a read-only column cannot be edited whatever the cell says, so
+                ' the column is opened and each row's check box is locked or opened below.
+                ColAdj.ReadOnly = False
                 For Each i As DataGridViewRow In grdE2Records.Rows
                     ' A row is checkable only when its MRC is not "0000" and claimed minus paid is
                     ' above 0. Example: claimed 5.00 and paid 5.00 gives 0, so the box stays

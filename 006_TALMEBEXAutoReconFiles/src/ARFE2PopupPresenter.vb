@@ -204,8 +204,8 @@ Public Class ARFE2PopupPresenter : Inherits VMPresenter(Of IARFE2Popup)
     End Function
 
     Friend Function CreateVendorAdj() As VENDOR_MANAGEMENT_BE.cVendorAdjustment
-        Dim vendor As VENDOR_MANAGEMENT_BE.cVendor = Me.DataService.Vendor
-        ' Needs CurrentD4 and a vendor. For example, file "A.txt" and sequence 7 give "Created
+        Dim vendor As VENDOR_MANAGEMENT_BE.cRSRVendor = Me.DataService.VendorRSR
+        ' Needs CurrentD4 and the RSR vendor. For example, file "A.txt" and sequence 7 give "Created
         ' from A.txt D4 Seq Nr 7".
         Return New VENDOR_MANAGEMENT_BE.cVendorAdjustment(True, vendor.ID) With {.Description = "Created from " & CurrentD4.ARFFileName & " D4 Seq Nr " & CurrentD4.DisplayRecSeqNr}
 

@@ -17,6 +17,18 @@ Partial Public Class AutoReconFiles : Inherits TALMEBEX.Infrastructure.Layout.Ba
 
       ' Add any initialization after the InitializeComponent() call.
       Me.TopLevel = False
+      ' Under Mono a binding source whose data source is a type (or a source bound to one) drops
+      ' its data member, so each member is set again on an empty source; BindData chains them.
+      Me.bsVendor.DataSource = Nothing
+      Me.bsVendor.DataMember = "cRSRVendorList"
+      Me.bsARF.DataSource = Nothing
+      Me.bsARF.DataMember = "cARFList"
+      Me.bsD4.DataSource = Nothing
+      Me.bsD4.DataMember = "cARFD4List"
+      Me.bsD5.DataSource = Nothing
+      Me.bsD5.DataMember = "cARFD5List"
+      Me.bsVendorARFAdj.DataSource = Nothing
+      Me.bsVendorARFAdj.DataMember = "VendorAdjList"
 
    End Sub
 
@@ -152,6 +164,10 @@ Partial Public Class AutoReconFiles : Inherits TALMEBEX.Infrastructure.Layout.Ba
       ' ignored.
       Me._databind = False
       Me.bsVendor.DataSource = _presenter.DataService.DataRSR
+      Me.bsARF.DataSource = Me.bsVendor
+      Me.bsD4.DataSource = Me.bsARF
+      Me.bsD5.DataSource = Me.bsARF
+      Me.bsVendorARFAdj.DataSource = Me.bsARF
       Me.baseNavigatorUserControl.DisplayMember = "FileNm"
       Me.baseNavigatorUserControl.ValueMember = "ID"
       Me.baseNavigatorUserControl.BindingSource = Me.bsARF
@@ -207,6 +223,9 @@ Partial Public Class AutoReconFiles : Inherits TALMEBEX.Infrastructure.Layout.Ba
    ''' VendorAdjList.
    ''' </summary>
    Private Sub bsARF_PositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles bsARF.PositionChanged
+      ' Under Mono the source already moves while the designer code runs, before the presenter is
+      ' set, and a reset reports the move before it has a position (Current then throws).
+      If _presenter Is Nothing OrElse (bsARF.Position < 0 AndAlso bsARF.Count > 0) Then Exit Sub
       SetSecurity()
    End Sub
    Private Sub grdD4Records_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles grdD4Records.CellFormatting
@@ -287,6 +306,8 @@ Partial Public Class AutoReconFiles : Inherits TALMEBEX.Infrastructure.Layout.Ba
             bsVendorARFAdj.AddNew()
          End If
          _presenter.DisplayVendorARFAdj(arf)
+         ' The popup may have dropped the new adjustment from the file's list, which does not report it.
+         bsVendorARFAdj.ResetBindings(False)
 
       End If
    End Sub

@@ -135,7 +135,8 @@ Public Class VendorARFAdjPopup
     End Sub
 
     Private Sub bsVendorAdjustment_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles bsVendorAdjustment.ListChanged
-        If Not _presenter Is Nothing AndAlso Not bsVendorAdjustment Is Nothing AndAlso Not bsVendorAdjustment.Current Is Nothing Then
+        ' Under Mono a new list is reported before the source has a position (Current then throws).
+        If e.ListChangedType = ListChangedType.ItemChanged AndAlso Not _presenter Is Nothing AndAlso Not bsVendorAdjustment Is Nothing AndAlso Not bsVendorAdjustment.Current Is Nothing Then
             ' Any field edit re-validates, but always the current item, not the item at
             ' e.NewIndex.
             If e.ListChangedType = ListChangedType.ItemChanged Then

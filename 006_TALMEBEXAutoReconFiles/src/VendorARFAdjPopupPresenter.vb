@@ -152,14 +152,14 @@ Public Class VendorARFAdjPopupPresenter
                 _tempErr.PublicErrorDc = String.Format(_tempErr.PublicErrorDc, "Adjustment Amount")
                 _strErrorMsg.AppendLine(_tempErr.PublicErrorDc)
                 _errorMessageList.Add(_tempErr)
-                strErrorMsg = _tempErr.PublicErrorCd.ToString & ControlChars.Space & _tempErr.PublicErrorDc
+                strErrorMsg = _tempErr.PublicErrorCd.ToString & " " & _tempErr.PublicErrorDc
             End If
             If String.IsNullOrEmpty(vendorAdjItem.Description) OrElse String.IsNullOrEmpty(vendorAdjItem.Description.Trim) Then
                 _tempErr = _errorLog.GetErrorMessage(9001)
                 _tempErr.PublicErrorDc = String.Format(_tempErr.PublicErrorDc, "Description")
                 _strErrorMsg.AppendLine(_tempErr.PublicErrorDc)
                 _errorMessageList.Add(_tempErr)
-                strErrorMsg = _tempErr.PublicErrorCd.ToString & ControlChars.Space & _tempErr.PublicErrorDc
+                strErrorMsg = _tempErr.PublicErrorCd.ToString & " " & _tempErr.PublicErrorDc
             End If
         End If
         If _errorMessageList.Count <= 0 Then
