@@ -19,6 +19,10 @@ Partial Public Class Operations
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' The designer's type data source cannot be resolved at run time under Mono, which then
+        ' refuses the data members BindBindingSource sets; both sources start unbound instead.
+        Me.bsVendorOperations.DataSource = Nothing
+        Me.bsVendor.DataSource = Nothing
 
         ' Add any initialization after the InitializeComponent() call.
         ' This call is required for the control to be embedded easily in the MDI Container.
@@ -150,6 +154,9 @@ Partial Public Class Operations
             cboAPLType.Visible = False
             lblAPLType.Visible = False
         End If
+        ' Shows the current record again now that every binding is in place; under Mono the
+        ' bindings are live at once, so the combos' index resets above would leave them blank.
+        Me.bsVendorOperations.CurrencyManager.Refresh()
 
         _dataBind = True
     End Sub

@@ -604,6 +604,9 @@ Exit_Sub:
             ' A current operation must exist here. CurrentOperation.isNew above is read from it,
             ' and RemoveCurrent throws when there is no current item.
             bsVendorOperations.RemoveCurrent()
+            ' Under Mono removing the current record raises no PositionChanged, so the rights of the
+            ' record that is now current are set here.
+            If bsVendorOperations.Current IsNot Nothing Then SetSecurity()
             ' With no operation left, nothing is bound to supply these flags, so they are reset by
             ' hand. The 24-hours handler is skipped because _enableValidate is False.
             If bsVendorOperations.List.Count = 0 Then

@@ -23,12 +23,15 @@ Partial Public Class Operations
     End Sub
 
     ''' <summary>
-    ''' This is a place holder for this event
+    ''' The chosen code is written to the record at once (the binding writes only on validation),
+    ''' so the bank data of the chosen source shows.
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     Private Sub cboACHDataToUse_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboACHDataToUse.SelectionChangeCommitted
-
+        cboACHDataToUse.DataBindings.Item(0).WriteValue()
+        cboACHDataToUse_SelectedIndexChanged(sender, e)
+        bsVendorOperations.CurrencyManager.Refresh()
     End Sub
 
     ''' <summary>

@@ -21,6 +21,10 @@ Public Class MainWorkspace
         For Each shown As Control In Me.Controls
             If shown IsNot view Then shown.Hide()
         Next
+        If Not Me.Controls.Contains(view) Then
+            ' The screen keeps at least its designed size; the workspace scrolls when it is smaller.
+            Me.AutoScrollMinSize = view.Size
+        End If
         If TypeOf view Is Form Then
             Dim form As Form = DirectCast(view, Form)
             form.TopLevel = False

@@ -72,6 +72,7 @@ Public Module Program
         Return New Assembly() { _
             GetType(TALMEBEX.VendorManagement.DataModule.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.VendorManagement.Search.ModuleInitializer).Assembly, _
+            GetType(TALMEBEX.VendorOperations.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.AutoReconFiles.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.FoodBenefits.ModuleInitializer).Assembly _
         }

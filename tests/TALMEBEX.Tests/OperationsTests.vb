@@ -1,0 +1,338 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Microsoft.Practices.CompositeUI
+Imports Microsoft.Practices.CompositeUI.EventBroker
+Imports TALMEBEX.Infrastructure.Interface
+Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
+Imports TALMEBEX.Infrastructure.Control
+Imports TALMEBEX.ErrorMessageController.Interface.BusinessEntities
+Imports TALMEBEX.VendorManagement.DataModule.Interface.BusinessEntities
+Imports TALMEBEX.VendorOperations
+Imports TALMEBEX.VMViewModule
+
+''' <summary>
+''' The vendor operations screen as the shell opens it from its node, on a vendor loaded as the
+''' search loads it, driven through its navigator and controls on the server's seed data.
+''' </summary>
+Public Class OperationsTests
+
+    Private Shared ReadOnly FreshWay101 As New Guid("82000000-0000-0000-0000-000000000001")
+    Private Shared ReadOnly SunriseGrocery As New Guid("82000000-0000-0000-0000-000000000004")
+
+    <Fact>
+    Public Sub OperationsAreBrowsedNewestFirstAndARecordAddedFromTheCurrentOneIsSavedAndDeleted()
+        Dim program As New ProgramFixture()
+        Dim topics As ShellTopics = ShellTopics.Listen(program)
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program)
+            Dim view As Operations = host.Open()
+
+            ' The current record is the newest one, shown in full; being past, it is read-only.
+            Assert.Equal(Date.Today.AddDays(-200), view.CurrentOperation.RecordedDt.Date)
+            Assert.Equal("C   ", Find(Of WICComboBox)(view, "cboACHDataToUse").SelectedValue)
+            Assert.Equal("DE", Find(Of WICComboBox)(view, "cboBusinessState").SelectedValue)
+            Assert.Equal("4400177301", Find(Of TextBox)(view, "txtAccountNumber").Text)
+            Assert.False(view.NavigatorControl.NavigatorEditIsEnabled)
+            Assert.False(view.NavigatorControl.NavigatorDeleteIsEnabled)
+
+            ' Add copies the current record; what it does not copy is asked for.
+            NavigatorClick(view, "Add")
+            Dim added As cVendorOperations = view.CurrentOperation
+            Assert.True(added.isNew)
+            Assert.Equal(Date.Today, added.RecordedDt.Date)
+            Assert.Equal(Date.Today.AddDays(-230), added.BusinessYearStartDt.Value.Date)
+            Assert.Equal(New String() {"Food Delivery Method is required.", "Retail Category is required."}, Texts(topics))
+
+            Enter(Find(Of WICComboBox)(view, "cboFoodDelivery"), "EBT ")
+            Enter(Find(Of WICComboBox)(view, "cboRetailCategory"), "SMGR")
+            Enter(Find(Of ToggleCheckBox)(view, "chk24Hours"), True)
+            Assert.Empty(topics.Messages)
+            Assert.True(added.AllDayIn)
+            Assert.False(added.SundayBeginTime.HasValue)
+
+            Assert.True(Save(program))
+            Dim stored = program.Server.GetVendor(FreshWay101).VendorList(0).VendorOperationsList
+            Assert.Equal(3, stored.Length)
+            Assert.Equal(Date.Today, stored(0).RecordedDt.Date)
+            Assert.Equal("SMGR", stored(0).RetailCategoryCd.Trim())
+            Assert.Equal("BL-1000101", stored(0).LicenseNr)
+            Assert.True(stored(0).AllDayIn)
+
+            ' The saved record stays current and, dated today, may still be edited or deleted.
+            Assert.Equal(added.ID, view.CurrentOperation.ID)
+            Assert.True(view.NavigatorControl.NavigatorDeleteIsEnabled)
+            Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+                NavigatorClick(view, "Delete")
+                Assert.Equal("Are you sure you want to delete this Vendor Operations record?", boxes.Texts.Single())
+            End Using
+            Assert.Equal(Date.Today.AddDays(-200), view.CurrentOperation.RecordedDt.Date)
+            Assert.False(view.NavigatorControl.NavigatorDeleteIsEnabled)
+            Assert.True(Save(program))
+            Assert.Equal(2, program.Server.GetVendor(FreshWay101).VendorList(0).VendorOperationsList.Length)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachRuleOfTheOperationsShowsItsMessageAndStopsTheSave()
+        Dim program As New ProgramFixture()
+        Dim topics As ShellTopics = ShellTopics.Listen(program)
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program)
+            Dim view As Operations = host.Open()
+            NavigatorClick(view, "Add")
+            Dim op As cVendorOperations = view.CurrentOperation
+            Dim older As cVendorOperations = view.CurrentVendor.cVendorOperationsList(0)
+            op.FoodDeliveryMethodCd = "EBT "
+            op.RetailCategoryCd = "SUPR"
+            Dim presenter As OperationsPresenter = PresenterOf(view)
+            Assert.True(presenter.Validate())
+
+            ' The screen's own rules.
+            AssertRule(program, presenter, topics, "Another operations record already has this Effective Date.", _
+                       Sub() older.RecordedDt = Date.Now, Sub() older.RecordedDt = Date.Today.AddDays(-200))
+            AssertRule(program, presenter, topics, "Effective Date must be on or after today.", _
+                       Sub() op.RecordedDt = Date.Now.AddDays(-1), Sub() op.RecordedDt = Date.Now)
+            AssertRule(program, presenter, topics, "This Food Stamp ID is already used by another vendor.", _
+                       Sub() op.FoodStampID = "1000102", Sub() op.FoodStampID = "1000101")
+            AssertRule(program, presenter, topics, "The farmer store type needs FreshWay Market #101 to be marked as a farmer.", _
+                       Sub() op.TipStoreTypeCd = "F   ", Sub() op.TipStoreTypeCd = "GROC")
+            AssertRule(program, presenter, topics, "Food Delivery Method is required.", _
+                       Sub() op.FoodDeliveryMethodCd = " ", Sub() op.FoodDeliveryMethodCd = "EBT ")
+            AssertRule(program, presenter, topics, "Retail Category is required.", _
+                       Sub() op.RetailCategoryCd = Nothing, Sub() op.RetailCategoryCd = "SUPR")
+            AssertRule(program, presenter, topics, "Online Ordering Options is required.", _
+                       Sub() op.OnlineVendorIn = True, Sub() op.OOOCashierIn = True)
+            AssertRule(program, presenter, topics, "Contractor Name is required.", _
+                       Sub() op.OOOInternetIn = True, Sub() op.ContractorNm = "Acme Delivery")
+
+            ' The record's rules.
+            AssertRule(program, presenter, topics, "TIP Vendor Type is required.", _
+                       Sub() op.TipStoreTypeCd = Nothing, Sub() op.TipStoreTypeCd = "GROC")
+            AssertRule(program, presenter, topics, "Food Stamp ID must be 7 characters.", _
+                       Sub() op.FoodStampID = "10001", Sub() op.FoodStampID = "1000101")
+            AssertRule(program, presenter, topics, "Business year end date cannot be before Business year start date.", _
+                       Sub() op.BusinessYearEndDt = op.BusinessYearStartDt.Value.AddDays(-1), Sub() op.BusinessYearEndDt = op.BusinessYearStartDt.Value.AddYears(1))
+            AssertRule(program, presenter, topics, "Sunday End Time cannot be before Sunday Begin Time.", _
+                       Sub() op.SundayEndTime = op.SundayBeginTime.Value.AddHours(-1), Sub() op.SundayEndTime = op.SundayBeginTime.Value.AddHours(12))
+            AssertRule(program, presenter, topics, "The Routing Number length must be 9 digits.", _
+                       Sub() UseOwnBank(op, "03110009"), Sub() UseOwnBank(op, "031100092"))
+            AssertRule(program, presenter, topics, "Routing number 031100093 is not valid; the check digit should be 2.", _
+                       Sub() UseOwnBank(op, "031100093"), Sub() UseOwnBank(op, "031100092"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AchDataOfTheOwnerOrTheChainIsShownAndTakenOnlyWhenTheirBankDataIsOnFile()
+        Dim program As New ProgramFixture()
+        Dim topics As ShellTopics = ShellTopics.Listen(program)
+        Using host As New ScreenHost(program)
+            program.DataService.GetVendor(FreshWay101)
+            Dim view As Operations = AddCompleteRecord(host)
+            Dim presenter As OperationsPresenter = PresenterOf(view)
+            Dim account As TextBox = Find(Of TextBox)(view, "txtAccountNumber")
+
+            ChooseAchData(view, "O   ")
+            Assert.Equal("5500000001", account.Text)
+            Assert.False(account.Enabled)
+            Assert.True(presenter.Validate())
+            ChooseAchData(view, "C   ")
+            Assert.Equal("4400177301", account.Text)
+            Assert.True(presenter.Validate())
+            ChooseAchData(view, "V   ")
+            Assert.True(account.Enabled)
+
+            ' The owner of this vendor has no bank data on file, and it belongs to no chain.
+            program.DataService.GetVendor(SunriseGrocery)
+            view = AddCompleteRecord(host)
+            presenter = PresenterOf(view)
+            ChooseAchData(view, "O   ")
+            Assert.False(presenter.Validate())
+            Assert.Equal("The Owner's bank information is not on file.", Texts(topics).Single())
+            ChooseAchData(view, "C   ")
+            Assert.False(presenter.Validate())
+            Assert.Equal("The Chain's bank information is not on file.", Texts(topics).Single())
+        End Using
+    End Sub
+
+#Region " Helpers "
+
+    ''' <summary>
+    ''' Opens the screen on the loaded vendor and adds a record with the fields Add leaves empty.
+    ''' </summary>
+    Private Shared Function AddCompleteRecord(ByVal host As ScreenHost) As Operations
+        Dim view As Operations = host.Open()
+        NavigatorClick(view, "Add")
+        Enter(Find(Of WICComboBox)(view, "cboFoodDelivery"), "EBT ")
+        Enter(Find(Of WICComboBox)(view, "cboRetailCategory"), "SUPR")
+        Return view
+    End Function
+
+    ''' <summary>
+    ''' Breaks the record, checks that validation shows the rule's message alone and that the save
+    ''' is refused with it, then mends the record again.
+    ''' </summary>
+    Private Shared Sub AssertRule(ByVal program As ProgramFixture, ByVal presenter As OperationsPresenter, ByVal topics As ShellTopics, _
+                                  ByVal message As String, ByVal break As Action, ByVal mend As Action)
+        break()
+        Assert.False(presenter.Validate())
+        Assert.Equal(message, Texts(topics).Single())
+        Using boxes As New MessageBoxAnswers(DialogResult.OK)
+            Assert.False(Save(program))
+            Assert.Contains(message, boxes.Texts.Single())
+        End Using
+        mend()
+        Assert.True(presenter.Validate())
+    End Sub
+
+    Private Shared Sub UseOwnBank(ByVal op As cVendorOperations, ByVal routingNumber As String)
+        op.ACHDataCd = "V   "
+        op.ACHBankName = "First State Bank"
+        op.ACHAccountNumber = "1010101010"
+        op.ACHAcctTypeCd = "C   "
+        op.ACHRoutingNumber = routingNumber
+    End Sub
+
+    ''' <summary>
+    ''' The user picks the ACH data source in its list.
+    ''' </summary>
+    Private Shared Sub ChooseAchData(ByVal view As Operations, ByVal code As String)
+        Dim combo As WICComboBox = Find(Of WICComboBox)(view, "cboACHDataToUse")
+        combo.SelectedValue = code
+        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(combo, New Object() {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function PresenterOf(ByVal view As Operations) As OperationsPresenter
+        Return DirectCast(GetType(Operations).GetField("_presenter", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(view), OperationsPresenter)
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal view As Control, ByVal name As String) As T
+        Return DirectCast(view.Controls.Find(name, True).Single(), T)
+    End Function
+
+    Private Shared Sub NavigatorClick(ByVal view As Operations, ByVal text As String)
+        view.NavigatorControl.baseNavigator.Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = text).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Sets the control's value and leaves it, so its binding writes the value to the record.
+    ''' </summary>
+    Private Shared Sub Enter(ByVal control As Control, ByVal value As Object)
+        If TypeOf control Is ToggleCheckBox Then
+            DirectCast(control, ToggleCheckBox).Checked = CBool(value)
+        Else
+            DirectCast(control, ComboBox).SelectedValue = value
+        End If
+        For Each binding As Binding In control.DataBindings
+            binding.WriteValue()
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' The shell's Save; True when the screen saved.
+    ''' </summary>
+    Private Shared Function Save(ByVal program As ProgramFixture) As Boolean
+        Dim e As New EventArgs(Of Boolean)(False)
+        program.Root.EventTopics("Save").Fire(Nothing, e, program.Root, PublicationScope.Global)
+        Application.DoEvents()
+        Return e.Data
+    End Function
+
+    Private Shared Function Texts(ByVal topics As ShellTopics) As String()
+        Return topics.Messages.Select(Function(m) m.PublicErrorDc).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' A window holding the shell's main workspace; Open publishes the node's topic as a click does.
+    ''' </summary>
+    Private Class ScreenHost
+        Implements IDisposable
+
+        Private ReadOnly _program As ProgramFixture
+        Private ReadOnly _window As New Form()
+        Private ReadOnly _workspace As New TALMEBEX.Shell.MainWorkspace()
+
+        Public Sub New(ByVal program As ProgramFixture)
+            _program = program
+            _window.Size = New Drawing.Size(1100, 800)
+            _workspace.Dock = DockStyle.Fill
+            _window.Controls.Add(_workspace)
+            program.Root.Workspaces.Add(_workspace, "MainWorkspace")
+            _window.Show()
+        End Sub
+
+        Public Function Open() As Operations
+            Dim root As WorkItem = _program.Root
+            root.State("NextUnitOfWork") = "Vendors"
+            root.EventTopics("CloseYourView").Fire(Nothing, New EventArgs(Of Boolean)(True), root, PublicationScope.Global)
+            root.EventTopics("nodeOperations").Fire(Nothing, New NodeClickEventArgs(New NodeClickInfo("nodeOperations", "Operations")), root, PublicationScope.Global)
+            Application.DoEvents()
+            Return _workspace.Controls.OfType(Of Operations)().Single()
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _window.Close()
+            _window.Dispose()
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' The messages the screen sends to the shell's message list.
+    ''' </summary>
+    Public Class ShellTopics
+
+        Public Messages As New ClientList(Of cErrorMessage)
+
+        Public Shared Function Listen(ByVal program As ProgramFixture) As ShellTopics
+            Dim topics As New ShellTopics()
+            program.Root.Items.Add(topics)
+            Return topics
+        End Function
+
+        <EventSubscription("ShowMessages")> _
+        Public Sub OnShowMessages(ByVal sender As Object, ByVal e As EventArgs(Of ClientList(Of cErrorMessage)))
+            Messages = e.Data
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' Answers the message boxes shown while it is in use, in order, and keeps their texts.
+    ''' </summary>
+    Private Class MessageBoxAnswers
+        Implements IDisposable
+
+        Public ReadOnly Texts As New List(Of String)
+        Private ReadOnly _answers As Queue(Of DialogResult)
+        Private ReadOnly _timer As New Timer()
+
+        Public Sub New(ByVal ParamArray answers As DialogResult())
+            _answers = New Queue(Of DialogResult)(answers)
+            _timer.Interval = 50
+            AddHandler _timer.Tick, AddressOf OnTick
+            _timer.Start()
+        End Sub
+
+        Private Sub OnTick(ByVal sender As Object, ByVal e As System.EventArgs)
+            For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                If Not box.GetType().FullName.Contains("MessageBox") Then Continue For
+                ' Mono's message box keeps its text in this field.
+                Dim textField As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
+                box.DialogResult = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.Cancel)
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Stop()
+            _timer.Dispose()
+        End Sub
+
+    End Class
+
+#End Region
+
+End Class
