@@ -48,7 +48,7 @@ Public Class Context
                 chain.StatusName = _codeService.GetCodeDescription(113, chain.Status)
             Next
 
-            Dim listOfChains As Byte = 0
+            Dim listOfChains As Integer = 0
             Dim uniqueChainsInList As New Collection(Of cOwnerChainList)
 
             For Each chain As cOwnerChainList In owner.cOwnerChainListList
@@ -133,6 +133,7 @@ Public Class Context
         ' the cache service is not asked to update.
         If entity IsNot Nothing Then
             _data = _translatorService.Translate(Of cOwnerDatasetEntity)(entity)
+            PopulateCustomProperties()
             'update the cache
             _cacheService.UpdateOwner()
         End If

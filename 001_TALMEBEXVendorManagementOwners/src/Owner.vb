@@ -42,6 +42,9 @@ Public Class Owner
     ''' </summary>
     '--------------------------------------------------------------------------------
     Private Sub BindBindingSource()
+        ' Under Mono a binding source drops a data member its data source (here a type) lacks, so
+        ' the member is given again, while the source is empty, before it takes the owners.
+        Me.bsView.DataMember = "cVendorOwnerList"
         Me.bsView.DataSource = _presenter.Data
     End Sub
     '--------------------------------------------------------------------------------
@@ -51,6 +54,9 @@ Public Class Owner
     '--------------------------------------------------------------------------------
     Public Overloads Sub BindData() Implements IOwner.BindData
         _enableValidate = False
+        ' Under Mono a binding source fails on a list a save has pruned below its position, so the
+        ' owners are let go of before anything reads them again.
+        Me.bsView.DataSource = Nothing
         ' The code lists are bound before the binding source delivers records, so the
         ' SelectedValue bindings can match. BindNavigator and BindShowAllCheckBox both use bsView,
         ' so they must follow BindBindingSource.

@@ -45,6 +45,9 @@ Public Class OwnerBasePresenter(Of TView)
     End Sub
 
     Friend Sub ShowActiveRecords(ByVal bindingSource As BindingSource)
+        ' Under Mono a list that becomes shorter than the position fails before the position is
+        ' moved, so the first record is made current before the list changes.
+        bindingSource.Position = 0
         Context.BuildFilteredList()
         ' Setting DataMember to the value it already holds does not rebind, so ResetBindings
         ' makes bound controls reread the rebuilt list; False means only values changed, not

@@ -79,8 +79,15 @@ Public Class OwnerContacts
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub BindBindingSource()
+        ' Under Mono a binding source drops a data member its data source (a type, or a source
+        ' bound to one) lacks, so each member is given again, while the sources are empty, before
+        ' they take the owners' records.
+        Me.bsContact.DataMember = "cOwnerContactList"
+        Me.bsAddress.DataMember = "cOwnerAddressList"
+        Me.bsMaster.DataMember = "cVendorOwnerList"
         Me.bsMaster.DataSource = Me._presenter.Data
         Me.bsAddress.DataSource = Me.bsMaster
+        Me.bsContact.DataSource = Me.bsMaster
     End Sub
 
     ''' <summary>
@@ -175,6 +182,11 @@ Public Class OwnerContacts
     ''' <remarks></remarks>
     Public Sub BindData() Implements IOwnerContacts.BindData
 
+        ' Under Mono a binding source fails on a list a save has pruned below its position, so the
+        ' contacts, addresses and owners are let go of before anything reads them again.
+        Me.bsContact.DataSource = Nothing
+        Me.bsAddress.DataSource = Nothing
+        Me.bsMaster.DataSource = Nothing
         ' Lookup lists and the grid source are set before BindBindingSource, so the combo boxes
         ' and columns have their lists when the data arrives.
         Me.BindAddressTypeCodesForOwner()
@@ -489,10 +501,16 @@ Public Class OwnerContacts
 
 
     Private Sub OnOwnerCurrentChanged(ByVal sender As Object, ByVal e As EventArgs) Handles bsMaster.CurrentChanged
+        ' Under Mono a child list shorter than its position fails, so the address and contact
+        ' lists start at their first record before they follow the owner.
+        Me.bsAddress.Position = 0
+        Me.bsContact.Position = 0
         Me._presenter.SetViewContext()
         BindAddressesOnFile()
-        PrepareChildAddresses()
-        PrepareChildContacts()
+        If Me.CurrentOwner IsNot Nothing Then
+            PrepareChildAddresses()
+            PrepareChildContacts()
+        End If
         If _enableValidate AndAlso Me._presenter IsNot Nothing AndAlso _
             Me.OwnerNavigator.BindingSource IsNot Nothing Then
             ' The Show All handler sets this flag. A current change caused by refiltering does not
@@ -570,6 +588,13 @@ Public Class OwnerContacts
             ElseIf Me.grdContact.CurrentCell.Value = "(   )    -" Then
                 Me.CurrentContact.BusinessFaxNumber = String.Empty
             End If
+        End If
+
+        ' Under Mono a drop-down cell keeps the text it showed instead of the code behind it.
+        Dim comboColumn As DataGridViewComboBoxColumn = TryCast(Me.grdContact.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+        If comboColumn IsNot Nothing Then
+            Dim code As cCode = CType(comboColumn.DataSource, ClientList(Of cCode)).FindFirstInTheList("LongDc", Me.grdContact.CurrentCell.Value)
+            If code IsNot Nothing Then Me.grdContact.CurrentCell.Value = code.AssignedCd
         End If
     End Sub
 

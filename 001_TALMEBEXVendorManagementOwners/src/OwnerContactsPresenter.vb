@@ -366,9 +366,8 @@ Public Class OwnerContactsPresenter
         _addressID = Guid.Empty
 
 
-        If _SaveAddressID.Equals(Guid.Empty) Then
-            ' CurrentOwner is used here without the check above, and every AddressTypeCd must
-            ' be non-Nothing for Trim.
+        If _SaveAddressID.Equals(Guid.Empty) AndAlso View.CurrentOwner IsNot Nothing Then
+            ' Every AddressTypeCd must be non-Nothing for Trim.
             For Each Address As cOwnerAddress In View.CurrentOwner.cOwnerAddressList
 
                 If Address.AddressTypeCd.Trim = "P" Then

@@ -66,7 +66,18 @@ Public Class OwnerVendors
     End Sub
 
     Private Sub BindBindingSource()
+        ' Under Mono a binding source drops a data member its data source (a type, or a source
+        ' bound to one) lacks, and fails on a list that no longer reaches its position, so each
+        ' source is emptied and given its member again before it takes the owners' records.
+        Me.bsVendor.DataSource = Nothing
+        Me.bsVendor.DataMember = "cOwnerVendorListList"
+        Me.bsChain.DataSource = Nothing
+        Me.bsChain.DataMember = "cOwnerChainListList"
+        Me.bsOwner.DataSource = Nothing
+        Me.bsOwner.DataMember = "cVendorOwnerList"
         Me.bsOwner.DataSource = _presenter.Data
+        Me.bsVendor.DataSource = Me.bsOwner
+        Me.bsChain.DataSource = Me.bsOwner
     End Sub
 
     Private Sub BindChainVendorGrid()
@@ -103,6 +114,10 @@ Public Class OwnerVendors
     ''' This keeps the presenter context in step with the owner shown in the navigator.
     ''' </summary>
     Private Sub bsOwner_CurrentChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles bsOwner.CurrentChanged
+        ' Under Mono a child list shorter than its position fails, so the vendor and chain lists
+        ' start at their first record before they follow the owner.
+        Me.bsVendor.Position = 0
+        Me.bsChain.Position = 0
         OnCurrentOwnerChanged()
         Me.chkShowAll.Enabled = True
         Me.chkShowAll.TabStop = True

@@ -291,9 +291,8 @@ Public Class CivilMoneyPenalty
         cbo798Line.MyActiveList = _presenter.Vendor798LineCodes(True, True)
         cbo798Line.DisplayMember = "LongDc"
         cbo798Line.ValueMember = "AssignedCd"
-        ' DataSourceUpdateMode.Never: the combo displays CMP798LineCd but never writes it back
-        ' through this binding.
-        cbo798Line.DataBindings.Add(New Infrastructure.Control.WicBinding("SelectedValue", CType(Me.bsInvestigation, Object), "CMP798LineCd", False, DataSourceUpdateMode.Never))
+        ' The line picked is written to CMP798LineCd when the combo is left, as in the other combos.
+        cbo798Line.DataBindings.Add(New Infrastructure.Control.WicBinding("SelectedValue", CType(Me.bsInvestigation, Object), "CMP798LineCd", False, DataSourceUpdateMode.OnValidation))
     End Sub
 
     Private Sub PrepareControlBindings()

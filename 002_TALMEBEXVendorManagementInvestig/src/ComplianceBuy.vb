@@ -156,6 +156,27 @@ Public Class ComplianceBuy
             .DataSource = _Presenter.Codes(eCodeType.Outcome, True, True)
         End With
 
+        ' The designer's type data source leaves the data members unset on this runtime. The first
+        ' time, the chain is set up again from the vendor down, the child sources unhooked meanwhile.
+        If String.IsNullOrEmpty(bsVendor.DataMember) Then
+            bsTransaction.DataSource = Nothing
+            bsViolation.DataSource = Nothing
+            bsAction.DataSource = Nothing
+            bsComplianceBuy.DataSource = Nothing
+            bsInvestigation.DataSource = Nothing
+            bsVendor.DataSource = _Presenter.DataService.Data
+            bsVendor.DataMember = "cVendorList"
+            bsInvestigation.DataMember = "cVendorInvestigationList"
+            bsInvestigation.DataSource = bsVendor
+            bsComplianceBuy.DataMember = "cComplianceBuyList"
+            bsComplianceBuy.DataSource = bsInvestigation
+            bsTransaction.DataMember = "cVendorInvestFIList"
+            bsTransaction.DataSource = bsComplianceBuy
+            bsViolation.DataMember = "cVendorInvActViolationList"
+            bsViolation.DataSource = bsComplianceBuy
+            bsAction.DataMember = "cVendorInvestActionList"
+            bsAction.DataSource = bsComplianceBuy
+        End If
         bsVendor.DataSource = _Presenter.DataService.Data
 
         With bngPrimary

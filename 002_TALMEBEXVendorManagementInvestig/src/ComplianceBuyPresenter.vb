@@ -170,6 +170,7 @@ Public Class ComplianceBuyPresenter
                     Dim pPList As New List(Of String)
                     pPList.Add("Compliance Buy Date")
                     valResults.AddResult(New WICValidationResult(pPList, "9006", aActivity, "Buy Date", Nothing, Nothing))
+                    bisValid = False
                     Exit For
                 End If
             Next

@@ -989,10 +989,10 @@ Public Class InventoryAudit
 
     Private Sub bsInvestigation_PositionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bsInvestigation.PositionChanged
         'PAN0017H
-        If Not bsActivity Is Nothing Then
+        If Not bsActivity Is Nothing AndAlso Not bsActivity.DataSource Is Nothing Then
             ' Rights depend on whether the selected investigation is ongoing, so they are
-            ' recomputed on each move. This is skipped once PrepareToClose has released the
-            ' binding sources.
+            ' recomputed on each move. This is skipped while PrepareBindingSources is still chaining
+            ' the sources and once PrepareToClose has released them.
             SetSecurity()
         End If
     End Sub

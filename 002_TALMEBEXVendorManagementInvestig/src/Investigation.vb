@@ -314,15 +314,15 @@ Public Class Investigation
     Protected Overrides Function DeleteItem() As Boolean
         Dim delete As Boolean = _presenter.GetDeleteConfirmation("Investigation")
         If delete Then
-            ' Risks linked to the deleted investigation are unlinked by setting VInv_ID to
-            ' Guid.Empty and blanking their display fields.
+            ' Risks linked to the deleted investigation are unlinked by clearing VInv_ID and
+            ' blanking their display fields.
             For index As Integer = 0 To CurrentVendor.cVendorRiskList.Count - 1
                 Dim risk As cVendorRisk = CurrentVendor.cVendorRiskList(index)
                 If risk.VInv_ID.HasValue Then
                     If risk.VInv_ID.Value = CurrentInvestigation.ID Then
                         risk.InvestigationClosedDisplay = ""
                         risk.InvestigationStatusDisplay = ""
-                        risk.VInv_ID = Guid.Empty
+                        risk.VInv_ID = Nothing
                     End If
                 End If
                 risk = Nothing
@@ -407,7 +407,6 @@ Public Class Investigation
         bsVendor.DataMember = "cVendorList"
         bsInvestigation.DataMember = "cVendorInvestigationList"
         bsActivity.DataMember = "cVendorInvestActivityList"
-        bsRisk.DataMember = "cVendorRisk"
         bsVendor.DataSource = _presenter.DataService.Data
         bsInvestigation.DataSource = bsVendor
         bsActivity.DataSource = bsInvestigation

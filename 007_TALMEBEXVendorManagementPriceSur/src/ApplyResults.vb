@@ -203,6 +203,9 @@ Public Class ApplyResults
 
     Private ReadOnly Property CurrentSurveyResult() As cSurveyResult
         Get
+            ' Mono reports position changes while the survey's result list is being replaced, when
+            ' the position is not yet inside the new list.
+            If bsSurveyResult.Position < 0 OrElse bsSurveyResult.Position >= bsSurveyResult.Count Then Return Nothing
             Return bsSurveyResult.Current
         End Get
     End Property
@@ -308,6 +311,10 @@ Public Class ApplyResults
     End Sub
 
     Private Sub PopulateGrid()
+        ' The binding sources report position changes (Mono does) while the designer code
+        ' initializes them and when the form is shown, before the view binds its data; there is
+        ' nothing to show yet.
+        If _presenter Is Nothing OrElse bsPriceSurvey.DataSource Is Nothing Then Return
         Dim surveyResultsDetailListFiltered As ClientList(Of cSurveyResultsDetail) = New ClientList(Of cSurveyResultsDetail)
         Dim surveyResultsDetailListAveraged As ClientList(Of cSurveyResultsDetail) = New ClientList(Of cSurveyResultsDetail)
         Dim keepThreadAlive As System.Threading.Thread = New System.Threading.Thread(AddressOf KeepAlive)
@@ -356,6 +363,9 @@ Public Class ApplyResults
         End If
         'Bind the grid!
         Dim colAveraged As ClientList(Of cSurveyResultsDetail) = New ClientList(Of cSurveyResultsDetail)
+        ' The list has no cSurveyResultsDetailList member: the framework drops such a DataMember when
+        ' the DataSource is replaced, Mono does not.
+        bsSurveyResultsDetail.DataMember = String.Empty
         bsSurveyResultsDetail.DataSource = surveyResultsDetailListAveraged
 
         If Not bsSurveyResultsDetail Is Nothing AndAlso bsSurveyResultsDetail.Count <> 0 Then

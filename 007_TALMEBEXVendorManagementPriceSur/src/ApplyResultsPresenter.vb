@@ -28,7 +28,7 @@ Public Class ApplyResultsPresenter
     View.BindAll(_mainViewedGuid)
 
     If makeReadOnly Then
-      View.MakeReadOnly()
+      View.MakeReadOnly(True)
     End If
 
   End Sub

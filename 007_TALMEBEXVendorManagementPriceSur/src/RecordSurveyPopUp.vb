@@ -207,7 +207,7 @@ Partial Public Class RecordSurveyPopUp
 
         ' Applied after the base load. Setsecurity in OnShown runs later and can still change the
         ' editable state.
-        If Constants.Presenter.IsReadOnly Then
+        If TALMEBEX.VMViewModule.Constants.Presenter.IsReadOnly Then
             Me.MakeReadOnly(True)
         End If
     End Sub
@@ -534,7 +534,7 @@ Partial Public Class RecordSurveyPopUp
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
         End With
 
-        Dim MyUnitAccess = Constants.Presenter.UnitAccess
+        Dim MyUnitAccess = TALMEBEX.VMViewModule.Constants.Presenter.UnitAccess
 
         Me.grdSurveyProduct.SetGridStyle()
         ' The product source is chained to the vendor source through FilteredSurveyProductList.

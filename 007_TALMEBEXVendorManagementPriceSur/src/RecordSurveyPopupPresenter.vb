@@ -71,8 +71,8 @@ Public Class RecordSurveyPopupPresenter
     End Property
 
     Protected Overrides Function HasValidContext() As Boolean
-        ' The context is valid only with a non-empty investigation ID.
-        Return Not DataService.InvestigationID.Equals(Guid.Empty)
+        ' The context is the price survey data set, as on the other survey screens.
+        Return MyBase.HasValidContext()
     End Function
 
     Protected Overrides ReadOnly Property IsGoingToSameUnitOfWork() As Boolean
@@ -154,7 +154,7 @@ Public Class RecordSurveyPopupPresenter
 
 #Region "Sub / Functions"
 
-    Public Sub InitializeSurveyProducts()
+    Public Overloads Sub InitializeSurveyProducts()
         Dim vender As cSurveyVendor = Context.SurveyVendor
         Dim survey As cPriceSurvey = Context.PriceSurvey
         InitializeSurveyProducts(survey, vender, False)

@@ -595,7 +595,7 @@ Public Class RecordSurveyPresenter
                 samplesCustom.PCon_ID = surveyProduct.ProductContainerID
                 samplesCustom.Price = CDec(surveyProduct.PriceAmt)
                 samplesCustom.PG_ID = surveyProduct.PG_ID
-                samplesCustom.Quantity = CInt(surveyProduct.Quantity)
+                samplesCustom.Quantity = If(surveyProduct.Quantity.GetValueOrDefault() > 0D, surveyProduct.Quantity.GetValueOrDefault(), 1D)
 
                 samplesList.Add(samplesCustom)
             End Sub
@@ -616,7 +616,7 @@ Public Class RecordSurveyPresenter
                         samplesCustom.PCon_ID = surveyProduct.ProductContainerID
                         samplesCustom.Price = CDec(surveyProduct.PriceAmt)
                         samplesCustom.PG_ID = CType(statewidePG.ID, Guid)
-                        samplesCustom.Quantity = CInt(surveyProduct.Quantity)
+                        samplesCustom.Quantity = If(surveyProduct.Quantity.GetValueOrDefault() > 0D, surveyProduct.Quantity.GetValueOrDefault(), 1D)
 
                         samplesList.Add(samplesCustom)
                     End Sub
@@ -625,8 +625,8 @@ Public Class RecordSurveyPresenter
 
             ' Groups samples by (container, peer group). Processed makes each pair produce
             ' exactly one result detail, even though the loop visits every sample in the pair.
-            ' Unit price is Price / Quantity, so price 3.00 for quantity 2 gives 1.50. A
-            ' Quantity of 0 throws DivideByZeroException.
+            ' Unit price is Price / Quantity, so price 3.00 for quantity 2 gives 1.50; a
+            ' product with no quantity counts its price as the unit price.
             Dim Processed As New List(Of ProcessedItems)
             samplesList.ForEach(
              Sub(sample)
@@ -662,7 +662,9 @@ Public Class RecordSurveyPresenter
                     SurveyResult.cSurveyResultsDetailList.ForEach(
                         Sub(resultDetail)
 
-                            resultDetail.StandardDeviation = Convert.ToDecimal(StdDev.CalculateStandardDeviation(samplesList))
+                            Dim detailSamples As New ClientList(Of SamplesCustom)
+                            detailSamples.AddRange(From sample In samplesList Where sample.PCon_ID = resultDetail.PCon_ID AndAlso sample.PG_ID = resultDetail.PG_ID)
+                            resultDetail.StandardDeviation = Convert.ToDecimal(StdDev.CalculateStandardDeviation(detailSamples))
 
                         End Sub
                     )
@@ -681,6 +683,8 @@ Public Class RecordSurveyPresenter
         Dim cpgPrd As cContainerPeerGroupReadOnly = Me.GetSurveyProductPG(samples.PCon_ID, samples.PG_ID)
         Dim oldContainerPeerGroup As cContainerPeerGroupReadOnly = Me.GetPreviousProductPG(samples.PCon_ID, samples.PG_ID)
         Dim surveyResultsDetail As New cSurveyResultsDetail(True, parent.ID)
+        surveyResultsDetail.PCon_ID = samples.PCon_ID
+        surveyResultsDetail.PG_ID = samples.PG_ID
 
         If Not cpgPrd Is Nothing Then
             surveyResultsDetail.CPG_ID = cpgPrd.ContainerPeerGroupID

@@ -9,7 +9,6 @@ Imports System.ComponentModel
 Imports System.Threading
 Imports System.Threading.Tasks
 
-Imports System.Threading.Thread
 
 Partial Public Class SurveyListPresenter
     Inherits SurveyBasePresenter(Of ISurveyList)

@@ -406,7 +406,7 @@ Partial Public Class SurveySetup
 
 
     Private Sub OnPrint_Click(ByVal vendorFFids As String, ByVal VendorName As String, ByVal laID As Guid)
-        _presenter.VendorLocalAgency = Nothing
+        _presenter.VendorLocalAgency = laID
 
         ' First print the survey
         Dim parameters As New Hashtable
@@ -487,10 +487,11 @@ Partial Public Class SurveySetup
             Dim parameters As New Hashtable
             parameters.Add("@priceSurveyGuid", getPriceSurveyGuid())
             parameters.Add("@isEbtFoodDelivery", getIsEbtFoodDelivery())
-            ' The blank form still passes the current grid row's vendor, with IncludeVendor False.
-            ' Only the price entry form (57) is generated; the survey report is not.
-            parameters.Add("@FFVendorId", CurrentSurveyVendor.FFVendorID)
-            parameters.Add("@StoreName", CurrentSurveyVendor.VendorName)
+            ' The blank form still passes the current grid row's vendor (none without a row), with
+            ' IncludeVendor False. Only the price entry form (57) is generated; the survey report
+            ' is not.
+            parameters.Add("@FFVendorId", If(CurrentSurveyVendor Is Nothing, 0, CurrentSurveyVendor.FFVendorID))
+            parameters.Add("@StoreName", If(CurrentSurveyVendor Is Nothing, String.Empty, CurrentSurveyVendor.VendorName))
             parameters.Add("@IncludeVendor", False)
             _presenter.GenerateReport(57, parameters)
 
@@ -699,7 +700,7 @@ Partial Public Class SurveySetup
     Private Sub PrepareCboLocalAgency()
         ' Filter By Agency
         With Me.cboFilterByAgency
-            .MyList = _presenter.Data("Setup Survey")
+            .MyList = _presenter.GetMyLocalAgencies("Setup Survey")
             .MyActiveList = .MyList
             .DisplayMember = "LocalAgency_FFID_Name"
             .ValueMember = "ID"

@@ -28,7 +28,7 @@ Public Class SurveySetupPresenter
     Private _stateWidePeerGroupName As String
 
 
-    Private _localAgencies As ClientList(Of cLocalAgency)
+    Private _localAgencies As New ClientList(Of cLocalAgency)
 
     ''' <summary>
     ''' Vendor-list build tasks, keyed by price survey ID.
@@ -579,7 +579,7 @@ Public Class SurveySetupPresenter
     ''' </summary>
     Protected Overrides Sub PrepareToSave()
         If Me._surveyListTasks IsNot Nothing Then
-            Dim complete As Boolean = True
+            Dim complete As Boolean = False
             While Not complete
                 complete = True
                 For Each theTask In Me._surveyListTasks.Values
@@ -595,7 +595,7 @@ Public Class SurveySetupPresenter
         End If
 
         If Me._tasks IsNot Nothing Then
-            Dim complete As Boolean = True
+            Dim complete As Boolean = False
 
             While Not complete
                 complete = True
@@ -642,7 +642,7 @@ Public Class SurveySetupPresenter
         MyBase.PrepareToClose()
 
         If Me._surveyListTasks IsNot Nothing Then
-            Dim complete As Boolean = True
+            Dim complete As Boolean = False
 
             While Not complete
                 complete = True
@@ -659,7 +659,7 @@ Public Class SurveySetupPresenter
         End If
 
         If Me._tasks IsNot Nothing Then
-            Dim complete As Boolean = True
+            Dim complete As Boolean = False
 
             While Not complete
                 complete = True

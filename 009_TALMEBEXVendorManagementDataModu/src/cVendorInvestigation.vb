@@ -1086,11 +1086,10 @@ Public Class cVendorInvestigation
                     Dim i As Integer = 0
                     ' i stays at 0, because every RemoveAt pulls the next penalty into slot 0,
                     ' so the loop drains the list. Each penalty moves to the deleted list so
-                    ' it is removed when saving. The entry at the same index is removed from
-                    ' CivilMoneyPenalties, so both must hold the penalties in the same order.
+                    ' it is removed when saving. Removing it from CivilMoneyPenalties (made here
+                    ' on first use from this list) also takes it out of this list.
                     Do While i <= _cCivilMoneyPenaltyList.Count - 1
                         _cCivilMoneyPenaltyDeletedList.Add(Me._cCivilMoneyPenaltyList.Item(i))
-                        _cCivilMoneyPenaltyList.RemoveAt(i)
                         CivilMoneyPenalties.RemoveAt(i)
                     Loop
                 End If

@@ -37,19 +37,6 @@ Imports System.ComponentModel
         Me.bsFIList.DataMember = "cFIList"
         Me.bsFIVendor.DataSource = Nothing
         Me.bsFIVendor.DataMember = "cFIVendorInfoList"
-        ' Under Mono the labels' font is larger, and a label too small for its text shows none or
-        ' only part of it: the captions grow to their text, keeping their right edge, and the
-        ' values size themselves to the text they are given.
-        For Each c As Control In Me.Controls
-            Dim lbl As Label = TryCast(c, Label)
-            If lbl Is Nothing Then Continue For
-            If lbl.TextAlign = ContentAlignment.TopRight Then
-                Dim width As Integer = Math.Max(lbl.Width, lbl.PreferredWidth)
-                lbl.SetBounds(lbl.Right - width, lbl.Top, width, Math.Max(lbl.Height, lbl.PreferredHeight))
-            Else
-                lbl.AutoSize = True
-            End If
-        Next
 
     End Sub
 

@@ -72,8 +72,11 @@ Public Module Program
         Return New Assembly() { _
             GetType(TALMEBEX.VendorManagement.DataModule.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.VendorManagement.Search.ModuleInitializer).Assembly, _
+            GetType(TALMEBEX.VendorManagement.Owners.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.VendorOperations.ModuleInitializer).Assembly, _
+            GetType(TALMEBEX.VendorManagement.Investigations.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.AutoReconFiles.ModuleInitializer).Assembly, _
+            GetType(TALMEBEX.VendorManagement.PriceSurveys.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.FoodBenefits.ModuleInitializer).Assembly _
         }
     End Function

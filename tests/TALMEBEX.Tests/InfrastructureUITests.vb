@@ -153,6 +153,68 @@ Public Class InfrastructureUITests
         End Using
     End Sub
 
+    Public Class Payment
+        Public Property PaidDt As Nullable(Of Date)
+        Public Property PaidAmt As Nullable(Of Decimal)
+    End Class
+
+    ''' <summary>
+    ''' A screen laid out and bound as the views do: labels of the designers' 13 px height (a
+    ''' caption aligned right, too narrow for its text in Mono's font), a nullable date shown in
+    ''' "MM/dd/yyyy" and a nullable amount edited in "$#,##0.#0".
+    ''' </summary>
+    Public Class PaymentScreen
+        Inherits BaseClass_Form
+
+        Public ReadOnly Records As New BindingSource()
+        Public ReadOnly lblPaidAmt As New Label()
+        Public ReadOnly lblPaidDtData As New Label()
+        Public ReadOnly txtPaidAmt As New TextBox()
+
+        Public Sub New(ByVal payment As Payment)
+            Me.TopLevel = False
+            Me.lblPaidAmt.Location = New Point(20, 40)
+            Me.lblPaidAmt.Size = New Size(60, 13)
+            Me.lblPaidAmt.Text = "Paid Amount:"
+            Me.lblPaidAmt.TextAlign = ContentAlignment.TopRight
+            Me.lblPaidDtData.Location = New Point(100, 20)
+            Me.lblPaidDtData.Size = New Size(76, 13)
+            Me.txtPaidAmt.Location = New Point(100, 40)
+            Me.Controls.AddRange(New Control() {Me.lblPaidAmt, Me.lblPaidDtData, Me.txtPaidAmt})
+            Me.Records.DataSource = New List(Of Payment) From {payment}
+            Me.lblPaidDtData.DataBindings.Add(New WicBinding("Text", Me.Records, "PaidDt", True, DataSourceUpdateMode.Never, Nothing, "MM/dd/yyyy"))
+            Me.txtPaidAmt.DataBindings.Add(New WicBinding("Text", Me.Records, "PaidAmt", True, DataSourceUpdateMode.OnValidation, Nothing, "$#,##0.#0"))
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub FormatsAreAppliedToNullableValuesAndLabelsShowTheirText()
+        Dim payment As New Payment With {.PaidDt = New Date(2026, 12, 4), .PaidAmt = 1234.5D}
+        Dim screen As New PaymentScreen(payment)
+        Using shell As New Form()
+            shell.Show()
+            shell.Controls.Add(screen)
+            screen.Show()
+            Pump()
+            Assert.Equal("12/04/2026", screen.lblPaidDtData.Text)
+            Assert.Equal("$1,234.50", screen.txtPaidAmt.Text)
+            ' The amount as shown is written back as the amount.
+            screen.txtPaidAmt.Text = "$2,000.25"
+            screen.txtPaidAmt.DataBindings(0).WriteValue()
+            Assert.Equal(2000.25D, payment.PaidAmt)
+
+            ' The labels draw their text, and the caption keeps its right edge.
+            For Each label As Label In {screen.lblPaidAmt, screen.lblPaidDtData}
+                Using image As New Bitmap(label.Width, label.Height)
+                    label.DrawToBitmap(image, New Rectangle(Point.Empty, label.Size))
+                    Assert.Contains(Enumerable.Range(0, image.Width * image.Height), Function(i) image.GetPixel(i Mod image.Width, i \ image.Width).GetBrightness() < 0.5)
+                End Using
+            Next
+            Assert.Equal(80, screen.lblPaidAmt.Right)
+            Assert.True(screen.lblPaidAmt.Width >= screen.lblPaidAmt.PreferredWidth)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PopupStaysOpenWhileItCannotCloseAndClosesWithItsView()
         Dim workspace As New WindowWorkspace()

@@ -1,7 +1,7 @@
 Imports TALMEBEX.Infrastructure.Library.EntityTranslators
 Imports TALMEBEX.Infrastructure.Interface.Services
 Imports TALMEBEX.VendorManagement.PriceSurveys.Interface.BusinessEntities
-Imports SERVICES = TALMEBEX.Services.VendorManagement
+Imports VM = TALMEBEX.Services.VendorManagement
 Imports LoginInterface = TALMEBEX.LoginController.Interface.Services
 Imports Services2 = TALMEBEX.LoginController.Services
 
@@ -12,7 +12,7 @@ Namespace EntityTranslators
     ''' sent so the service can apply deletions as well as inserts and updates.
     ''' </summary>
     Public Class PriceSurveyDatasetTranslator
-        Inherits EntityMapperTranslator(Of cPriceSurveyDatasetEntity, SERVICES.BusinessObjects.PriceSurveyDatasetEntity)
+        Inherits EntityMapperTranslator(Of cPriceSurveyDatasetEntity, VM.BusinessObjects.PriceSurveyDatasetEntity)
 
         ''' <summary>
         ''' An empty Guid, the default from the parameterless constructor, means no session was
@@ -61,25 +61,25 @@ Namespace EntityTranslators
         ''' kept. The session is resolved once for the whole dataset. cServiceMessages is not copied
         ''' out, because messages only travel from the service to the client.
         ''' </summary>
-        Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As cPriceSurveyDatasetEntity) As SERVICES.BusinessObjects.PriceSurveyDatasetEntity
-            Return New SERVICES.BusinessObjects.PriceSurveyDatasetEntity With _
+        Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As cPriceSurveyDatasetEntity) As VM.BusinessObjects.PriceSurveyDatasetEntity
+            Return New VM.BusinessObjects.PriceSurveyDatasetEntity With _
                    {.SessionID = Me.GetSessionID(), _
-                    .SurveyListList = service.Translate(Of SERVICES.BusinessObjects.SurveyList())(value.cSurveyListList.ToArray()), _
-                    .SurveyListDeletedList = service.Translate(Of SERVICES.BusinessObjects.SurveyList())(value.cSurveyListDeletedList.ToArray()), _
-                    .DetailProductsList = service.Translate(Of SERVICES.BusinessObjects.DetailProducts())(value.cDetailProductsList.ToArray()), _
-                    .DetailProductsDeletedList = service.Translate(Of SERVICES.BusinessObjects.DetailProducts())(value.cDetailProductsDeletedList.ToArray()), _
-                    .PeerGroupVendorList = service.Translate(Of SERVICES.BusinessObjects.PeerGroupVendor())(value.cPeerGroupVendorList.ToArray()), _
-                    .PeerGroupVendorDeletedList = service.Translate(Of SERVICES.BusinessObjects.PeerGroupVendor())(value.cPeerGroupVendorDeletedList.ToArray()), _
-                    .ContainerPeerGroupReadOnlyList = service.Translate(Of SERVICES.BusinessObjects.ContainerPeerGroupReadOnly())(value.cContainerPeerGroupReadOnlyList.ToArray()), _
-                    .ContainerPeerGroupReadOnlyDeletedList = service.Translate(Of SERVICES.BusinessObjects.ContainerPeerGroupReadOnly())(value.cContainerPeerGroupReadOnlyDeletedList.ToArray()), _
-                    .PriceSurveyList = service.Translate(Of SERVICES.BusinessObjects.PriceSurvey())(value.cPriceSurveyList.ToArray()), _
-                    .PriceSurveyDeletedList = service.Translate(Of SERVICES.BusinessObjects.PriceSurvey())(value.cPriceSurveyDeletedList.ToArray()), _
-                    .ContainerPeerGroupList = service.Translate(Of SERVICES.BusinessObjects.ContainerPeerGroup())(value.cContainerPeerGroupList.ToArray()), _
-                    .ContainerPeerGroupDeletedList = service.Translate(Of SERVICES.BusinessObjects.ContainerPeerGroup())(value.cContainerPeerGroupDeletedList.ToArray()), _
-                    .DetailProductPGReadOnlyList = service.Translate(Of SERVICES.BusinessObjects.DetailProductPGReadOnly())(value.cDetailProductPGReadOnlyList.ToArray()), _
-                    .DetailProductPGReadOnlyDeletedList = service.Translate(Of SERVICES.BusinessObjects.DetailProductPGReadOnly())(value.cDetailProductPGReadOnlyDeletedList.ToArray()), _
-                    .SurveyProductList = service.Translate(Of SERVICES.BusinessObjects.SurveyProduct())(value.cSurveyProductList.ToArray()), _
-                    .SurveyProductDeletedList = service.Translate(Of SERVICES.BusinessObjects.SurveyProduct())(value.cSurveyProductDeletedList.ToArray())}
+                    .SurveyListList = service.Translate(Of VM.BusinessObjects.SurveyList())(value.cSurveyListList.ToArray()), _
+                    .SurveyListDeletedList = service.Translate(Of VM.BusinessObjects.SurveyList())(value.cSurveyListDeletedList.ToArray()), _
+                    .DetailProductsList = service.Translate(Of VM.BusinessObjects.DetailProducts())(value.cDetailProductsList.ToArray()), _
+                    .DetailProductsDeletedList = service.Translate(Of VM.BusinessObjects.DetailProducts())(value.cDetailProductsDeletedList.ToArray()), _
+                    .PeerGroupVendorList = service.Translate(Of VM.BusinessObjects.PeerGroupVendor())(value.cPeerGroupVendorList.ToArray()), _
+                    .PeerGroupVendorDeletedList = service.Translate(Of VM.BusinessObjects.PeerGroupVendor())(value.cPeerGroupVendorDeletedList.ToArray()), _
+                    .ContainerPeerGroupReadOnlyList = service.Translate(Of VM.BusinessObjects.ContainerPeerGroupReadOnly())(value.cContainerPeerGroupReadOnlyList.ToArray()), _
+                    .ContainerPeerGroupReadOnlyDeletedList = service.Translate(Of VM.BusinessObjects.ContainerPeerGroupReadOnly())(value.cContainerPeerGroupReadOnlyDeletedList.ToArray()), _
+                    .PriceSurveyList = service.Translate(Of VM.BusinessObjects.PriceSurvey())(value.cPriceSurveyList.ToArray()), _
+                    .PriceSurveyDeletedList = service.Translate(Of VM.BusinessObjects.PriceSurvey())(value.cPriceSurveyDeletedList.ToArray()), _
+                    .ContainerPeerGroupList = service.Translate(Of VM.BusinessObjects.ContainerPeerGroup())(value.cContainerPeerGroupList.ToArray()), _
+                    .ContainerPeerGroupDeletedList = service.Translate(Of VM.BusinessObjects.ContainerPeerGroup())(value.cContainerPeerGroupDeletedList.ToArray()), _
+                    .DetailProductPGReadOnlyList = service.Translate(Of VM.BusinessObjects.DetailProductPGReadOnly())(value.cDetailProductPGReadOnlyList.ToArray()), _
+                    .DetailProductPGReadOnlyDeletedList = service.Translate(Of VM.BusinessObjects.DetailProductPGReadOnly())(value.cDetailProductPGReadOnlyDeletedList.ToArray()), _
+                    .SurveyProductList = service.Translate(Of VM.BusinessObjects.SurveyProduct())(value.cSurveyProductList.ToArray()), _
+                    .SurveyProductDeletedList = service.Translate(Of VM.BusinessObjects.SurveyProduct())(value.cSurveyProductDeletedList.ToArray())}
         End Function
 
         ''' <summary>
@@ -88,7 +88,7 @@ Namespace EntityTranslators
         ''' confirmed. Each pair is translated on its own, so the order of the pairs below does not
         ''' matter.
         ''' </summary>
-        Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As SERVICES.BusinessObjects.PriceSurveyDatasetEntity) As cPriceSurveyDatasetEntity
+        Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As VM.BusinessObjects.PriceSurveyDatasetEntity) As cPriceSurveyDatasetEntity
             ' The service's messages are wrapped first so that they are attached even though the
             ' lists are filled in afterwards.
             Dim business = New cPriceSurveyDatasetEntity With _

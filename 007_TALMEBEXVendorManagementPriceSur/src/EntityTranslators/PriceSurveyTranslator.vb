@@ -1,7 +1,7 @@
 Imports TALMEBEX.Infrastructure.Library.EntityTranslators
 Imports TALMEBEX.Infrastructure.Interface.Services
 Imports TALMEBEX.VendorManagement.PriceSurveys.Interface.BusinessEntities
-Imports SERVICES = TALMEBEX.Services.VendorManagement
+Imports VM = TALMEBEX.Services.VendorManagement
 Imports LoginInterface = TALMEBEX.LoginController.Interface.Services
 Imports Services2 = TALMEBEX.LoginController.Services
 
@@ -12,7 +12,7 @@ Namespace EntityTranslators
     ''' local-time and user-name display fields.
     ''' </summary>
     Public Class PriceSurveyTranslator
-        Inherits EntityMapperTranslator(Of cPriceSurvey, SERVICES.BusinessObjects.PriceSurvey)
+        Inherits EntityMapperTranslator(Of cPriceSurvey, VM.BusinessObjects.PriceSurvey)
 
         Private _stfpId As Guid
         ''' <summary>
@@ -70,8 +70,8 @@ Namespace EntityTranslators
             Return sn
         End Function
 
-        Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As cPriceSurvey) As SERVICES.BusinessObjects.PriceSurvey
-            Dim pricesurveyEntity = New SERVICES.BusinessObjects.PriceSurvey
+        Protected Overrides Function BusinessToService(ByVal service As IEntityTranslatorService, ByVal value As cPriceSurvey) As VM.BusinessObjects.PriceSurvey
+            Dim pricesurveyEntity = New VM.BusinessObjects.PriceSurvey
             pricesurveyEntity.isNew = value.isNew
             pricesurveyEntity.isChanged = value.isChanged
             pricesurveyEntity.ID = value.ID
@@ -110,16 +110,16 @@ Namespace EntityTranslators
 
             ' ToArray is called on each list, so the child lists and the deleted lists must not be
             ' Nothing.
-            pricesurveyEntity.SurveyResultList = service.Translate(Of SERVICES.BusinessObjects.SurveyResult())(value.cSurveyResultList.ToArray)
-            pricesurveyEntity.SurveyResultDeletedList = service.Translate(Of SERVICES.BusinessObjects.SurveyResult())(value.cSurveyResultDeletedList.ToArray)
+            pricesurveyEntity.SurveyResultList = service.Translate(Of VM.BusinessObjects.SurveyResult())(value.cSurveyResultList.ToArray)
+            pricesurveyEntity.SurveyResultDeletedList = service.Translate(Of VM.BusinessObjects.SurveyResult())(value.cSurveyResultDeletedList.ToArray)
 
-            pricesurveyEntity.SurveyVendorList = service.Translate(Of SERVICES.BusinessObjects.SurveyVendor())(value.cSurveyVendorList.ToArray)
-            pricesurveyEntity.SurveyVendorDeletedList = service.Translate(Of SERVICES.BusinessObjects.SurveyVendor())(value.cSurveyVendorDeletedList.ToArray)
+            pricesurveyEntity.SurveyVendorList = service.Translate(Of VM.BusinessObjects.SurveyVendor())(value.cSurveyVendorList.ToArray)
+            pricesurveyEntity.SurveyVendorDeletedList = service.Translate(Of VM.BusinessObjects.SurveyVendor())(value.cSurveyVendorDeletedList.ToArray)
 
             Return pricesurveyEntity
         End Function
 
-        Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As SERVICES.BusinessObjects.PriceSurvey) As cPriceSurvey
+        Protected Overrides Function ServiceToBusiness(ByVal service As IEntityTranslatorService, ByVal value As VM.BusinessObjects.PriceSurvey) As cPriceSurvey
             Dim business = New cPriceSurvey
             ' OriginalValues starts empty and then holds exactly the values as received, one entry
             ' per field name.

@@ -18,6 +18,8 @@ Namespace Control
         Private _canDelete As Boolean = True
         Private _boundSource As BindingSource
         Private _addingNew As Boolean
+        Private _editorHidden As Boolean
+        Private _settingCurrentCell As Boolean
 
         ''' <summary>
         ''' The grid shows the columns the screen gives it, none generated from the bound list.
@@ -115,6 +117,7 @@ Namespace Control
 
         Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
             MyBase.OnCellBeginEdit(e)
+            _editorHidden = False
             If Not e.Cancel Then
                 _rowEditing = e.RowIndex
             End If
@@ -175,6 +178,11 @@ Namespace Control
         ''' framework's binding source makes the new item current (Mono's leaves the position as it was).
         ''' </summary>
         Private Sub OnBoundListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs)
+            ' The edit Mono starts on the row shown after the list was reset is dropped: left open,
+            ' it would be written into whatever record that row shows after the next reset.
+            If e.ListChangedType = System.ComponentModel.ListChangedType.Reset AndAlso Me.IsCurrentCellInEditMode Then
+                Me.CancelEdit()
+            End If
             If _addingNew AndAlso e.ListChangedType = System.ComponentModel.ListChangedType.ItemAdded Then
                 _addingNew = False
                 _boundSource.Position = e.NewIndex
@@ -225,6 +233,73 @@ Namespace Control
         End Sub
 
         ''' <summary>
+        ''' A pick in a drop-down column whose values are not text (such as ids) is stored as the
+        ''' ValueMember of the item picked and ends the edit: Mono tries to store the text shown, which
+        ''' fails, and would keep the cell in edit mode. Other data errors reach the screen.
+        ''' </summary>
+        Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
+            Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
+            If picker IsNot Nothing AndAlso (e.Context And DataGridViewDataErrorContexts.Commit) <> 0 AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 _
+                AndAlso TypeOf Me.Columns(e.ColumnIndex) Is DataGridViewComboBoxColumn AndAlso Not String.IsNullOrEmpty(picker.ValueMember) Then
+                Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = picker.SelectedValue
+                Me.CancelEdit()
+                e.ThrowException = False
+                OnCellEndEdit(New DataGridViewCellEventArgs(e.ColumnIndex, e.RowIndex))
+                Return
+            End If
+            MyBase.OnDataError(displayErrorDialogIfNoHandler, e)
+        End Sub
+
+        ''' <summary>
+        ''' A cell made current while the grid does not have the focus (the bound list moved or was
+        ''' reset) is not put in edit mode, as in the framework's grid (Mono's edits it at once, and
+        ''' the edit then lands in whatever record the row shows next).
+        ''' </summary>
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, _
+                                                               ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            _settingCurrentCell = True
+            Try
+                Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            Finally
+                _settingCurrentCell = False
+            End Try
+        End Function
+
+        Public Overrides Function BeginEdit(ByVal selectAll As Boolean) As Boolean
+            If _settingCurrentCell AndAlso Not Me.ContainsFocus Then
+                Return False
+            End If
+            Return MyBase.BeginEdit(selectAll)
+        End Function
+
+        ''' <summary>
+        ''' A drop-down cell's editing list is its column's list, with the cell's value selected, when
+        ''' the screen gets it, as the framework's grid does (Mono's may give rows bound later an
+        ''' empty list, and leaves the first item selected).
+        ''' </summary>
+        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+            Dim combo As ComboBox = TryCast(e.Control, ComboBox)
+            Dim column As DataGridViewComboBoxColumn = Nothing
+            If combo IsNot Nothing AndAlso Me.CurrentCell IsNot Nothing Then
+                column = TryCast(Me.Columns(Me.CurrentCell.ColumnIndex), DataGridViewComboBoxColumn)
+            End If
+            If column IsNot Nothing AndAlso combo.DataSource Is Nothing AndAlso column.DataSource IsNot Nothing Then
+                combo.DataSource = column.DataSource
+                combo.ValueMember = column.ValueMember
+                combo.DisplayMember = column.DisplayMember
+            End If
+            If column IsNot Nothing AndAlso Not String.IsNullOrEmpty(combo.ValueMember) _
+                AndAlso Me.CurrentCell.Value IsNot Nothing AndAlso Not TypeOf Me.CurrentCell.Value Is DBNull Then
+                Dim shown As Integer = combo.SelectedIndex
+                combo.SelectedValue = Me.CurrentCell.Value
+                If combo.SelectedIndex < 0 Then
+                    combo.SelectedIndex = shown
+                End If
+            End If
+            MyBase.OnEditingControlShowing(e)
+        End Sub
+
+        ''' <summary>
         ''' A drop-down column shows the text of the item its value stands for: the DisplayMember of
         ''' the list item whose ValueMember equals the cell's value (the runtime shows the raw value).
         ''' The screen's own CellFormatting handlers run afterwards.
@@ -261,6 +336,20 @@ Namespace Control
                 End If
             Next
             MyBase.OnDataBindingComplete(e)
+        End Sub
+
+
+        ''' <summary>
+        ''' A date editor is shown only while its cell is being edited: Mono leaves it shown over the
+        ''' cell after the edit, where it takes the clicks meant for the grid, so the cell cannot be
+        ''' edited again. It is hidden once per edit.
+        ''' </summary>
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            If Not _editorHidden AndAlso TypeOf Me.EditingControl Is GridDatePickerControl AndAlso Me.EditingControl.Visible AndAlso Not Me.IsCurrentCellInEditMode Then
+                _editorHidden = True
+                Me.EditingControl.Visible = False
+            End If
+            MyBase.OnPaint(e)
         End Sub
 
         ''' <summary>

@@ -34,13 +34,38 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' The control's value is about to be written to the current record. When the write changes
-        ''' the record, its binding source reports the current item as changed (see CurrentRecordWatch),
-        ''' as the framework's binding source does for records that do not report their own changes
-        ''' (Mono's does not), so the screens validate what was entered.
+        ''' A value shown as text is shown in the binding's FormatString (with its FormatInfo), as the
+        ''' framework does; a nullable date or amount arrives here as its value. Mono's constructors
+        ''' drop formattingEnabled, so it shows the value unformatted.
+        ''' </summary>
+        Protected Overrides Sub OnFormat(ByVal cevent As ConvertEventArgs)
+            MyBase.OnFormat(cevent)
+            If Not String.IsNullOrEmpty(Me.FormatString) AndAlso cevent.DesiredType Is GetType(String) AndAlso TypeOf cevent.Value Is IFormattable Then
+                cevent.Value = DirectCast(cevent.Value, IFormattable).ToString(Me.FormatString, Me.FormatInfo)
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' The control's value is about to be written to the current record. An amount shown in the
+        ''' FormatString (e.g. "$1,234.50") is read back as the framework reads it (any number style, in
+        ''' the FormatInfo), a "$" written in the FormatString being its currency sign in any culture.
+        ''' When the write changes the record, its binding source reports the current item as changed
+        ''' (see CurrentRecordWatch), as the framework's binding source does for records that do not
+        ''' report their own changes (Mono's does not), so the screens validate what was entered.
         ''' </summary>
         Protected Overrides Sub OnParse(ByVal cevent As ConvertEventArgs)
             MyBase.OnParse(cevent)
+            If Not String.IsNullOrEmpty(Me.FormatString) AndAlso TypeOf cevent.Value Is String _
+                AndAlso (cevent.DesiredType Is GetType(Decimal) OrElse cevent.DesiredType Is GetType(Nullable(Of Decimal))) Then
+                Dim numbers As Globalization.NumberFormatInfo = DirectCast(Globalization.NumberFormatInfo.GetInstance(Me.FormatInfo).Clone(), Globalization.NumberFormatInfo)
+                If Me.FormatString.Contains("$") Then
+                    numbers.CurrencySymbol = "$"
+                End If
+                Dim amount As Decimal
+                If Decimal.TryParse(DirectCast(cevent.Value, String), Globalization.NumberStyles.Any, numbers, amount) Then
+                    cevent.Value = amount
+                End If
+            End If
             Dim source As BindingSource = TryCast(Me.DataSource, BindingSource)
             If source Is Nothing OrElse Me.BindingManagerBase Is Nothing OrElse Me.BindingManagerBase.Count = 0 Then Return
             Dim item As Object = Me.BindingManagerBase.Current

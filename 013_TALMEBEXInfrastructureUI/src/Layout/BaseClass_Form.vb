@@ -150,6 +150,45 @@ Namespace Layout
             MyBase.OnShown(e)
         End Sub
 
+        ''' <summary>
+        ''' The labels are fitted to their text (FitLabels) before the screen loads.
+        ''' </summary>
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            FitLabels(Me.Controls)
+            MyBase.OnLoad(e)
+        End Sub
+
+        ''' <summary>
+        ''' Fits each label that does not size itself (AutoSize False), in all containers, to its
+        ''' text in Mono's font, which is larger than the one the designers measured with: a label
+        ''' shorter than a line of text in its font grows to that height (Mono draws nothing in it, as
+        ''' in the designers' 13 px labels), and a one-line label too narrow for its text grows to its
+        ''' width, keeping its right edge or centre when its text is aligned there (Mono wraps the
+        ''' rest of the text out of sight). The framework shows the whole text in such labels.
+        ''' </summary>
+        Friend Shared Sub FitLabels(ByVal controls As System.Windows.Forms.Control.ControlCollection)
+            For Each ctl As System.Windows.Forms.Control In controls
+                Dim label As Label = TryCast(ctl, Label)
+                If label IsNot Nothing AndAlso Not label.AutoSize Then
+                    Dim lineHeight As Integer = TextRenderer.MeasureText("X", label.Font).Height
+                    If label.Height < lineHeight Then
+                        label.Height = lineHeight
+                    End If
+                    Dim grow As Integer = label.PreferredWidth - label.Width
+                    If grow > 0 AndAlso label.Dock = DockStyle.None AndAlso label.Height < 2 * lineHeight AndAlso Not label.Text.Contains(vbLf) Then
+                        Select Case label.TextAlign
+                            Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight
+                                label.Left -= grow
+                            Case ContentAlignment.TopCenter, ContentAlignment.MiddleCenter, ContentAlignment.BottomCenter
+                                label.Left -= grow \ 2
+                        End Select
+                        label.Width += grow
+                    End If
+                End If
+                FitLabels(ctl.Controls)
+            Next
+        End Sub
+
     End Class
 
 End Namespace

@@ -27,6 +27,15 @@ Namespace Layout
             Me.Controls.Add(Me.lblBaseStatus)
         End Sub
 
+        ''' <summary>
+        ''' The labels are fitted to their text before the popup loads (see
+        ''' BaseClass_Form.FitLabels).
+        ''' </summary>
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            BaseClass_Form.FitLabels(Me.Controls)
+            MyBase.OnLoad(e)
+        End Sub
+
     End Class
 
 End Namespace

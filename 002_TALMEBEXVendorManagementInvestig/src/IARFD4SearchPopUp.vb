@@ -1,0 +1,3 @@
+Public Interface IARFD4SearchPopUp
+    Sub BindData()
+End Interface
