@@ -1049,7 +1049,7 @@ Partial Class RoutineMonitoring
         '
         'colPoscc
         '
-        Me.colPoscc.DataPropertyName = "POSCCManul"
+        Me.colPoscc.DataPropertyName = "POSCCManual"
         Me.colPoscc.HeaderText = "POS CC"
         Me.colPoscc.Name = "colPoscc"
         Me.colPoscc.ReadOnly = True

@@ -553,6 +553,10 @@ Partial Public Class RoutineMonitoring
     Private Sub PrepareBindingSources()
 
         'bind the Gui to the appropriate bindingsources
+        ' The designer's type data source does not resolve the data members on this runtime, so
+        ' the sources start unbound and get their data below.
+        bsMonitoring.DataSource = Nothing
+        bsVendor.DataSource = Nothing
         bsVendor.DataMember = "cVendorList"
         ' Each child source binds to the list property of the current parent item, so children
         ' follow the selected vendor and monitoring record.
@@ -581,8 +585,8 @@ Partial Public Class RoutineMonitoring
 
     Private Sub PrepareControlBindings()
 
-        ' Binding CheckState lets the three-state box store a null ComplianceIn.
-        Me.chkInCompliance.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("CheckState", Me.bsMonitoring, "ComplianceIn"))
+        ' Binding Selected lets the three-state box store a null ComplianceIn.
+        Me.chkInCompliance.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Selected", Me.bsMonitoring, "ComplianceIn"))
         Me.txtComments.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsMonitoring, "Comments"))
 
     End Sub

@@ -43,7 +43,7 @@ Public Class RoutineMonitoringPresenter
 		' _mainViewedGuid is set by SetViewContext, which must run before this binding.
 		View.BindAll(_mainViewedGuid)
 		If (makeReadOnly) Then
-			View.MakeReadOnly()
+			View.MakeReadOnly(True)
 		End If
 
 	End Sub

@@ -181,6 +181,18 @@ Public Class Demographics
     ' against half-bound data.
     _dataBind = False
 
+    ' The first time, the data members are set after the data source (the designer's type data
+    ' source leaves them unset), with the child sources unhooked so they never list the dataset.
+    If String.IsNullOrEmpty(Me.bsVendor.DataMember) Then
+      Me.bsVendorAddress.DataSource = Nothing
+      Me.bsVendorContactList.DataSource = Nothing
+      Me.bsVendor.DataSource = _presenter.DataService.Data
+      Me.bsVendor.DataMember = "cVendorList"
+      Me.bsVendorAddress.DataMember = "cVendorAddressList"
+      Me.bsVendorAddress.DataSource = Me.bsVendor
+      Me.bsVendorContactList.DataMember = "cVendorContactList"
+      Me.bsVendorContactList.DataSource = Me.bsVendor
+    End If
     Me.bsVendor.DataSource = _presenter.DataService.Data
     Me.grdContactInformation.DataSource = Me.bsVendorContactList
 
@@ -255,7 +267,7 @@ Public Class Demographics
       .ValueMember = "ID"
       .DisplayMember = "LocalAgency_FFID_Name"
       .MyList = _presenter.AllLocalAgencies
-      .MyActiveList = _presenter.LocalAgencies(_presenter.DataService.UnitName)
+      .MyActiveList = _presenter.MyLocalAgencies(ViewName)
       .DataBindings.Add(New WicBinding("SelectedValue", bsVendor, "LA_ID"))
     End With
   End Sub
@@ -927,9 +939,16 @@ Public Class Demographics
           AddressNavigator.ResetCurrent()
           ' The address goes into the vendor's deleted list before it is removed from the binding
           ' source.
-          CurrentVendor.cVendorAddressDeletedList.Add(CurrentAddress)
+          Dim deletedAddress As cVendorAddress = CurrentAddress
+          CurrentVendor.cVendorAddressDeletedList.Add(deletedAddress)
 
-          Me.bsVendorAddress.Remove(CurrentAddress)
+          ' A neighbour is made current before the address is removed, as a move of the navigator
+          ' does: the runtime's binding breaks when the current record is removed and the controls
+          ' rebind while it shows the next one.
+          If Me.bsVendorAddress.Count > 1 Then
+            Me.bsVendorAddress.Position = If(Me.bsVendorAddress.Position = 0, 1, Me.bsVendorAddress.Position - 1)
+          End If
+          Me.bsVendorAddress.Remove(deletedAddress)
           ValidateData()
           MakeReadOnly(True)
           ' Rebuilt so the on-file checklist no longer shows the deleted type.
@@ -1119,7 +1138,7 @@ Public Class Demographics
         _curValueContactType = .SelectedItem
         .DataSource = _presenter.ContactTypeCodes(True, True)
         If _curValueContactType.Status <> "D" Then
-          .SelectedItem = _curValueContactType
+          .SelectedValue = _curValueContactType.AssignedCd
         Else
           .SelectedIndex = 0
         End If
@@ -1134,7 +1153,7 @@ Public Class Demographics
         _curValueAddressType = .SelectedItem
         .DataSource = _presenter.AddressTypeCodes(True, True)
         If _curValueAddressType.Status <> "D" Then
-          .SelectedItem = _curValueAddressType
+          .SelectedValue = _curValueAddressType.AssignedCd
         Else
           .SelectedIndex = 0
         End If

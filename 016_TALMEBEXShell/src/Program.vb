@@ -46,7 +46,17 @@ Public Module Program
     Public Sub Main()
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+        AddHandler Application.ThreadException, AddressOf OnThreadException
         Application.Run(Start(New WorkItem()))
+    End Sub
+
+    ''' <summary>
+    ''' An error a screen did not handle is shown, and the program goes on, as the framework's own
+    ''' exception dialog would let it (Mono ends the program instead).
+    ''' </summary>
+    Private Sub OnThreadException(ByVal sender As Object, ByVal e As Threading.ThreadExceptionEventArgs)
+        MessageBox.Show(e.Exception.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
     ''' <summary>
@@ -72,9 +82,11 @@ Public Module Program
         Return New Assembly() { _
             GetType(TALMEBEX.VendorManagement.DataModule.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.VendorManagement.Search.ModuleInitializer).Assembly, _
+            GetType(TALMEBEX.Demographics.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.VendorManagement.Owners.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.VendorOperations.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.VendorManagement.Investigations.ModuleInitializer).Assembly, _
+            GetType(TALMEBEX.VendorManagement.Oversight.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.AutoReconFiles.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.VendorManagement.PriceSurveys.ModuleInitializer).Assembly, _
             GetType(TALMEBEX.FoodBenefits.ModuleInitializer).Assembly _

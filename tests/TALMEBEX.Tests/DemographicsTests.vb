@@ -1,0 +1,466 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Microsoft.Practices.CompositeUI
+Imports Microsoft.Practices.CompositeUI.EventBroker
+Imports TALMEBEX.Infrastructure.Interface
+Imports TALMEBEX.Infrastructure.Control
+Imports TALMEBEX.VendorManagement.DataModule.Interface.BusinessEntities
+Imports TALMEBEX.VendorManagement.DataModule.Interface.Services
+Imports TALMEBEX.VendorManagementProxyService
+Imports TALMEBEX.Demographics
+Imports DemographicsView = TALMEBEX.Demographics.Demographics
+Imports TALMEBEX.VMViewModule
+
+''' <summary>
+''' The vendor demographics screen (011) and its city, county and state choosers, as the shell
+''' opens them, on the in-process server's seed: FreshWay Market #101 (10001) is active, with a
+''' physical and a mailing address, a primary and a secondary contact on the physical address,
+''' and both a chain (whose addresses include a billing one) and an owner.
+''' </summary>
+Public Class DemographicsTests
+
+    Private Shared ReadOnly FreshWay101 As New Guid("82000000-0000-0000-0000-000000000001")
+    Private Shared ReadOnly KentCountyWic As New Guid("10000000-0000-0000-0000-000000000001")
+    Private Shared ReadOnly CornerPantryOwner As New Guid("81000000-0000-0000-0000-000000000002")
+
+    <Fact>
+    Public Sub DemographicsOfALoadedVendorAreEditedAndSavedWithTheirAddressesAndContacts()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Assert.Equal("FreshWay Market #101", Find(Of TextBox)(view, "txtVendorName").Text)
+        Assert.Equal(KentCountyWic, Find(Of WICComboBox)(view, "cboLocalAgency").SelectedValue)
+        Assert.True(Find(Of TextBox)(view, "txtVendorID").ReadOnly)
+        Assert.Equal("P", view.CurrentAddress.AddressTypeCd.Trim())
+
+        ' The vendor's fields, and a ZIP code of one city, county and state filling the address.
+        Enter(view, "txtVendorAliasName", "FreshWay Newark Central")
+        NavigatorClick(view, "Edit")
+        Enter(view, "txtZipCode", "19901")
+        Validated(Find(Of TextBox)(view, "txtZipCode"))
+        Assert.Equal("Dover", view.CurrentAddress.City)
+        Assert.Equal("Kent", view.CurrentAddress.CountyNm)
+        Assert.Equal("DE", view.CurrentAddress.State.Trim())
+
+        ' A contact row is added; until it is complete no other row can be.
+        Find(Of Button)(view, "btnAddRow").PerformClick()
+        Application.DoEvents()
+        Dim contact As cVendorContact = view.CurrentContact
+        Assert.True(contact.isNew)
+        Assert.False(Find(Of Button)(view, "btnAddRow").Enabled)
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        SetCell(grid, "grdFirstName", "Rita")
+        SetCell(grid, "grdLastName", "Moss")
+        SetCell(grid, "grdContactTypeCd", "B   ")
+        SetCell(grid, "grdBusinessPhoneNumber", "(302) 555-0177")
+        SetCell(grid, "grdBusinessFaxNumber", String.Empty)
+        SetCell(grid, "grdAddressTypeCd", "M   ")
+        Assert.Equal(New String() {}, Texts(shell))
+        Assert.True(Find(Of Button)(view, "btnAddRow").Enabled)
+
+        Assert.True(Save(root))
+        Dim stored = Server(root).GetVendor(FreshWay101).VendorList(0)
+        Assert.Equal("FreshWay Newark Central", stored.AliasName)
+        Assert.Equal("Dover", stored.VendorAddressList.Single(Function(a) a.AddressTypeCd.Trim() = "P").City)
+        Assert.Equal("M", stored.VendorContactList.Single(Function(c) c.FirstName = "Rita").AddressTypeCd.Trim())
+        shell.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnAddressOfTheChainIsShownReadOnlyAndAnAddressGoesOnlyWhenNoContactUsesItsType()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Dim onFile = Find(Of CheckedListBox)(view, "chkListAddressOnFile")
+        Assert.False(onFile.GetItemChecked(onFile.Items.IndexOf("Billing")))
+
+        NavigatorClick(view, "Add")
+        Enter(view, "cboAddressType", "B   ")
+        Enter(view, "cboAddressToUse", "C   ")
+        Assert.Empty(Messages(shell))
+        Assert.True(Save(root))
+
+        ' Once saved, the billing address shows the chain's, read-only.
+        Assert.Equal("B", view.CurrentAddress.AddressTypeCd.Trim())
+        Assert.Equal("900 Commerce Drive", Find(Of TextBox)(view, "txtAddressLine1").Text)
+        Assert.Equal("300", Find(Of TextBox)(view, "txtSuite").Text)
+        Assert.True(onFile.GetItemChecked(onFile.Items.IndexOf("Billing")))
+        NavigatorClick(view, "Edit")
+        Assert.True(Find(Of TextBox)(view, "txtAddressLine1").ReadOnly)
+        Assert.False(Find(Of TextBox)(view, "txtLocationDesc").ReadOnly)
+        Assert.True(Save(root))
+
+        ' No contact uses the billing type: it goes, after a confirmation.
+        Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+            NavigatorClick(view, "Delete")
+            Assert.Equal("Are you sure you want to delete this Vendor Address?", boxes.Texts.Single())
+        End Using
+        Assert.Equal(2, view.CurrentVendor.cVendorAddressList.Count)
+        Assert.False(onFile.GetItemChecked(onFile.Items.IndexOf("Billing")))
+        Assert.True(Save(root))
+        Assert.Equal(2, Server(root).GetVendor(FreshWay101).VendorList(0).VendorAddressList.Length)
+
+        ' Both contacts use the physical address: it stays.
+        NavigatorClick(view, "<")
+        Assert.Equal("P", view.CurrentAddress.AddressTypeCd.Trim())
+        Using boxes As New MessageBoxAnswers(DialogResult.OK)
+            NavigatorClick(view, "Delete")
+            Assert.Equal("The address cannot be deleted while a contact uses its address type.", boxes.Texts.Single())
+        End Using
+        Assert.Equal(2, view.CurrentVendor.cVendorAddressList.Count)
+
+        ' A contact row goes after a confirmation.
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        grid.CurrentCell = grid.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells("grdFirstName").Value) = "Paul").Cells("grdFirstName")
+        Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+            Find(Of Button)(view, "btnRemoveRow").PerformClick()
+            Application.DoEvents()
+            Assert.Equal("Are you sure you want to delete this Vendor Contact?", boxes.Texts.Single())
+        End Using
+        Assert.True(Save(root))
+        Assert.Equal("Gina", Server(root).GetVendor(FreshWay101).VendorList(0).VendorContactList.Single().FirstName)
+        shell.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TheNewVendorCommandOpensANewVendorThatIsSavedAndFoundByTheSearch()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Open(Of Form)(shell, "nodeVendorSearch")
+        ToolBarItem(shell, "tsbNewVendor").PerformClick()
+        Application.DoEvents()
+        Dim view = shell.MainWorkspace.Controls.OfType(Of DemographicsView)().Single()
+        Assert.True(view.CurrentVendor.isNew)
+        Assert.False(Find(Of TextBox)(view, "txtVendorID").ReadOnly)
+
+        Enter(view, "txtVendorID", "10008")
+        Enter(view, "txtVendorName", "Test Mart")
+        Enter(view, "cboLocalAgency", KentCountyWic)
+        Enter(view, "txtGeneralStoreNumber", "(302) 555-1234")
+        Enter(view, "txtLARetailCoordinatorPh", "(302) 555-1235")
+        Assert.Equal(New String() {"29557"}, Messages(shell))
+
+        NavigatorClick(view, "Add")
+        Enter(view, "cboAddressType", "P   ")
+        Enter(view, "cboAddressToUse", "V   ")
+        Enter(view, "txtAddressLine1", "9 Main Street")
+        Using New ChooserAnswer("Camden")
+            Enter(view, "txtZipCode", "19934")
+            Validated(Find(Of TextBox)(view, "txtZipCode"))
+        End Using
+        Assert.Equal(New String() {"29558"}, Messages(shell))
+
+        Find(Of Button)(view, "btnAddRow").PerformClick()
+        Application.DoEvents()
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        SetCell(grid, "grdFirstName", "Ann")
+        SetCell(grid, "grdLastName", "Lee")
+        SetCell(grid, "grdContactTypeCd", "P   ")
+        SetCell(grid, "grdBusinessPhoneNumber", "(302) 555-0188")
+        SetCell(grid, "grdBusinessFaxNumber", String.Empty)
+        SetCell(grid, "grdAddressTypeCd", "P   ")
+        Assert.Equal(New String() {}, Texts(shell))
+        Assert.True(Save(root))
+        Assert.True(Find(Of TextBox)(view, "txtVendorID").ReadOnly)
+
+        ' The search finds it by its number, whatever its status.
+        Dim search = Open(Of Form)(shell, "nodeVendorSearch")
+        Find(Of WICCheckBoxComboBox)(search, "cboStatus").SelectedValues = String.Empty
+        Find(Of WICDateTimePicker)(search, "dtmStatusAsof").NullableValue = Nothing
+        Find(Of TextBox)(search, "txtVendorID").Text = "10008"
+        For Each control As Control In New Control() {Find(Of Control)(search, "cboStatus"), Find(Of Control)(search, "dtmStatusAsof"), Find(Of Control)(search, "txtVendorID")}
+            For Each binding As Binding In control.DataBindings
+                binding.WriteValue()
+            Next
+        Next
+        Find(Of Button)(search, "btnSearch").PerformClick()
+        Application.DoEvents()
+        Dim row As DataGridViewRow = Find(Of DataGridView)(search, "grdSearchResults").Rows.Cast(Of DataGridViewRow)().Single()
+        Assert.Equal("Test Mart", row.Cells("grdVendorName").Value)
+        Assert.Equal("Camden", row.Cells("grdCity").Value)
+        shell.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AZipCodeOfSeveralCitiesCountiesOrStatesAsksForOneAndAChooserLeftWithoutAPickKeepsTheValue()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        NavigatorClick(view, "Edit")
+
+        ' One city is taken as it is; the county and the state are asked for, in that order.
+        Using chooser As New ChooserAnswer("Montgomery", "Tennessee")
+            Enter(view, "txtZipCode", "42223")
+            Validated(Find(Of TextBox)(view, "txtZipCode"))
+            Assert.Equal(New String() {"Choose County", "Choose State"}, chooser.Titles.ToArray())
+        End Using
+        Assert.Equal("Fort Campbell", view.CurrentAddress.City)
+        Assert.Equal("Montgomery", view.CurrentAddress.CountyNm)
+        Assert.Equal("TN", view.CurrentAddress.State)
+        Assert.Equal("TN", Find(Of WICComboBox)(view, "cboState").SelectedValue)
+
+        ' Cancelled, the city chooser leaves the city as it was; the county and state are filled.
+        Using chooser As New ChooserAnswer(Nothing)
+            Enter(view, "txtZipCode", "19702")
+            Validated(Find(Of TextBox)(view, "txtZipCode"))
+            Assert.Equal(New String() {"Choose City"}, chooser.Titles.ToArray())
+        End Using
+        Assert.Equal("Fort Campbell", view.CurrentAddress.City)
+        Assert.Equal("New Castle", view.CurrentAddress.CountyNm)
+        Assert.Equal("DE", view.CurrentAddress.State)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachRuleOfTheDemographicsShowsItsMessageAndStopsTheSave()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Dim vendor As cVendor = view.CurrentVendor
+        Dim owner As Nullable(Of Guid) = vendor.VOwn_ID
+        Dim physical As cVendorAddress = vendor.cVendorAddressList.Single(Function(a) a.AddressTypeCd.Trim() = "P")
+        Dim gina As cVendorContact = vendor.cVendorContactList.Single(Function(c) c.FirstName = "Gina")
+        Assert.True(PresenterOf(view).Validate(vendor, view.CurrentAddress))
+
+        AssertRule(root, shell, view, "Vendor ID must be unique.", _
+                   Sub() vendor.FFVendorID = 10002, Sub() vendor.FFVendorID = 10001)
+        AssertRule(root, shell, view, "Alias Name cannot be the same as Vendor Name.", _
+                   Sub() vendor.AliasName = " freshway MARKET #101 ", Sub() vendor.AliasName = "FreshWay Newark")
+        AssertRule(root, shell, view, "Name is already used by another vendor.", _
+                   Sub() vendor.AliasName = "Corner Pantry Dover", Sub() vendor.AliasName = "FreshWay Newark")
+        AssertRule(root, shell, view, "The owner cannot be changed while the vendor is active. Select a reason and enter the details first.", _
+                   Sub() vendor.VOwn_ID = CornerPantryOwner, Sub() vendor.VOwn_ID = owner)
+        AssertRule(root, shell, view, "A primary contact with a physical Contact Address is required.", _
+                   Sub() gina.ContactTypeCd = "E   ", Sub() gina.ContactTypeCd = "P   ")
+        ' Without a physical address the contacts' address type is not on file either.
+        AssertRule(root, shell, view, "A Physical Address is required.", _
+                   Sub() vendor.cVendorAddressList.Remove(physical), Sub() vendor.cVendorAddressList.Insert(0, physical), False)
+        shell.Close()
+    End Sub
+
+#Region "Helpers"
+
+    ''' <summary>
+    ''' Breaks the vendor, checks that validation shows the rule's message (alone, unless told
+    ''' otherwise) and that the save is refused with it, then mends the vendor again.
+    ''' </summary>
+    Private Shared Sub AssertRule(ByVal root As WorkItem, ByVal shell As TALMEBEX.Shell.ShellForm, ByVal view As DemographicsView, ByVal message As String, _
+                                  ByVal break As Action, ByVal mend As Action, Optional ByVal alone As Boolean = True)
+        Dim presenter As DemographicsPresenter = PresenterOf(view)
+        break()
+        Assert.False(presenter.Validate(view.CurrentVendor, view.CurrentAddress))
+        If alone Then
+            Assert.Equal(message, Texts(shell).Single())
+        Else
+            Assert.Contains(message, Texts(shell))
+        End If
+        Using boxes As New MessageBoxAnswers(DialogResult.OK)
+            Assert.False(Save(root))
+            Assert.Contains(message, boxes.Texts.Single())
+        End Using
+        mend()
+        Assert.True(presenter.Validate(view.CurrentVendor, view.CurrentAddress))
+        Assert.Empty(Texts(shell))
+    End Sub
+
+    Private Shared Function StartShell(ByVal root As WorkItem) As TALMEBEX.Shell.ShellForm
+        Dim shell As TALMEBEX.Shell.ShellForm = TALMEBEX.Shell.Program.Start(root)
+        shell.Show()
+        Application.DoEvents()
+        Return shell
+    End Function
+
+    Private Shared Function DataService(ByVal root As WorkItem) As IVendorManagementDataModuleServices
+        Return root.Services.Get(Of IVendorManagementDataModuleServices)(True)
+    End Function
+
+    Private Shared Function Server(ByVal root As WorkItem) As IVendorManagementProxyService
+        Return root.Services.Get(Of IVendorManagementProxyService)(True)
+    End Function
+
+    ''' <summary>
+    ''' Clicks the node of a screen and returns the screen the shell then shows.
+    ''' </summary>
+    Private Shared Function Open(Of T As Form)(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal nodeName As String) As T
+        Dim tree As TreeView = Find(Of TreeView)(shell, "tvNavigation")
+        Dim node As TreeNode = tree.Nodes.Find(nodeName, True)(0)
+        shell.OpenNode(node, New NodeClickInfo(node.Name, CStr(node.Tag)))
+        Application.DoEvents()
+        Return shell.MainWorkspace.Controls.OfType(Of T)().Single()
+    End Function
+
+    ''' <summary>
+    ''' The button of the shell's tool bar with this name.
+    ''' </summary>
+    Private Shared Function ToolBarItem(ByVal shell As Form, ByVal name As String) As ToolStripItem
+        Dim stack As New Stack(Of Control)()
+        stack.Push(shell)
+        While stack.Count > 0
+            Dim control As Control = stack.Pop()
+            Dim strip As ToolStrip = TryCast(control, ToolStrip)
+            If strip IsNot Nothing AndAlso strip.Items.ContainsKey(name) Then Return strip.Items(name)
+            For Each child As Control In control.Controls
+                stack.Push(child)
+            Next
+        End While
+        Return Nothing
+    End Function
+
+    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return DirectCast(parent.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Shared Function PresenterOf(ByVal view As DemographicsView) As DemographicsPresenter
+        Return DirectCast(GetType(DemographicsView).GetField("_presenter", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(view), DemographicsPresenter)
+    End Function
+
+    ''' <summary>
+    ''' The shell's message list, the codes only.
+    ''' </summary>
+    Private Shared Function Messages(ByVal shell As TALMEBEX.Shell.ShellForm) As String()
+        Return Find(Of ListBox)(shell, "lstMessages").Items.Cast(Of String)().Select(Function(m) m.Split(" "c)(0)).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' The shell's message list, the texts only.
+    ''' </summary>
+    Private Shared Function Texts(ByVal shell As TALMEBEX.Shell.ShellForm) As String()
+        Return Find(Of ListBox)(shell, "lstMessages").Items.Cast(Of String)().Select(Function(m) m.Substring(m.IndexOf("  ") + 2)).ToArray()
+    End Function
+
+    Private Shared Sub NavigatorClick(ByVal view As DemographicsView, ByVal text As String)
+        Find(Of NavigatorUserControl)(view, "AddressNavigator").baseNavigator.Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = text).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Sets the control's value and leaves it, so its binding writes the value to the record.
+    ''' </summary>
+    Private Shared Sub Enter(ByVal view As Form, ByVal name As String, ByVal value As Object)
+        Dim control As Control = Find(Of Control)(view, name)
+        If TypeOf control Is ComboBox Then
+            DirectCast(control, ComboBox).SelectedValue = value
+        Else
+            control.Text = CStr(value)
+        End If
+        For Each binding As Binding In control.DataBindings
+            binding.WriteValue()
+        Next
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Validated(ByVal control As Control)
+        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Types (or picks) the value in the current row's cell of the column and ends the edit.
+    ''' </summary>
+    Private Shared Sub SetCell(ByVal grid As DataGridView, ByVal columnName As String, ByVal value As Object)
+        grid.CurrentCell = grid.CurrentRow.Cells(columnName)
+        grid.BeginEdit(True)
+        Dim editor As Control = grid.EditingControl
+        If TypeOf editor Is ComboBox Then
+            DirectCast(editor, ComboBox).SelectedValue = value
+        Else
+            editor.Text = CStr(value)
+        End If
+        grid.EndEdit()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' The shell's Save; True when the screen saved.
+    ''' </summary>
+    Private Shared Function Save(ByVal root As WorkItem) As Boolean
+        Dim e As New EventArgs(Of Boolean)(False)
+        root.EventTopics("Save").Fire(Nothing, e, root, PublicationScope.Global)
+        Application.DoEvents()
+        Return e.Data
+    End Function
+
+    ''' <summary>
+    ''' Answers the message boxes shown while it is in use, in order, and keeps their texts.
+    ''' </summary>
+    Private Class MessageBoxAnswers
+        Implements IDisposable
+
+        Public ReadOnly Texts As New List(Of String)
+        Private ReadOnly _answers As Queue(Of DialogResult)
+        Private ReadOnly _timer As New Timer()
+
+        Public Sub New(ByVal ParamArray answers As DialogResult())
+            _answers = New Queue(Of DialogResult)(answers)
+            _timer.Interval = 50
+            AddHandler _timer.Tick, AddressOf OnTick
+            _timer.Start()
+        End Sub
+
+        Private Sub OnTick(ByVal sender As Object, ByVal e As System.EventArgs)
+            For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                If Not box.GetType().FullName.Contains("MessageBox") Then Continue For
+                ' Mono's message box keeps its text in this field.
+                Dim textField As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
+                box.DialogResult = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.Cancel)
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Stop()
+            _timer.Dispose()
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' Answers the choosers shown while it is in use, in order: picks the item shown with the text
+    ''' given, or cancels for Nothing; keeps the choosers' titles.
+    ''' </summary>
+    Private Class ChooserAnswer
+        Implements IDisposable
+
+        Public ReadOnly Titles As New List(Of String)
+        Private ReadOnly _answers As Queue(Of String)
+        Private ReadOnly _timer As New Timer()
+
+        Public Sub New(ByVal ParamArray answers As String())
+            _answers = New Queue(Of String)(If(answers, New String() {Nothing}))
+            _timer.Interval = 50
+            AddHandler _timer.Tick, AddressOf OnTick
+            _timer.Start()
+        End Sub
+
+        Private Sub OnTick(ByVal sender As Object, ByVal e As System.EventArgs)
+            For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                Dim found As Control() = dialog.Controls.Find("lstChoices", True)
+                If found.Length = 0 Then Continue For
+                Titles.Add(dialog.Text)
+                Dim answer As String = If(_answers.Count > 0, _answers.Dequeue(), Nothing)
+                If answer Is Nothing Then
+                    DirectCast(dialog.Controls.Find("btnCancel", True)(0), Button).PerformClick()
+                Else
+                    Dim list As ListBox = DirectCast(found(0), ListBox)
+                    list.SelectedIndex = Enumerable.Range(0, list.Items.Count).First(Function(i) list.GetItemText(list.Items(i)) = answer)
+                    DirectCast(dialog.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Stop()
+            _timer.Dispose()
+        End Sub
+
+    End Class
+
+#End Region
+
+End Class
