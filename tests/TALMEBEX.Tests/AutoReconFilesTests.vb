@@ -28,7 +28,7 @@ Public Class AutoReconFilesTests
     Public Sub AutoReconFilesShowTheWindowsFilesAndSaveTheD4LinesFlaggedForAdjustment()
         Dim program As ProgramFixture = Offline(New ProgramFixture())
         Dim id As Guid = LoadRSR(program, 10001)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "RSR", New Drawing.Size(1200, 800), True)
             Dim view As Recon.AutoReconFiles = host.Open(Of Recon.AutoReconFiles)("NodeAutoReconFiles", "Auto Recon")
             Dim files As BindingSource = view.NavigatorControl.BindingSource
             Dim d4 As DataGridView = Find(Of DataGridView)(view, "grdD4Records")
@@ -62,7 +62,7 @@ Public Class AutoReconFilesTests
     Public Sub DailyActivityShowsTheFilesWithoutTheAdjustmentColumnsAndItsE2LinesStayUsable()
         Dim program As ProgramFixture = WithEBTDeliveryMethod(New ProgramFixture(), "Online")
         LoadRSR(program, 10001)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "RSR", New Drawing.Size(1200, 800), True)
             Dim view As Recon.AutoReconFiles = host.Open(Of Recon.AutoReconFiles)("nodeDailyActivity", "Daily Activity")
             Dim d4 As DataGridView = Find(Of DataGridView)(view, "grdD4Records")
             Dim d5 As DataGridView = Find(Of DataGridView)(view, "grdD5Records")
@@ -71,7 +71,7 @@ Public Class AutoReconFilesTests
             Assert.False(Find(Of GroupBox)(view, "grpVendorAdj").Visible)
 
             MoveTo(view.NavigatorControl.BindingSource, FileWithoutAdjustment)
-            Using modals As New ModalDriver(
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK,
                 Sub(popup)
                     Dim e2 As DataGridView = Find(Of DataGridView)(popup, "grdE2Records")
                     Assert.False(e2.Columns("ColAdj").Visible)
@@ -96,10 +96,10 @@ Public Class AutoReconFilesTests
         ' A vendor opened before stays loaded beside the RSR vendor.
         program.DataService.GetVendor(program.VendorId(10002))
         Dim id As Guid = LoadRSR(program, 10001)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "RSR", New Drawing.Size(1200, 800), True)
             Dim view As Recon.AutoReconFiles = host.Open(Of Recon.AutoReconFiles)("NodeAutoReconFiles", "Auto Recon")
             MoveTo(view.NavigatorControl.BindingSource, FileWithoutAdjustment)
-            Using modals As New ModalDriver(
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK,
                 Sub(popup)
                     Dim e2 As DataGridView = Find(Of DataGridView)(popup, "grdE2Records")
                     Tick(e2, 0)
@@ -134,10 +134,10 @@ Public Class AutoReconFilesTests
         ' Two more lines on the D4: one over-claimed, one approved.
         d4.cARFE2List.Add(New cARFE2 With {.ID = Guid.NewGuid(), .ARFD4_ID = d4.ID, .OrigAddSeqNr = 2, .ClaimedAmt = 4D, .PaidAmt = 3D, .MRCCd = "0002"})
         d4.cARFE2List.Add(New cARFE2 With {.ID = Guid.NewGuid(), .ARFD4_ID = d4.ID, .OrigAddSeqNr = 3, .ClaimedAmt = 2D, .PaidAmt = 2D, .MRCCd = "0000"})
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "RSR", New Drawing.Size(1200, 800), True)
             Dim view As Recon.AutoReconFiles = host.Open(Of Recon.AutoReconFiles)("NodeAutoReconFiles", "Auto Recon")
             MoveTo(view.NavigatorControl.BindingSource, FileWithoutAdjustment)
-            Using modals As New ModalDriver(
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK,
                 Sub(popup)
                     Dim e2 As DataGridView = Find(Of DataGridView)(popup, "grdE2Records")
                     Dim lines As ClientList(Of cARFE2) = DirectCast(popup, Recon.ARFE2Popup).CurrentD4.cARFE2List
@@ -195,7 +195,7 @@ Public Class AutoReconFilesTests
     Public Sub FileAdjustmentTakesTheFlaggedD4LinesIsValidatedAndIsShownReadOnlyOnceMade()
         Dim program As ProgramFixture = Offline(New ProgramFixture())
         Dim id As Guid = LoadRSR(program, 10001)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "RSR", New Drawing.Size(1200, 800), True)
             Dim view As Recon.AutoReconFiles = host.Open(Of Recon.AutoReconFiles)("NodeAutoReconFiles", "Auto Recon")
             Dim files As BindingSource = view.NavigatorControl.BindingSource
             MoveTo(files, FileWithoutAdjustment)
@@ -203,7 +203,7 @@ Public Class AutoReconFilesTests
             Tick(Find(Of DataGridView)(view, "grdD4Records"), 1)
             ' The flagged line's code is one of the adjustment codes.
             Current(files).cARFD4List(1).MRCCd = "0101"
-            Using modals As New ModalDriver(
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK,
                 Sub(popup)
                     ' Closed without creating it, the adjustment is dropped.
                     Dim adjustment As cVendorAdjustment = DirectCast(popup, Recon.VendorARFAdjPopup).CurrentArf.VendorAdjList.Single()
@@ -351,107 +351,6 @@ Public Class AutoReconFilesTests
         Dim info As MethodInfo = target.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Instance).First(Function(m) m.Name = method AndAlso m.GetParameters().Length = 1 AndAlso m.GetParameters()(0).ParameterType.IsInstanceOfType(e))
         info.Invoke(target, New Object() {e})
     End Sub
-
-    ''' <summary>
-    ''' A window beside the shell's: the "MainWorkspace" the module controller shows the screens in,
-    ''' and the "ModalWindows" of the popups.
-    ''' </summary>
-    Private Class ScreenHost
-        Implements IDisposable
-
-        Private ReadOnly _program As ProgramFixture
-        Private ReadOnly _window As New Form()
-        Private ReadOnly _workspace As New TALMEBEX.Shell.MainWorkspace()
-
-        Public Sub New(ByVal program As ProgramFixture)
-            _program = program
-            _window.Size = New Drawing.Size(1200, 800)
-            _workspace.Dock = DockStyle.Fill
-            _window.Controls.Add(_workspace)
-            program.Root.Workspaces.Add(_workspace, "MainWorkspace")
-            program.Root.Workspaces.Add(New WindowWorkspace(), "ModalWindows")
-            _window.Show()
-        End Sub
-
-        ''' <summary>
-        ''' Opens the RSR node's screen as the shell does.
-        ''' </summary>
-        Public Function Open(Of TView As Control)(ByVal nodeName As String, ByVal unitName As String) As TView
-            Dim root As WorkItem = _program.Root
-            root.State("NextUnitOfWork") = "RSR"
-            root.EventTopics("CloseYourView").Fire(Nothing, New EventArgs(Of Boolean)(True), root, PublicationScope.Global)
-            root.EventTopics(nodeName).Fire(Nothing, New NodeClickEventArgs(New NodeClickInfo(nodeName, unitName)), root, PublicationScope.Global)
-            Application.DoEvents()
-            Return _workspace.Controls.OfType(Of TView)().Single()
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _window.Close()
-            _window.Dispose()
-        End Sub
-
-    End Class
-
-    ''' <summary>
-    ''' Works the popups shown while it is in use: each popup gets the next step, which must close
-    ''' it; message boxes are answered OK and their texts kept. A step that fails closes its popup
-    ''' and Check rethrows the failure.
-    ''' </summary>
-    Private Class ModalDriver
-        Implements IDisposable
-
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly _steps As Queue(Of Action(Of Form))
-        Private ReadOnly _worked As New List(Of Form)
-        Private ReadOnly _timer As New Timer()
-        Private _failure As Exception
-
-        Public Sub New(ByVal ParamArray steps As Action(Of Form)())
-            _steps = New Queue(Of Action(Of Form))(steps)
-            _timer.Interval = 50
-            AddHandler _timer.Tick, AddressOf OnTick
-            _timer.Start()
-        End Sub
-
-        Private Sub OnTick(ByVal sender As Object, ByVal e As System.EventArgs)
-            For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If window.GetType().FullName.Contains("MessageBox") Then
-                    ' Mono's message box keeps its text in this field.
-                    Dim textField As FieldInfo = window.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    Texts.Add(If(textField Is Nothing, window.Text, CStr(textField.GetValue(window))))
-                    window.DialogResult = DialogResult.OK
-                    Continue For
-                End If
-                Dim popup As Form = window.Controls.OfType(Of BaseClass_Simple_Popup)().FirstOrDefault()
-                If popup Is Nothing OrElse _worked.Contains(popup) Then Continue For
-                _worked.Add(popup)
-                _timer.Stop()
-                Try
-                    If _steps.Count = 0 Then Throw New InvalidOperationException("A popup more than the steps given was shown.")
-                    _steps.Dequeue()(popup)
-                Catch ex As Exception
-                    If _failure Is Nothing Then _failure = ex
-                    If Not popup.IsDisposed Then popup.Close()
-                Finally
-                    _timer.Start()
-                End Try
-            Next
-        End Sub
-
-        ''' <summary>
-        ''' Rethrows the first failure of a step, and fails when a step was left unused.
-        ''' </summary>
-        Public Sub Check()
-            If _failure IsNot Nothing Then Throw New Exception("A popup step failed: " & _failure.Message, _failure)
-            Assert.Empty(_steps)
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-
-    End Class
 
 #End Region
 

@@ -11,24 +11,6 @@ Imports TALMEBEX.FoodBenefits
 ''' </summary>
 Public Class FoodBenefitsTests
 
-    Private Shared Function StartShell() As TALMEBEX.Shell.ShellForm
-        Dim shell As TALMEBEX.Shell.ShellForm = TALMEBEX.Shell.Program.Start(New WorkItem())
-        shell.Show()
-        Application.DoEvents()
-        Return shell
-    End Function
-
-    ''' <summary>
-    ''' Clicks the node of a screen and returns the screen the shell then shows.
-    ''' </summary>
-    Private Shared Function Open(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal nodeName As String) As Form
-        Dim tree As TreeView = Find(Of TreeView)(shell, "tvNavigation")
-        Dim node As TreeNode = tree.Nodes.Find(nodeName, True)(0)
-        shell.OpenNode(node, New NodeClickInfo(node.Name, CStr(node.Tag)))
-        Application.DoEvents()
-        Return DirectCast(shell.MainWorkspace.Controls(0), Form)
-    End Function
-
     Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return DirectCast(parent.Controls.Find(name, True)(0), T)
     End Function

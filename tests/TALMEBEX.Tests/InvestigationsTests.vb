@@ -30,7 +30,7 @@ Public Class InvestigationsTests
         Dim program As New ProgramFixture()
         Dim topics As ScreenTopics = ScreenTopics.Listen(program)
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
             Dim investigation As cVendorInvestigation = view.CurrentInvestigation
             Assert.Equal(OngoingId, investigation.ID)
@@ -70,7 +70,7 @@ Public Class InvestigationsTests
         Dim program As New ProgramFixture()
         Dim topics As ScreenTopics = ScreenTopics.Listen(program)
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
             Dim ongoing As cVendorInvestigation = vendor.cVendorInvestigationList.Single(Function(i) i.ID = OngoingId)
             Dim completed As cVendorInvestigation = vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId)
@@ -107,7 +107,7 @@ Public Class InvestigationsTests
     Public Sub DeletingAnInvestigationUnlinksItsRisksAndTheSaveRemovesIt()
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
             Dim risk As cVendorRisk = vendor.cVendorRiskList.Single(Function(r) r.VInv_ID.HasValue AndAlso r.VInv_ID.Value = OngoingId)
             Using boxes As New MessageBoxAnswers(DialogResult.Yes)
@@ -128,7 +128,7 @@ Public Class InvestigationsTests
     Public Sub CmpAssessmentIsComputedFromTheRedemptionsCappedAtTheMaximumAndItsBalanceChains()
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
             Invoke(view, "OnEditItemClick")
             Dim investigation As cVendorInvestigation = view.CurrentInvestigation
@@ -175,7 +175,7 @@ Public Class InvestigationsTests
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
         Dim closeEnabled As New List(Of Boolean)
         Dim rowsSeen As Integer = 0
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
             Dim navigator As BindingSource = DirectCast(GetField(view, "bsInvestigation"), BindingSource)
             navigator.Position = navigator.IndexOf(vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId))
@@ -219,7 +219,7 @@ Public Class InvestigationsTests
         Dim program As New ProgramFixture()
         Dim topics As ScreenTopics = ScreenTopics.Listen(program)
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As ComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
             Dim presenter As ComplianceBuyPresenter = DirectCast(GetField(view, "_presenter"), ComplianceBuyPresenter)
             Dim investigation As cVendorInvestigation = vendor.cVendorInvestigationList.Single(Function(i) i.ID = OngoingId)
@@ -256,7 +256,7 @@ Public Class InvestigationsTests
         Dim topics As ScreenTopics = ScreenTopics.Listen(program)
         program.Root.Workspaces.Add(New WindowWorkspace(), "ModalWindows")
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As ComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
             Dim presenter As ComplianceBuyPresenter = DirectCast(GetField(view, "_presenter"), ComplianceBuyPresenter)
             Dim transaction As cVendorInvestFI = DirectCast(view, IComplianceBuy).CurrentTransaction
@@ -290,7 +290,7 @@ Public Class InvestigationsTests
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
         Dim newBuyId As Guid
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As ComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
             Assert.True(GetNavigator(view).NavigatorAddIsEnabled)
             Invoke(GetNavigator(view), "OnAddClick", Nothing, EventArgs.Empty)
@@ -333,7 +333,7 @@ Public Class InvestigationsTests
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
         Dim newAuditId As Guid
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As InventoryAudit = host.Open(Of InventoryAudit)("nodeInventoryAudit", "Inventory Audit")
             Dim food As DataGridView = Find(Of DataGridView)(view, "grdFood")
             ' Begin + invoice - (sold + WIC sold); total cost at the shelf price; WIC cost.
@@ -364,7 +364,7 @@ Public Class InvestigationsTests
     Public Sub TheInventoryAuditIsRefusedWhileTheFoodDataIsNotAvailable()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             ' The module's work item (where its screens are built) holds the food cache not loaded.
             Dim investigation As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
             Dim moduleWorkItem As WorkItem = DirectCast(GetField(investigation, "_presenter"), InvestigationPresenter).WorkItem
@@ -436,52 +436,6 @@ Public Class InvestigationsTests
     End Function
 
     ''' <summary>
-    ''' A window with the shell's "MainWorkspace", where the screens open as the shell opens them
-    ''' from their nodes; Save is the shell's Save command.
-    ''' </summary>
-    Private Class ScreenHost
-        Implements IDisposable
-
-        Private ReadOnly _program As ProgramFixture
-        Private ReadOnly _window As New Form()
-        Private ReadOnly _workspace As New TALMEBEX.Shell.MainWorkspace()
-
-        Public Sub New(ByVal program As ProgramFixture)
-            _program = program
-            _window.Size = New Drawing.Size(1100, 750)
-            _workspace.Dock = DockStyle.Fill
-            _window.Controls.Add(_workspace)
-            program.Root.Workspaces.Add(_workspace, "MainWorkspace")
-            _window.Show()
-        End Sub
-
-        Public Function Open(Of TView As Control)(ByVal nodeName As String, ByVal unitName As String) As TView
-            Dim root As WorkItem = _program.Root
-            root.State("NextUnitOfWork") = "Vendors"
-            root.EventTopics("CloseYourView").Fire(Nothing, New EventArgs(Of Boolean)(True), root, PublicationScope.Global)
-            root.EventTopics(nodeName).Fire(Nothing, New NodeClickEventArgs(New NodeClickInfo(nodeName, unitName)), root, PublicationScope.Global)
-            Application.DoEvents()
-            Return _workspace.Controls.OfType(Of TView)().Single()
-        End Function
-
-        ''' <summary>
-        ''' The shell's Save command; True when the screen saved.
-        ''' </summary>
-        Public Function Save() As Boolean
-            Dim saving As New EventArgs(Of Boolean)(False)
-            _program.Root.EventTopics("Save").Fire(Nothing, saving, _program.Root, PublicationScope.Global)
-            Application.DoEvents()
-            Return saving.Data
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _window.Close()
-            _window.Dispose()
-        End Sub
-
-    End Class
-
-    ''' <summary>
     ''' What the screens send to the shell: message texts and status texts.
     ''' </summary>
     Public Class ScreenTopics
@@ -535,39 +489,6 @@ Public Class InvestigationsTests
                     _action(popup)
                     Return
                 End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-
-    End Class
-
-    ''' <summary>
-    ''' Answers the message boxes shown while it is in use, in order, and keeps their texts.
-    ''' </summary>
-    Private Class MessageBoxAnswers
-        Implements IDisposable
-
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly _answers As Queue(Of DialogResult)
-        Private ReadOnly _timer As New Timer()
-
-        Public Sub New(ByVal ParamArray answers As DialogResult())
-            _answers = New Queue(Of DialogResult)(answers)
-            _timer.Interval = 50
-            AddHandler _timer.Tick, AddressOf OnTick
-            _timer.Start()
-        End Sub
-
-        Private Sub OnTick(ByVal sender As Object, ByVal e As System.EventArgs)
-            For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If Not box.GetType().FullName.Contains("MessageBox") Then Continue For
-                Dim textField As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
-                box.DialogResult = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.Cancel)
             Next
         End Sub
 

@@ -24,8 +24,8 @@ Public Class OperationsTests
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
-            Dim view As Operations = host.Open()
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800))
+            Dim view As Operations = host.Open(Of Operations)("nodeOperations", "Operations")
 
             ' The current record is the newest one, shown in full; being past, it is read-only.
             Assert.Equal(Date.Today.AddDays(-200), view.CurrentOperation.RecordedDt.Date)
@@ -77,8 +77,8 @@ Public Class OperationsTests
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
-            Dim view As Operations = host.Open()
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800))
+            Dim view As Operations = host.Open(Of Operations)("nodeOperations", "Operations")
             NavigatorClick(view, "Add")
             Dim op As cVendorOperations = view.CurrentOperation
             Dim older As cVendorOperations = view.CurrentVendor.cVendorOperationsList(0)
@@ -125,7 +125,7 @@ Public Class OperationsTests
     Public Sub AchDataOfTheOwnerOrTheChainIsShownAndTakenOnlyWhenTheirBankDataIsOnFile()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800))
             program.DataService.GetVendor(FreshWay101)
             Dim view As Operations = AddCompleteRecord(host)
             Dim presenter As OperationsPresenter = PresenterOf(view)
@@ -160,7 +160,7 @@ Public Class OperationsTests
     ''' Opens the screen on the loaded vendor and adds a record with the fields Add leaves empty.
     ''' </summary>
     Private Shared Function AddCompleteRecord(ByVal host As ScreenHost) As Operations
-        Dim view As Operations = host.Open()
+        Dim view As Operations = host.Open(Of Operations)("nodeOperations", "Operations")
         NavigatorClick(view, "Add")
         Enter(Find(Of WICComboBox)(view, "cboFoodDelivery"), "EBT ")
         Enter(Find(Of WICComboBox)(view, "cboRetailCategory"), "SUPR")
@@ -245,41 +245,6 @@ Public Class OperationsTests
     End Function
 
     ''' <summary>
-    ''' A window holding the shell's main workspace; Open publishes the node's topic as a click does.
-    ''' </summary>
-    Private Class ScreenHost
-        Implements IDisposable
-
-        Private ReadOnly _program As ProgramFixture
-        Private ReadOnly _window As New Form()
-        Private ReadOnly _workspace As New TALMEBEX.Shell.MainWorkspace()
-
-        Public Sub New(ByVal program As ProgramFixture)
-            _program = program
-            _window.Size = New Drawing.Size(1100, 800)
-            _workspace.Dock = DockStyle.Fill
-            _window.Controls.Add(_workspace)
-            program.Root.Workspaces.Add(_workspace, "MainWorkspace")
-            _window.Show()
-        End Sub
-
-        Public Function Open() As Operations
-            Dim root As WorkItem = _program.Root
-            root.State("NextUnitOfWork") = "Vendors"
-            root.EventTopics("CloseYourView").Fire(Nothing, New EventArgs(Of Boolean)(True), root, PublicationScope.Global)
-            root.EventTopics("nodeOperations").Fire(Nothing, New NodeClickEventArgs(New NodeClickInfo("nodeOperations", "Operations")), root, PublicationScope.Global)
-            Application.DoEvents()
-            Return _workspace.Controls.OfType(Of Operations)().Single()
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _window.Close()
-            _window.Dispose()
-        End Sub
-
-    End Class
-
-    ''' <summary>
     ''' The messages the screen sends to the shell's message list.
     ''' </summary>
     Public Class ShellTopics
@@ -295,40 +260,6 @@ Public Class OperationsTests
         <EventSubscription("ShowMessages")> _
         Public Sub OnShowMessages(ByVal sender As Object, ByVal e As EventArgs(Of ClientList(Of cErrorMessage)))
             Messages = e.Data
-        End Sub
-
-    End Class
-
-    ''' <summary>
-    ''' Answers the message boxes shown while it is in use, in order, and keeps their texts.
-    ''' </summary>
-    Private Class MessageBoxAnswers
-        Implements IDisposable
-
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly _answers As Queue(Of DialogResult)
-        Private ReadOnly _timer As New Timer()
-
-        Public Sub New(ByVal ParamArray answers As DialogResult())
-            _answers = New Queue(Of DialogResult)(answers)
-            _timer.Interval = 50
-            AddHandler _timer.Tick, AddressOf OnTick
-            _timer.Start()
-        End Sub
-
-        Private Sub OnTick(ByVal sender As Object, ByVal e As System.EventArgs)
-            For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If Not box.GetType().FullName.Contains("MessageBox") Then Continue For
-                ' Mono's message box keeps its text in this field.
-                Dim textField As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
-                box.DialogResult = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.Cancel)
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
         End Sub
 
     End Class

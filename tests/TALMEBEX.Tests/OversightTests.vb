@@ -33,7 +33,7 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As Collections = host.Open(Of Collections)("nodeCollections", "Collections")
             Dim entries As BindingSource = view.NavigatorControl.BindingSource
             Assert.Equal(2, entries.Count)
@@ -57,7 +57,7 @@ Public Class OversightTests
             Assert.True(Save(program))
             Assert.Equal(130D, StoredVendor(program).Vendor798IncomeTrackingList.Single(Function(c) c.ID = stored.ID).Amount)
 
-            Using boxes As New Modals(DialogResult.Yes)
+            Using boxes As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.Yes)
                 NavigatorClick(view, "Delete")
                 Assert.Equal("Are you sure you want to delete this Vendor Collections?", boxes.Texts.Single())
             End Using
@@ -71,7 +71,7 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As Risk = host.Open(Of Risk)("nodeRisk", "Risk")
             Dim grid As WICDataGridView = Find(Of WICDataGridView)(view, "grdRisk")
             Assert.Equal(2, grid.Rows.Count)
@@ -98,7 +98,7 @@ Public Class OversightTests
             Assert.Equal(RepeatedComplaints, stored.VRT_ID)
 
             grid.CurrentCell = grid.Rows(Enumerable.Range(0, grid.Rows.Count).Single(Function(i) RiskOf(grid, i).ID = added.ID)).Cells(0)
-            Using boxes As New Modals(DialogResult.Yes)
+            Using boxes As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.Yes)
                 Click(view, "btnRemoveRisk")
                 Assert.Equal("Are you sure you want to delete this Risk?", boxes.Texts.Single())
             End Using
@@ -112,7 +112,7 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As Feedback = host.Open(Of Feedback)("nodeFeedback", "Feedback")
             Dim records As BindingSource = view.NavigatorControl.BindingSource
             Assert.Equal(1, records.Count)
@@ -146,7 +146,7 @@ Public Class OversightTests
             Assert.Equal(5S, stored.VendorFeedbackViolationList.Single().SanctionPts)
             Assert.Equal("WARN", stored.VendorFeedbackActionList.Single().ActionCd.Trim())
 
-            Using boxes As New Modals(DialogResult.Yes)
+            Using boxes As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.Yes)
                 NavigatorClick(view, "Delete")
                 Assert.Equal("Are you sure you want to delete this Vendor Feedback?", boxes.Texts.Single())
             End Using
@@ -160,7 +160,7 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
             Dim visits As BindingSource = view.NavigatorControl.BindingSource
             Assert.Equal(1, visits.Count)
@@ -196,7 +196,7 @@ Public Class OversightTests
             Dim lookedUp As cRoutineMonitoringBuyTransaction = TransactionOf(transactions, transactions.CurrentRow.Index)
             lookedUp.DisplayPAN = "6010560000000002"
             lookedUp.DisplayDate = Date.Today.AddDays(-13)
-            Using modals As New Modals(DialogResult.OK,
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK,
                 Sub(popup)
                     Assert.Equal(1, Find(Of DataGridView)(popup, "grdD4").Rows.Count)
                     Click(popup, "btnSelect")
@@ -244,7 +244,7 @@ Public Class OversightTests
             ' A transaction is removed, after a confirmation.
             NavigatorClick(view, "Edit")
             transactions.CurrentCell = transactions.Rows(0).Cells("colPan")
-            Using boxes As New Modals(DialogResult.Yes)
+            Using boxes As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.Yes)
                 Click(view, "btnRemoveTransaction")
                 Assert.Equal("Are you sure you want to delete this Buy Transaction?", boxes.Texts.Single())
             End Using
@@ -257,11 +257,11 @@ Public Class OversightTests
     Public Sub FoodWaiverLinkShowsTheVendorsWaiversEditableOnlyWhileTheVisitIsEdited()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
             Assert.True(Find(Of GroupBox)(view, "grpLink").Visible)
 
-            Using modals As New Modals(DialogResult.OK,
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK,
                 Sub(popup)
                     Dim waivers As DataGridView = Find(Of DataGridView)(popup, "grdFoodWaiver")
                     Assert.Equal("Minimum stock of soy beverage waived during remodel", waivers.Rows.Cast(Of DataGridViewRow)().Single().Cells("colComment").Value)
@@ -275,7 +275,7 @@ Public Class OversightTests
 
             NavigatorClick(view, "Edit")
             Dim added As cFoodWaiver = Nothing
-            Using modals As New Modals(DialogResult.OK,
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK,
                 Sub(popup)
                     Dim waivers As DataGridView = Find(Of DataGridView)(popup, "grdFoodWaiver")
                     Assert.False(waivers.ReadOnly)
@@ -308,7 +308,7 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As Collections = host.Open(Of Collections)("nodeCollections", "Collections")
             Dim entry As cVendor798IncomeTracking = DirectCast(view.NavigatorControl.BindingSource.Current, cVendor798IncomeTracking)
             Assert.Equal("Overcharge claim", entry.Description)
@@ -327,7 +327,7 @@ Public Class OversightTests
             Assert.Equal(New String() {"Received Amount is required when Received Date is entered."}, Texts(topics))
             Assert.Equal("*Received Amount", Find(Of Label)(view, "lblReceivedAmount").Text)
             Assert.Equal("Received Date", Find(Of Label)(view, "lblReceivedDate").Text)
-            Using boxes As New Modals(DialogResult.OK)
+            Using boxes As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK)
                 Assert.False(Save(program))
                 Assert.Contains("Received Amount is required when Received Date is entered.", boxes.Texts.Single())
             End Using
@@ -339,7 +339,7 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
             NavigatorClick(view, "Edit")
             Dim violations As WICDataGridView = Find(Of WICDataGridView)(view, "grdViolation")
@@ -370,7 +370,7 @@ Public Class OversightTests
             Revalidate(actions, 0)
             Assert.Equal(New String() {"Actual End Date must be on or after Start Date."}, Texts(topics))
             Assert.False(view.NavigatorControl.EnableNavigation)
-            Using boxes As New Modals(DialogResult.OK)
+            Using boxes As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK)
                 Assert.False(Save(program))
                 Assert.Contains("Actual End Date must be on or after Start Date.", boxes.Texts.Single())
             End Using
@@ -382,7 +382,7 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
         program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
             NavigatorClick(view, "Edit")
             Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
@@ -393,7 +393,7 @@ Public Class OversightTests
             Dim transaction As cRoutineMonitoringBuyTransaction = TransactionOf(transactions, row)
             transaction.DisplayPAN = "6010560000000002"
             transaction.DisplayDate = Date.Today.AddDays(-100)
-            Using modals As New Modals(DialogResult.OK)
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK)
                 ClickCell(transactions, "colD4Link", row)
                 modals.Check()
             End Using
@@ -403,7 +403,7 @@ Public Class OversightTests
             ' A D4 without E2 lines: no popup either.
             Dim seeded As cRoutineMonitoringBuyTransaction = TransactionOf(transactions, 0)
             seeded.ARFD4.cARFE2List.Clear()
-            Using modals As New Modals(DialogResult.OK)
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK)
                 ClickCell(transactions, "colE2Link", 0)
                 modals.Check()
             End Using
@@ -520,43 +520,6 @@ Public Class OversightTests
     End Function
 
     ''' <summary>
-    ''' A window holding the shell's main workspace, and the popups' "ModalWindows"; Open publishes
-    ''' the node's topic as a click does.
-    ''' </summary>
-    Private Class ScreenHost
-        Implements IDisposable
-
-        Private ReadOnly _program As ProgramFixture
-        Private ReadOnly _window As New Form()
-        Private ReadOnly _workspace As New TALMEBEX.Shell.MainWorkspace()
-
-        Public Sub New(ByVal program As ProgramFixture)
-            _program = program
-            _window.Size = New Drawing.Size(1100, 800)
-            _workspace.Dock = DockStyle.Fill
-            _window.Controls.Add(_workspace)
-            program.Root.Workspaces.Add(_workspace, "MainWorkspace")
-            program.Root.Workspaces.Add(New WindowWorkspace(), "ModalWindows")
-            _window.Show()
-        End Sub
-
-        Public Function Open(Of TView As Control)(ByVal nodeName As String, ByVal unitName As String) As TView
-            Dim root As WorkItem = _program.Root
-            root.State("NextUnitOfWork") = "Vendors"
-            root.EventTopics("CloseYourView").Fire(Nothing, New EventArgs(Of Boolean)(True), root, PublicationScope.Global)
-            root.EventTopics(nodeName).Fire(Nothing, New NodeClickEventArgs(New NodeClickInfo(nodeName, unitName)), root, PublicationScope.Global)
-            Application.DoEvents()
-            Return _workspace.Controls.OfType(Of TView)().Single()
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _window.Close()
-            _window.Dispose()
-        End Sub
-
-    End Class
-
-    ''' <summary>
     ''' The messages the screens send to the shell's message list.
     ''' </summary>
     Public Class ShellTopics
@@ -572,69 +535,6 @@ Public Class OversightTests
         <EventSubscription("ShowMessages")> _
         Public Sub OnShowMessages(ByVal sender As Object, ByVal e As EventArgs(Of ClientList(Of cErrorMessage)))
             Messages = e.Data
-        End Sub
-
-    End Class
-
-    ''' <summary>
-    ''' Works the modal windows shown while it is in use: message boxes get the answer given and
-    ''' their texts are kept; each popup gets the next step, which must close it. A step that fails
-    ''' closes its popup and Check rethrows the failure.
-    ''' </summary>
-    Private Class Modals
-        Implements IDisposable
-
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly _answer As DialogResult
-        Private ReadOnly _steps As Queue(Of Action(Of Form))
-        Private ReadOnly _worked As New List(Of Form)
-        Private ReadOnly _timer As New Timer()
-        Private _failure As Exception
-
-        Public Sub New(ByVal answer As DialogResult, ByVal ParamArray steps As Action(Of Form)())
-            _answer = answer
-            _steps = New Queue(Of Action(Of Form))(steps)
-            _timer.Interval = 50
-            AddHandler _timer.Tick, AddressOf OnTick
-            _timer.Start()
-        End Sub
-
-        Private Sub OnTick(ByVal sender As Object, ByVal e As System.EventArgs)
-            For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If window.GetType().FullName.Contains("MessageBox") Then
-                    ' Mono's message box keeps its text in this field.
-                    Dim textField As FieldInfo = window.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                    Texts.Add(If(textField Is Nothing, window.Text, CStr(textField.GetValue(window))))
-                    window.DialogResult = _answer
-                    Continue For
-                End If
-                Dim popup As Form = window.Controls.OfType(Of BaseClass_Simple_Popup)().FirstOrDefault()
-                If popup Is Nothing OrElse _worked.Contains(popup) Then Continue For
-                _worked.Add(popup)
-                _timer.Stop()
-                Try
-                    If _steps.Count = 0 Then Throw New InvalidOperationException("A popup more than the steps given was shown.")
-                    _steps.Dequeue()(popup)
-                Catch ex As Exception
-                    If _failure Is Nothing Then _failure = ex
-                    If Not popup.IsDisposed Then window.Close()
-                Finally
-                    _timer.Start()
-                End Try
-            Next
-        End Sub
-
-        ''' <summary>
-        ''' Rethrows the first failure of a step, and fails when a step was left unused.
-        ''' </summary>
-        Public Sub Check()
-            If _failure IsNot Nothing Then Throw New Exception("A popup step failed: " & _failure.Message, _failure)
-            Assert.Empty(_steps)
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
         End Sub
 
     End Class

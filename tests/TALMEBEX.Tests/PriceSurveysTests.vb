@@ -562,39 +562,6 @@ Public Class PriceSurveysTests
     End Class
 
     ''' <summary>
-    ''' Answers the message boxes shown while it is in use, in order, and keeps their texts.
-    ''' </summary>
-    Private NotInheritable Class MessageBoxAnswers
-        Implements IDisposable
-
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly _answers As Queue(Of DialogResult)
-        Private ReadOnly _timer As New Timer()
-
-        Public Sub New(ByVal ParamArray answers As DialogResult())
-            _answers = New Queue(Of DialogResult)(answers)
-            _timer.Interval = 50
-            AddHandler _timer.Tick, AddressOf OnTick
-            _timer.Start()
-        End Sub
-
-        Private Sub OnTick(ByVal sender As Object, ByVal e As EventArgs)
-            For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If Not box.GetType().FullName.Contains("MessageBox") Then Continue For
-                Dim textField As Reflection.FieldInfo = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
-                box.DialogResult = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.Cancel)
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-
-    End Class
-
-    ''' <summary>
     ''' Works the popup window the screen opens (a modal dialog) once it is shown.
     ''' </summary>
     Private NotInheritable Class PopupActor

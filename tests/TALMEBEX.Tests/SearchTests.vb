@@ -24,7 +24,7 @@ Public Class SearchTests
     Public Sub SearchFindsTheVendorsAndOpensTheChosenOneOrItsRSR()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
             Dim view As Basic = host.Open(Of Basic)("nodeVendorSearch", "Vendor Search")
             Dim grid As DataGridView = Find(Of DataGridView)(view, "grdSearchResults")
             Dim criteria As Criteria = program.Root.Services.Get(Of Criteria)(True)
@@ -59,7 +59,7 @@ Public Class SearchTests
     Public Sub SearchRefusesUnpairedStatusAndAsOfDateAndEmptyCriteriaAndReportsNoMatch()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
             Dim view As Basic = host.Open(Of Basic)("nodeVendorSearch", "Vendor Search")
             Dim grid As DataGridView = Find(Of DataGridView)(view, "grdSearchResults")
             Dim status As WICCheckBoxComboBox = Find(Of WICCheckBoxComboBox)(view, "cboStatus")
@@ -97,7 +97,7 @@ Public Class SearchTests
     Public Sub HeaderClicksSortTheSearchAndTheSortIsKeptWhenTheScreenIsOpenedAgain()
         Dim program As New ProgramFixture()
         ShellTopics.Listen(program)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
             Dim view As Basic = host.Open(Of Basic)("nodeVendorSearch", "Vendor Search")
             Dim grid As DataGridView = Find(Of DataGridView)(view, "grdSearchResults")
             Click(view, "btnSearch")
@@ -122,7 +122,7 @@ Public Class SearchTests
     Public Sub ListAndStateListRequestTheirReportsWithTheSearchCriteria()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
             Dim view As Basic = host.Open(Of Basic)("nodeVendorSearch", "Vendor Search")
             Enter(Find(Of TextBox)(view, "txtCity"), "Newark")
             Click(view, "btnSearch")
@@ -142,7 +142,7 @@ Public Class SearchTests
     Public Sub VendorListShowsTheActiveVendorsAndOpensOneByLinkOrTypedNumber()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
             Dim view As VendorList = host.Open(Of VendorList)("nodeVendorList", "VM Store List")
             Dim grid As DataGridView = Find(Of DataGridView)(view, "grdSearchResults")
             WaitFor(Function() grid.Rows.Count > 0)
@@ -165,7 +165,7 @@ Public Class SearchTests
 
             ' A vendor that is not active is not opened.
             Find(Of TextBox)(view, "txtVendorID").Text = "10005"
-            Using boxes As New MessageBoxCloser()
+            Using boxes As MessageBoxAnswers = MessageBoxAnswers.Always(DialogResult.OK)
                 Click(view, "btnLoad")
                 Assert.Equal(New String() {"Vendor does not exist"}, boxes.Texts.ToArray())
             End Using
@@ -177,7 +177,7 @@ Public Class SearchTests
     Public Sub AlertsShowTheServersTotalsAndAlertsAndOpenTheAlertedVendor()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
             Dim view As Alerts = host.Open(Of Alerts)("nodeAlerts", "Alerts")
             Dim totals As DataTable = DirectCast(Find(Of DataGridView)(view, "grdFederalFiscalYearTotals").DataSource, DataTable)
             Assert.Equal(New String() {"Active Vendors On October 1st : ", "Routine Monitoring : ", "Closed Investigations/Audits : ",
@@ -203,7 +203,7 @@ Public Class SearchTests
     Public Sub EachAlertOpensItsVendorAndTheScreenOfItsRecord()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)
-        Using host As New ScreenHost(program)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
             Dim view As Alerts = host.Open(Of Alerts)("nodeAlerts", "Alerts")
             Dim data = program.DataService
             ' The node of each alert type and the data module's id the alert sets (Nothing for none).
@@ -331,46 +331,6 @@ Public Class SearchTests
     End Sub
 
     ''' <summary>
-    ''' A window with the shell's "MainWorkspace", where the screens open as the shell opens them
-    ''' from their nodes.
-    ''' </summary>
-    Private Class ScreenHost
-        Implements IDisposable
-
-        Private ReadOnly _program As ProgramFixture
-        Private ReadOnly _window As New Form()
-        Private ReadOnly _workspace As New TALMEBEX.Shell.MainWorkspace()
-
-        Public Sub New(ByVal program As ProgramFixture)
-            _program = program
-            _window.Size = New Drawing.Size(1000, 700)
-            _workspace.Dock = DockStyle.Fill
-            _window.Controls.Add(_workspace)
-            program.Root.Workspaces.Add(_workspace, "MainWorkspace")
-            _window.Show()
-        End Sub
-
-        ''' <summary>
-        ''' Closes the screen shown (as the shell does before opening another) and publishes the
-        ''' node's topic.
-        ''' </summary>
-        Public Function Open(Of TView As Control)(ByVal nodeName As String, ByVal unitName As String) As TView
-            Dim root As WorkItem = _program.Root
-            root.State("NextUnitOfWork") = nodeName
-            root.EventTopics("CloseYourView").Fire(Nothing, New EventArgs(Of Boolean)(True), root, PublicationScope.Global)
-            root.EventTopics(nodeName).Fire(Nothing, New NodeClickEventArgs(New NodeClickInfo(nodeName, unitName)), root, PublicationScope.Global)
-            Application.DoEvents()
-            Return _workspace.Controls.OfType(Of TView)().Single()
-        End Function
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _window.Close()
-            _window.Dispose()
-        End Sub
-
-    End Class
-
-    ''' <summary>
     ''' What the screens send to the shell: jumps, messages and status texts.
     ''' </summary>
     Public Class ShellTopics
@@ -398,38 +358,6 @@ Public Class SearchTests
         <EventSubscription("StatusUpdate")> _
         Public Sub OnStatusUpdate(ByVal sender As Object, ByVal e As EventArgs(Of String))
             Status.Add(e.Data)
-        End Sub
-
-    End Class
-
-    ''' <summary>
-    ''' Closes the message boxes shown while it is in use and keeps their texts.
-    ''' </summary>
-    Private Class MessageBoxCloser
-        Implements IDisposable
-
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly _timer As New Timer()
-
-        Public Sub New()
-            _timer.Interval = 50
-            AddHandler _timer.Tick, AddressOf OnTick
-            _timer.Start()
-        End Sub
-
-        Private Sub OnTick(ByVal sender As Object, ByVal e As System.EventArgs)
-            For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If Not box.GetType().FullName.Contains("MessageBox") Then Continue For
-                ' Mono's message box keeps its text in this field.
-                Dim textField As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
-                box.DialogResult = DialogResult.OK
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
         End Sub
 
     End Class

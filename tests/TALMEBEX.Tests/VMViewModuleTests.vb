@@ -68,24 +68,6 @@ Public Class VMViewModuleTests
 
 #Region "Helpers"
 
-    Private Shared Function StartShell(ByVal root As WorkItem) As TALMEBEX.Shell.ShellForm
-        Dim shell As TALMEBEX.Shell.ShellForm = TALMEBEX.Shell.Program.Start(root)
-        shell.Show()
-        Application.DoEvents()
-        Return shell
-    End Function
-
-    ''' <summary>
-    ''' Clicks the node of a screen and returns the screen the shell then shows.
-    ''' </summary>
-    Private Shared Function Open(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal nodeName As String) As Form
-        Dim tree As TreeView = Find(Of TreeView)(shell, "tvNavigation")
-        Dim node As TreeNode = tree.Nodes.Find(nodeName, True)(0)
-        shell.OpenNode(node, New NodeClickInfo(node.Name, CStr(node.Tag)))
-        Application.DoEvents()
-        Return DirectCast(shell.MainWorkspace.Controls(0), Form)
-    End Function
-
     Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return DirectCast(parent.Controls.Find(name, True)(0), T)
     End Function
@@ -105,41 +87,6 @@ Public Class VMViewModuleTests
         Next
         Application.DoEvents()
     End Sub
-
-    ''' <summary>
-    ''' Answers the message boxes shown while it is in use, in order, and keeps their texts. A box
-    ''' beyond the answers given is cancelled.
-    ''' </summary>
-    Private Class MessageBoxAnswers
-        Implements IDisposable
-
-        Public ReadOnly Texts As New List(Of String)
-        Private ReadOnly _answers As Queue(Of DialogResult)
-        Private ReadOnly _timer As New Timer()
-
-        Public Sub New(ByVal ParamArray answers As DialogResult())
-            _answers = New Queue(Of DialogResult)(answers)
-            _timer.Interval = 50
-            AddHandler _timer.Tick, AddressOf OnTick
-            _timer.Start()
-        End Sub
-
-        Private Sub OnTick(ByVal sender As Object, ByVal e As System.EventArgs)
-            For Each box As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If Not box.GetType().FullName.Contains("MessageBox") Then Continue For
-                ' Mono's message box keeps its text in this field.
-                Dim textField As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
-                box.DialogResult = If(_answers.Count > 0, _answers.Dequeue(), DialogResult.Cancel)
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-
-    End Class
 
 #End Region
 
