@@ -42,10 +42,10 @@ Namespace VendorManagementController.Interface.BusinessEntities
     End Class
 
     ''' <summary>
-    ''' A chain of stores, with the ACH account, contacts and addresses its vendors may use.
+    ''' A chain or an owner of vendors, with the ACH account its vendors may use.
     ''' </summary>
     <Serializable()> _
-    Public Class cVendorChainReadOnly
+    Public MustInherit Class cAchHolderReadOnly
 
         Private _id As Guid
         Private _name As String
@@ -54,8 +54,6 @@ Namespace VendorManagementController.Interface.BusinessEntities
         Private _achRoutingNumber As String
         Private _achAccountNumber As String
         Private _achAcctTypeCd As String
-        Private _cChainContactReadOnlyList As New ClientList(Of cChainContactReadOnly)
-        Private _cChainAddressReadOnlyList As New ClientList(Of cChainAddressReadOnly)
 
         Public Property ID() As Guid
             Get
@@ -76,7 +74,7 @@ Namespace VendorManagementController.Interface.BusinessEntities
         End Property
 
         ''' <summary>
-        ''' Chain status (code table 113): "A" active.
+        ''' "A" active (a chain's status is code table 113); any other status is deactivated.
         ''' </summary>
         Public Property Status() As String
             Get
@@ -125,6 +123,18 @@ Namespace VendorManagementController.Interface.BusinessEntities
                 _achAcctTypeCd = value
             End Set
         End Property
+
+    End Class
+
+    ''' <summary>
+    ''' A chain of stores, with the ACH account, contacts and addresses its vendors may use.
+    ''' </summary>
+    <Serializable()> _
+    Public Class cVendorChainReadOnly
+        Inherits cAchHolderReadOnly
+
+        Private _cChainContactReadOnlyList As New ClientList(Of cChainContactReadOnly)
+        Private _cChainAddressReadOnlyList As New ClientList(Of cChainAddressReadOnly)
 
         Public Property cChainContactReadOnlyList() As ClientList(Of cChainContactReadOnly)
             Get
@@ -151,85 +161,10 @@ Namespace VendorManagementController.Interface.BusinessEntities
     ''' </summary>
     <Serializable()> _
     Public Class cVendorOwnerReadOnly
+        Inherits cAchHolderReadOnly
 
-        Private _id As Guid
-        Private _name As String
-        Private _status As String
-        Private _achBankName As String
-        Private _achRoutingNumber As String
-        Private _achAccountNumber As String
-        Private _achAcctTypeCd As String
         Private _cOwnerContactReadOnlyList As New ClientList(Of cOwnerContactReadOnly)
         Private _cOwnerAddressReadOnlyList As New ClientList(Of cOwnerAddressReadOnly)
-
-        Public Property ID() As Guid
-            Get
-                Return _id
-            End Get
-            Set(ByVal value As Guid)
-                _id = value
-            End Set
-        End Property
-
-        Public Property Name() As String
-            Get
-                Return _name
-            End Get
-            Set(ByVal value As String)
-                _name = value
-            End Set
-        End Property
-
-        ''' <summary>
-        ''' "A" active; any other status is a deactivated owner.
-        ''' </summary>
-        Public Property Status() As String
-            Get
-                Return _status
-            End Get
-            Set(ByVal value As String)
-                _status = value
-            End Set
-        End Property
-
-        Public Property ACHBankName() As String
-            Get
-                Return _achBankName
-            End Get
-            Set(ByVal value As String)
-                _achBankName = value
-            End Set
-        End Property
-
-        Public Property ACHRoutingNumber() As String
-            Get
-                Return _achRoutingNumber
-            End Get
-            Set(ByVal value As String)
-                _achRoutingNumber = value
-            End Set
-        End Property
-
-        Public Property ACHAccountNumber() As String
-            Get
-                Return _achAccountNumber
-            End Get
-            Set(ByVal value As String)
-                _achAccountNumber = value
-            End Set
-        End Property
-
-        ''' <summary>
-        ''' Bank account type (code table 196).
-        ''' </summary>
-        Public Property ACHAcctTypeCd() As String
-            Get
-                Return _achAcctTypeCd
-            End Get
-            Set(ByVal value As String)
-                _achAcctTypeCd = value
-            End Set
-        End Property
 
         Public Property cOwnerContactReadOnlyList() As ClientList(Of cOwnerContactReadOnly)
             Get

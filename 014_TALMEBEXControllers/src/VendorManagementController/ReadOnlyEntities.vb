@@ -195,10 +195,10 @@ Namespace VendorManagementController.Interface.BusinessEntities
     End Class
 
     ''' <summary>
-    ''' A contact person of a chain.
+    ''' A contact person of a chain or an owner.
     ''' </summary>
     <Serializable()> _
-    Public Class cChainContactReadOnly
+    Public MustInherit Class cContactReadOnly
 
         Private _firstName As String
         Private _lastName As String
@@ -247,55 +247,19 @@ Namespace VendorManagementController.Interface.BusinessEntities
     End Class
 
     ''' <summary>
+    ''' A contact person of a chain.
+    ''' </summary>
+    <Serializable()> _
+    Public Class cChainContactReadOnly
+        Inherits cContactReadOnly
+    End Class
+
+    ''' <summary>
     ''' A contact person of an owner.
     ''' </summary>
     <Serializable()> _
     Public Class cOwnerContactReadOnly
-
-        Private _firstName As String
-        Private _lastName As String
-        Private _contactTypeCd As String
-        Private _addressTypeCd As String
-
-        Public Property FirstName() As String
-            Get
-                Return _firstName
-            End Get
-            Set(ByVal value As String)
-                _firstName = value
-            End Set
-        End Property
-
-        Public Property LastName() As String
-            Get
-                Return _lastName
-            End Get
-            Set(ByVal value As String)
-                _lastName = value
-            End Set
-        End Property
-
-        Public Property ContactTypeCd() As String
-            Get
-                Return _contactTypeCd
-            End Get
-            Set(ByVal value As String)
-                _contactTypeCd = value
-            End Set
-        End Property
-
-        ''' <summary>
-        ''' The type of the owner address the contact is reached at.
-        ''' </summary>
-        Public Property AddressTypeCd() As String
-            Get
-                Return _addressTypeCd
-            End Get
-            Set(ByVal value As String)
-                _addressTypeCd = value
-            End Set
-        End Property
-
+        Inherits cContactReadOnly
     End Class
 
     ''' <summary>
@@ -328,10 +292,10 @@ Namespace VendorManagementController.Interface.BusinessEntities
     End Class
 
     ''' <summary>
-    ''' An address of a chain.
+    ''' An address of a chain or an owner, as the vendor screens show it.
     ''' </summary>
     <Serializable()> _
-    Public Class cChainAddressReadOnly
+    Public MustInherit Class cAddressReadOnly
 
         Private _addressTypeCd As String
         Private _streetAddrLine1 As String
@@ -447,122 +411,19 @@ Namespace VendorManagementController.Interface.BusinessEntities
     End Class
 
     ''' <summary>
+    ''' An address of a chain.
+    ''' </summary>
+    <Serializable()> _
+    Public Class cChainAddressReadOnly
+        Inherits cAddressReadOnly
+    End Class
+
+    ''' <summary>
     ''' An address of an owner.
     ''' </summary>
     <Serializable()> _
     Public Class cOwnerAddressReadOnly
-
-        Private _addressTypeCd As String
-        Private _streetAddrLine1 As String
-        Private _streetAddrLine2 As String
-        Private _location As String
-        Private _suite As String
-        Private _pOBox As String
-        Private _city As String
-        Private _state As String
-        Private _zipCode As String
-        Private _zipPlus4 As String
-        Private _countyNm As String
-
-        Public Property AddressTypeCd() As String
-            Get
-                Return _addressTypeCd
-            End Get
-            Set(ByVal value As String)
-                _addressTypeCd = value
-            End Set
-        End Property
-
-        Public Property StreetAddrLine1() As String
-            Get
-                Return _streetAddrLine1
-            End Get
-            Set(ByVal value As String)
-                _streetAddrLine1 = value
-            End Set
-        End Property
-
-        Public Property StreetAddrLine2() As String
-            Get
-                Return _streetAddrLine2
-            End Get
-            Set(ByVal value As String)
-                _streetAddrLine2 = value
-            End Set
-        End Property
-
-        Public Property Location() As String
-            Get
-                Return _location
-            End Get
-            Set(ByVal value As String)
-                _location = value
-            End Set
-        End Property
-
-        Public Property Suite() As String
-            Get
-                Return _suite
-            End Get
-            Set(ByVal value As String)
-                _suite = value
-            End Set
-        End Property
-
-        Public Property POBox() As String
-            Get
-                Return _pOBox
-            End Get
-            Set(ByVal value As String)
-                _pOBox = value
-            End Set
-        End Property
-
-        Public Property City() As String
-            Get
-                Return _city
-            End Get
-            Set(ByVal value As String)
-                _city = value
-            End Set
-        End Property
-
-        Public Property State() As String
-            Get
-                Return _state
-            End Get
-            Set(ByVal value As String)
-                _state = value
-            End Set
-        End Property
-
-        Public Property ZipCode() As String
-            Get
-                Return _zipCode
-            End Get
-            Set(ByVal value As String)
-                _zipCode = value
-            End Set
-        End Property
-
-        Public Property ZipPlus4() As String
-            Get
-                Return _zipPlus4
-            End Get
-            Set(ByVal value As String)
-                _zipPlus4 = value
-            End Set
-        End Property
-
-        Public Property CountyNm() As String
-            Get
-                Return _countyNm
-            End Get
-            Set(ByVal value As String)
-                _countyNm = value
-            End Set
-        End Property
-
+        Inherits cAddressReadOnly
     End Class
 
 End Namespace
