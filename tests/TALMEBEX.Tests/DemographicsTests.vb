@@ -22,6 +22,10 @@ Public Class DemographicsTests
     Private Shared ReadOnly FreshWay101 As New Guid("82000000-0000-0000-0000-000000000001")
     Private Shared ReadOnly KentCountyWic As New Guid("10000000-0000-0000-0000-000000000001")
     Private Shared ReadOnly CornerPantryOwner As New Guid("81000000-0000-0000-0000-000000000002")
+    Private Shared ReadOnly FreshWay102 As New Guid("82000000-0000-0000-0000-000000000002")
+    Private Shared ReadOnly SunriseGrocery As New Guid("82000000-0000-0000-0000-000000000004")
+    Private Shared ReadOnly NewCastleCountyWic As New Guid("10000000-0000-0000-0000-000000000002")
+    Private Shared ReadOnly SussexCountyWic As New Guid("10000000-0000-0000-0000-000000000003")
 
     <Fact>
     Public Sub DemographicsOfALoadedVendorAreEditedAndSavedWithTheirAddressesAndContacts()
@@ -180,6 +184,59 @@ Public Class DemographicsTests
         Dim row As DataGridViewRow = Find(Of DataGridView)(search, "grdSearchResults").Rows.Cast(Of DataGridViewRow)().Single()
         Assert.Equal("Test Mart", row.Cells("grdVendorName").Value)
         Assert.Equal("Camden", row.Cells("grdCity").Value)
+        shell.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingTheLocalAgencyOfANewVendorFillsInThatAgencysCoordinator()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Open(Of Form)(shell, "nodeVendorSearch")
+        ToolBarItem(shell, "tsbNewVendor").PerformClick()
+        Application.DoEvents()
+        Dim view = shell.MainWorkspace.Controls.OfType(Of DemographicsView)().Single()
+        Dim agency = Find(Of WICComboBox)(view, "cboLocalAgency")
+
+        ' Picked as the user does, in the box, which is not left in between.
+        agency.Focus()
+        agency.SelectedValue = KentCountyWic
+        Application.DoEvents()
+        Assert.Equal("Dana Whitfield", Find(Of TextBox)(view, "txtRetailCoordinator").Text)
+        agency.SelectedValue = NewCastleCountyWic
+        Application.DoEvents()
+        Assert.Equal("Luis Romero", Find(Of TextBox)(view, "txtRetailCoordinator").Text)
+        Assert.Equal(NewCastleCountyWic, view.CurrentVendor.LA_ID)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AVendorOfAnAgencyOfAnotherUserShowsItsAgencyWhichIsKeptWhenSaved()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(SunriseGrocery)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Dim agency = Find(Of WICComboBox)(view, "cboLocalAgency")
+        Assert.Equal(SussexCountyWic, agency.SelectedValue)
+        Assert.Equal("03 - Sussex County WIC", agency.Text)
+
+        Enter(view, "txtVendorAliasName", "Sunrise Georgetown")
+        Assert.Equal(SussexCountyWic, agency.SelectedValue)
+        Assert.True(Save(root))
+        Assert.Equal(SussexCountyWic, Server(root).GetVendor(SunriseGrocery).VendorList(0).LA_ID)
+        shell.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Vendor10002ShowsTheStateAndCountyOfItsZipCode()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay102)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Assert.Equal("19803", view.CurrentAddress.ZipCode)
+        Assert.Equal("Delaware", Find(Of WICComboBox)(view, "cboState").Text)
+        Assert.Equal("New Castle", Find(Of WICComboBox)(view, "cboCounty").Text)
         shell.Close()
     End Sub
 

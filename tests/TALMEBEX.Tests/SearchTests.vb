@@ -174,6 +174,23 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub VendorListShowsEachVendorsRSRLinkWhichOpensItsRSR()
+        Dim program As New ProgramFixture()
+        Dim topics As ShellTopics = ShellTopics.Listen(program)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
+            Dim view As VendorList = host.Open(Of VendorList)("nodeVendorList", "VM Store List")
+            Dim grid As DataGridView = Find(Of DataGridView)(view, "grdSearchResults")
+            WaitFor(Function() grid.Rows.Count > 0)
+            Assert.True(grid.Columns("colRSR").Visible)
+            Assert.Equal(New String() {"RSR", "RSR", "RSR"}, grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("colRSR").FormattedValue)).ToArray())
+
+            ClickCell(grid, "colRSR", 1)
+            Assert.Equal(program.VendorId(10002), program.DataService.VendorRSR.ID)
+            Assert.Equal(If(program.DataService.IsOnlineEBT().GetValueOrDefault(), "nodeDailyActivity", "NodeAutoReconFiles"), topics.Jumps.Last().NodeName)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AlertsShowTheServersTotalsAndAlertsAndOpenTheAlertedVendor()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)

@@ -3,7 +3,7 @@ Namespace Control
     ''' <summary>
     ''' Combo box of a code list. MyList holds every code, MyActiveList only the codes that may be
     ''' chosen now. While read-only the combo shows MyList and takes no input, so any stored code
-    ''' displays; while editable it offers MyActiveList plus the code it currently shows, so an
+    ''' displays; while editable it offers MyActiveList plus the code stored (or shown), so an
     ''' inactive code already stored is kept.
     ''' </summary>
     Public Class WICComboBox
@@ -20,11 +20,21 @@ Namespace Control
         Private _myActiveList As IList
         Private _allowNull As Boolean
         Private _type As AcceptedType = AcceptedType.All
+        Private _settingList As Boolean
+        Private _pickWritten As Binding
 
         ''' <summary>
         ''' Raised when NullableValue changes, so a binding can write it.
         ''' </summary>
         Public Event NullableValueChanged As EventHandler
+
+        ''' <summary>
+        ''' Each binding of the combo's value shows the stored value through OnBoundValueShown.
+        ''' </summary>
+        Public Sub New()
+            MyBase.New()
+            AddHandler Me.DataBindings.CollectionChanged, AddressOf OnBindingsChanged
+        End Sub
 
         ''' <summary>
         ''' True while the combo only displays its value.
@@ -130,12 +140,47 @@ Namespace Control
                 withCurrent.Add(current)
                 list = withCurrent
             End If
+            _settingList = True
             Me.DataSource = list
             If currentValue IsNot Nothing AndAlso Not String.IsNullOrEmpty(Me.ValueMember) Then
                 Me.SelectedValue = currentValue
             End If
             For Each b As Binding In Me.DataBindings
                 b.ReadValue()
+            Next
+            _settingList = False
+        End Sub
+
+        Private Sub OnBindingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+            Dim binding As Binding = TryCast(e.Element, Binding)
+            If e.Action = System.ComponentModel.CollectionChangeAction.Add AndAlso binding IsNot Nothing _
+                AndAlso (binding.PropertyName = "SelectedValue" OrElse binding.PropertyName = "NullableValue") Then
+                AddHandler binding.Format, AddressOf OnBoundValueShown
+                ' The binding showed its value as it was added, before this handler was there.
+                binding.ReadValue()
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' A binding is about to show the stored value. While editable, a stored code that is not
+        ''' active is offered next to the active ones, so it shows and is kept (it is not selected
+        ''' before it is offered).
+        ''' </summary>
+        Private Sub OnBoundValueShown(ByVal sender As Object, ByVal e As ConvertEventArgs)
+            Dim offered As IList = TryCast(Me.DataSource, IList)
+            If _readOnly OrElse _myList Is Nothing OrElse _myActiveList Is Nothing OrElse offered Is Nothing OrElse e.Value Is Nothing OrElse HasValue(offered, e.Value) Then
+                Exit Sub
+            End If
+            For Each item As Object In _myList
+                If Object.Equals(Me.FilterItemOnProperty(item, Me.ValueMember), e.Value) Then
+                    Dim withStored As New ArrayList(_myActiveList)
+                    withStored.Add(item)
+                    Dim settingList As Boolean = _settingList
+                    _settingList = True
+                    Me.DataSource = withStored
+                    _settingList = settingList
+                    Exit For
+                End If
             Next
         End Sub
 
@@ -148,9 +193,40 @@ Namespace Control
             Return False
         End Function
 
+        ''' <summary>
+        ''' A code the user picks is written to the record at once, before the screen hears of the
+        ''' change, so its SelectedValueChanged and SelectedIndexChanged handlers read the record's
+        ''' new value (the binding would write it only when the combo is left).
+        ''' </summary>
         Protected Overrides Sub OnSelectedValueChanged(ByVal e As EventArgs)
+            If Me.ContainsFocus AndAlso Not _readOnly AndAlso Not _settingList AndAlso Me.SelectedIndex >= 0 Then
+                For Each b As Binding In Me.DataBindings
+                    If b.PropertyName = "SelectedValue" OrElse b.PropertyName = "NullableValue" Then
+                        b.WriteValue()
+                        _pickWritten = b
+                    End If
+                Next
+            End If
             MyBase.OnSelectedValueChanged(e)
             RaiseEvent NullableValueChanged(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>
+        ''' Once the screen has handled a pick written to the record, the record's other fields are
+        ''' shown again, as the screen's handlers may have set them (such as the coordinator of the
+        ''' agency picked).
+        ''' </summary>
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            Dim written As Binding = _pickWritten
+            _pickWritten = Nothing
+            If written IsNot Nothing AndAlso written.BindingManagerBase IsNot Nothing Then
+                For Each b As Binding In written.BindingManagerBase.Bindings
+                    If b IsNot written Then
+                        b.ReadValue()
+                    End If
+                Next
+            End If
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)

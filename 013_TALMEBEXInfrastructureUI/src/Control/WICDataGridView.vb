@@ -302,12 +302,21 @@ Namespace Control
         ''' <summary>
         ''' A drop-down column shows the text of the item its value stands for: the DisplayMember of
         ''' the list item whose ValueMember equals the cell's value (the runtime shows the raw value).
-        ''' The screen's own CellFormatting handlers run afterwards.
+        ''' A link column that shows its own text shows it on every row, however the row was made
+        ''' (Mono's link cell loses the setting when it is copied for a row: bound, or bound again
+        ''' when the list is reset, as by a sort). The screen's own CellFormatting handlers run
+        ''' afterwards.
         ''' </summary>
         Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
             Dim column As DataGridViewComboBoxColumn = Nothing
+            Dim link As DataGridViewLinkColumn = Nothing
             If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 Then
                 column = TryCast(Me.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+                link = TryCast(Me.Columns(e.ColumnIndex), DataGridViewLinkColumn)
+            End If
+            If link IsNot Nothing AndAlso link.UseColumnTextForLinkValue Then
+                DirectCast(Me.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewLinkCell).UseColumnTextForLinkValue = True
+                e.Value = link.Text
             End If
             If column IsNot Nothing AndAlso e.Value IsNot Nothing AndAlso TypeOf column.DataSource Is IList _
                 AndAlso Not String.IsNullOrEmpty(column.ValueMember) AndAlso Not String.IsNullOrEmpty(column.DisplayMember) Then
@@ -321,21 +330,6 @@ Namespace Control
                 Next
             End If
             MyBase.OnCellFormatting(e)
-        End Sub
-
-        ''' <summary>
-        ''' A link column that shows its own text shows it on every row bound (Mono gives the text only
-        ''' to the rows that existed when the column was set up).
-        ''' </summary>
-        Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
-            For Each column As DataGridViewColumn In Me.Columns
-                Dim link As DataGridViewLinkColumn = TryCast(column, DataGridViewLinkColumn)
-                If link IsNot Nothing AndAlso link.UseColumnTextForLinkValue Then
-                    link.UseColumnTextForLinkValue = False
-                    link.UseColumnTextForLinkValue = True
-                End If
-            Next
-            MyBase.OnDataBindingComplete(e)
         End Sub
 
 
