@@ -23,15 +23,12 @@ Partial Public Class Operations
     End Sub
 
     ''' <summary>
-    ''' The chosen code is written to the record at once (the binding writes only on validation),
-    ''' so the bank data of the chosen source shows.
+    ''' This is a place holder for this event
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     Private Sub cboACHDataToUse_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboACHDataToUse.SelectionChangeCommitted
-        cboACHDataToUse.DataBindings.Item(0).WriteValue()
-        cboACHDataToUse_SelectedIndexChanged(sender, e)
-        bsVendorOperations.CurrencyManager.Refresh()
+
     End Sub
 
     ''' <summary>

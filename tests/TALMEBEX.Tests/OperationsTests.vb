@@ -197,8 +197,8 @@ Public Class OperationsTests
     ''' </summary>
     Private Shared Sub ChooseAchData(ByVal view As Operations, ByVal code As String)
         Dim combo As WICComboBox = Find(Of WICComboBox)(view, "cboACHDataToUse")
+        combo.Focus()
         combo.SelectedValue = code
-        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(combo, New Object() {EventArgs.Empty})
         Application.DoEvents()
     End Sub
 
