@@ -94,6 +94,29 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub StatusAsOfCalendarShowsTheDaysOfTheMonth()
+        Dim program As New ProgramFixture()
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
+            Dim view As Basic = host.Open(Of Basic)("nodeVendorSearch", "Vendor Search")
+            Dim asOf As WICDateTimePicker = Find(Of WICDateTimePicker)(view, "dtmStatusAsof")
+            ' A click on the box's button drops its calendar down below it.
+            Dim button As New MouseEventArgs(MouseButtons.Left, 1, asOf.Width - 8, asOf.Height \ 2, 0)
+            GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(asOf, New Object() {button})
+            Application.DoEvents()
+
+            ' Under its title the calendar shows the day names and the weeks of day numbers in dark
+            ' text, not only the line between them.
+            Using image As New Drawing.Bitmap(120, 80)
+                Using screen As Drawing.Graphics = Drawing.Graphics.FromImage(image)
+                    screen.CopyFromScreen(asOf.PointToScreen(New Drawing.Point(15, asOf.Height + 30)), Drawing.Point.Empty, image.Size)
+                End Using
+                Dim darkRows As Integer = Enumerable.Range(0, image.Height).Count(Function(y) Enumerable.Range(0, image.Width).Any(Function(x) image.GetPixel(x, y).GetBrightness() < 0.3))
+                Assert.True(darkRows > 20, darkRows & " rows of the calendar hold dark pixels.")
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HeaderClicksSortTheSearchAndTheSortIsKeptWhenTheScreenIsOpenedAgain()
         Dim program As New ProgramFixture()
         ShellTopics.Listen(program)

@@ -61,6 +61,22 @@ Namespace Control
         Public Sub New()
             MyBase.Format = DateTimePickerFormat.Custom
             _customFormat = MyBase.CustomFormat
+            ShowCalendarDays()
+        End Sub
+
+        ''' <summary>
+        ''' Mono's drop-down calendar draws its day names and day numbers with LineLimit in cells one
+        ''' font height tall, too short for a whole line of the screens' font, so it draws none of
+        ''' them; without LineLimit they show. (.NET's native calendar has no such format.)
+        ''' </summary>
+        Private Sub ShowCalendarDays()
+            Dim calendar As Reflection.FieldInfo = GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim format As Reflection.FieldInfo = GetType(MonthCalendar).GetField("centered_format", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If calendar Is Nothing OrElse format Is Nothing Then
+                Exit Sub
+            End If
+            Dim dayFormat As StringFormat = DirectCast(format.GetValue(calendar.GetValue(Me)), StringFormat)
+            dayFormat.FormatFlags = dayFormat.FormatFlags And Not StringFormatFlags.LineLimit
         End Sub
 
         ''' <summary>
