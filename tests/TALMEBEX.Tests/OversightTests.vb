@@ -254,6 +254,26 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub SASanctionTickedWhileTheActionsDateIsEditedIsSaved()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
+            NavigatorClick(view, "Edit")
+            ' The action's SA Sanction box is ticked while its expected end date's editor is open.
+            Dim actions As WICDataGridView = Find(Of WICDataGridView)(view, "grdAction")
+            actions.CurrentCell = actions.Rows(0).Cells("grdExpectedEnd")
+            actions.BeginEdit(False)
+            Assert.IsType(Of GridDatePickerControl)(actions.EditingControl)
+
+            ClickCell(actions, "grdSASanction", 0)
+            Assert.True(Save(program))
+            program.DataService.GetVendor(FreshWay101)
+            Assert.True(program.DataService.Vendor.cVendorRoutineMonitoringList.Single().cRoutineMonitoringActionList.Single().SASanctionsIn.Value)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FoodWaiverLinkShowsTheVendorsWaiversEditableOnlyWhileTheVisitIsEdited()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)

@@ -160,12 +160,22 @@ Namespace Control
         ''' <summary>
         ''' A check box the user clicks is committed at once: the screens commit it when the cell
         ''' turns dirty, which Mono never reports, and a cell left in edit mode breaks when the bound
-        ''' list is replaced.
+        ''' list is replaced. After another cell's edit Mono still holds that cell's editor, and its
+        ''' EndEdit would commit the editor's value to the box, which fails: the box's own value is
+        ''' written instead.
         ''' </summary>
         Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
             MyBase.OnCellContentClick(e)
             If TypeOf Me.CurrentCell Is DataGridViewCheckBoxCell AndAlso Me.IsCurrentCellInEditMode Then
-                Me.EndEdit()
+                If Me.EditingControl Is Nothing Then
+                    Me.EndEdit()
+                Else
+                    Dim check As DataGridViewCell = Me.CurrentCell
+                    Dim ticked As Object = check.ParseFormattedValue(DirectCast(check, IDataGridViewEditingCell).EditingCellFormattedValue, check.InheritedStyle, Nothing, Nothing)
+                    Me.CancelEdit()
+                    check.Value = ticked
+                    OnCellEndEdit(New DataGridViewCellEventArgs(check.ColumnIndex, check.RowIndex))
+                End If
             End If
         End Sub
 
