@@ -329,6 +329,28 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub MovingFromAnInvestigationWithoutBuysToOneWithABuyShowsTheBuyAndItsTransactions()
+        Dim program As New ProgramFixture()
+        Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
+        vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId).cVendorInvestActivityList.Clear()
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As IComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
+            Dim investigations As Object = GetField(view, "bngPrimary")
+            Dim buy As cVendorInvestActivity = view.CurrentComplianceBuy
+            Invoke(investigations, "OnNextClick", Nothing, EventArgs.Empty)
+            Assert.Equal(CompletedId, view.CurrentInvestigation.ID)
+            Assert.Null(view.CurrentComplianceBuy)
+            Assert.Equal(0, Find(Of CheckedListBox)(DirectCast(view, Control), "chkList").Items.Count)
+
+            ' Back on the ongoing investigation, its buy is current and the buy's lists follow it.
+            Invoke(investigations, "OnPreviousClick", Nothing, EventArgs.Empty)
+            Assert.Equal(OngoingId, view.CurrentInvestigation.ID)
+            Assert.Same(buy, view.CurrentComplianceBuy)
+            Assert.Equal(buy.cVendorInvestFIList.Count, Find(Of DataGridView)(DirectCast(view, Control), "grdTransaction").Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnInventoryAuditShowsItsFoodTotalsAndANewOneIsSaved()
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))

@@ -335,6 +335,26 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub TheReceivedDateBoxIsPaintedEmptyForAnEntryWithoutOne()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As Collections = host.Open(Of Collections)("nodeCollections", "Collections")
+            Dim received As WICDateTimePicker = Find(Of WICDateTimePicker)(view, "dtmReceivedDate")
+            view.NavigatorControl.cboNavigator.SelectedIndex = 1
+            Application.DoEvents()
+            Assert.True(received.NullableValue.HasValue)
+
+            Dim painted As Boolean = False
+            AddHandler received.Invalidated, Sub(sender, e) painted = True
+            view.NavigatorControl.cboNavigator.SelectedIndex = 0
+            Application.DoEvents()
+            Assert.False(received.NullableValue.HasValue)
+            Assert.True(painted)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ViolationPointsFollowTheTypeAndViolationAndActionDatesMustBeInOrder()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)

@@ -128,6 +128,29 @@ Public Class OwnersTests
         Assert.Empty(errors.Items)
     End Sub
 
+    ''' <summary>
+    ''' After an owner with an address, an owner without one shows no address and offers none to
+    ''' edit or delete.
+    ''' </summary>
+    <Fact>
+    Public Sub AnOwnerWithoutAddressesShowsEmptyAddressFields()
+        Dim errors As New ThreadErrors()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        root.Services.Get(Of Context)(True).Data.cVendorOwnerList.Single(Function(o) o.Name = "Corner Pantry LLC").cOwnerAddressList.Clear()
+        Dim view = DirectCast(Open(shell, "nodeOwnerContacts"), OwnerContacts)
+        Assert.Equal("900 Commerce Drive", Find(Of TextBox)(view, "txtAddressLine1").Text)
+
+        NavigatorClick(Find(Of NavigatorUserControl)(view, "bngPrimary"), ">")
+        Assert.Equal("Corner Pantry LLC", view.CurrentOwner.Name)
+        Assert.Equal({"", "", "", ""}, {"txtAddressLine1", "txtCity", "cboState", "cboCounty"}.Select(Function(name) Find(Of Control)(view, name).Text).ToArray())
+        Assert.False(view.NavigatorControl.NavigatorEditIsEnabled)
+        Assert.False(view.NavigatorControl.NavigatorDeleteIsEnabled)
+        shell.Close()
+        errors.Dispose()
+        Assert.Empty(errors.Items)
+    End Sub
+
     <Fact>
     Public Sub OwnerVendorsListsChainsAndVendorsAndItsVendorLinkOpensTheVendor()
         Dim errors As New ThreadErrors()

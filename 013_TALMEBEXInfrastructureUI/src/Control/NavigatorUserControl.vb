@@ -142,6 +142,9 @@ Namespace Control
             End Get
             Set(ByVal value As BindingSource)
                 _bindingSource = value
+                If value IsNot Nothing Then
+                    HandleListChangesFirst(value)
+                End If
                 ResetCurrent()
             End Set
         End Property
@@ -660,6 +663,83 @@ Namespace Control
 
         Private Sub OnPositionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _bindingSource.PositionChanged
             SelectCurrent()
+        End Sub
+
+#End Region
+
+#Region "Records without a current one (Mono)"
+
+        Private Shared ReadOnly _events As Reflection.PropertyInfo = _
+            GetType(Component).GetProperty("Events", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly _listChangedEvent As Reflection.FieldInfo = _
+            GetType(BindingSource).GetField("ListChangedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Private Shared ReadOnly _listPosition As Reflection.FieldInfo = _
+            GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly _onCurrentChanged As Reflection.MethodInfo = _
+            GetType(BindingManagerBase).GetMethod("OnCurrentChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+        ''' <summary>
+        ''' Has OnRecordsChanged handle each ListChanged of the records before any other handler,
+        ''' their currency manager included (Mono's binding source; the framework's needs none of it).
+        ''' </summary>
+        Private Shared Sub HandleListChangesFirst(ByVal records As BindingSource)
+            If _listChangedEvent Is Nothing Then
+                Exit Sub
+            End If
+            Dim handlers As EventHandlerList = DirectCast(_events.GetValue(records, Nothing), EventHandlerList)
+            Dim key As Object = _listChangedEvent.GetValue(Nothing)
+            Dim first As New ListChangedEventHandler(AddressOf OnRecordsChanged)
+            handlers(key) = [Delegate].Combine(first, [Delegate].Remove(handlers(key), first))
+        End Sub
+
+        ''' <summary>
+        ''' Does, before anyone hears of a change of the records' list, what the framework does and
+        ''' Mono does not. A new list (PropertyDescriptorChanged, as when the parent record of a
+        ''' chained list moves) gets its position at once: the first record when there was none, the
+        ''' last when it was past the end. Mono's currency manager positions it only after telling,
+        ''' and a list chained to the records then reads their current record outside the list and
+        ''' fails ("list position"). Records that follow a parent's record and are left with none (a
+        ''' new empty list, or their last record deleted) show nothing in the controls bound to them
+        ''' (Mono's bindings keep the record shown before), and a new empty list reports that its
+        ''' current record is gone (CurrentChanged; Mono's reports only the new position).
+        ''' </summary>
+        Private Shared Sub OnRecordsChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+            Dim records As BindingSource = DirectCast(sender, BindingSource)
+            Dim manager As CurrencyManager = records.CurrencyManager
+            Dim gone As Boolean = False
+            If e.ListChangedType = ListChangedType.PropertyDescriptorChanged Then
+                Dim position As Integer = Math.Min(Math.Max(manager.Position, 0), manager.Count - 1)
+                gone = manager.Position >= 0 AndAlso position = -1
+                _listPosition.SetValue(manager, position)
+            End If
+            If (gone OrElse e.ListChangedType = ListChangedType.ItemDeleted) AndAlso manager.Count = 0 _
+                AndAlso TypeOf records.DataSource Is BindingSource Then
+                ShowNoRecord(manager)
+                If gone Then
+                    _onCurrentChanged.Invoke(manager, New Object() {EventArgs.Empty})
+                End If
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Empties the controls bound to records that have none, as the framework's bindings do: a
+        ''' property of type Object gets DBNull (as Mono's bindings give it a null value), any other
+        ''' Nothing. The bindings write nothing back meanwhile. DBNull is given twice: the first
+        ''' time Mono's list control moves its list to the first item and selects that.
+        ''' </summary>
+        Private Shared Sub ShowNoRecord(ByVal manager As CurrencyManager)
+            For Each binding As Binding In manager.Bindings
+                Dim shown As PropertyDescriptor = TypeDescriptor.GetProperties(binding.BindableComponent).Find(binding.PropertyName, False)
+                Dim mode As DataSourceUpdateMode = binding.DataSourceUpdateMode
+                binding.DataSourceUpdateMode = DataSourceUpdateMode.Never
+                If shown.PropertyType Is GetType(Object) Then
+                    shown.SetValue(binding.BindableComponent, DBNull.Value)
+                    shown.SetValue(binding.BindableComponent, DBNull.Value)
+                Else
+                    shown.SetValue(binding.BindableComponent, Nothing)
+                End If
+                binding.DataSourceUpdateMode = mode
+            Next
         End Sub
 
 #End Region

@@ -115,7 +115,9 @@ Namespace Control
         End Property
 
         ''' <summary>
-        ''' Puts the list for the current mode in place and shows the bound value again.
+        ''' Puts the list for the current mode in place and shows the bound value again; bound to a
+        ''' list without a current record, the combo shows nothing, as the framework's binding
+        ''' empties it (Mono's leaves the first item the new list selected).
         ''' </summary>
         Private Sub ApplyList()
             Dim list As IList = If(_readOnly OrElse _myActiveList Is Nothing, _myList, _myActiveList)
@@ -136,6 +138,9 @@ Namespace Control
             End If
             For Each b As Binding In Me.DataBindings
                 b.ReadValue()
+                If b.BindingManagerBase IsNot Nothing AndAlso b.BindingManagerBase.Position = -1 Then
+                    Me.SelectedIndex = -1
+                End If
             Next
         End Sub
 

@@ -293,10 +293,13 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' An empty box shows a blank format; otherwise the custom format is shown.
+        ''' An empty box shows a blank format; otherwise the custom format is shown. The box is
+        ''' painted again, as the framework's picker is on a new format (Mono's is not, and kept
+        ''' showing the date it had when emptied).
         ''' </summary>
         Private Sub ApplyFormat()
             MyBase.CustomFormat = If(_isNull, " ", _customFormat)
+            Me.Invalidate()
         End Sub
 
         Private Sub OnNullableValueChanged()
