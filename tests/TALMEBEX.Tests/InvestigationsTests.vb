@@ -168,6 +168,35 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub TheAmountTheMonthsGiveIsShownWhenTheMonthsAreLeftAndIsSaved()
+        Dim program As New ProgramFixture()
+        Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Dim navigator As BindingSource = DirectCast(GetField(view, "bsInvestigation"), BindingSource)
+            navigator.Position = navigator.IndexOf(vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId))
+            Invoke(view, "OnEditItemClick")
+            Dim months As TextBox = Find(Of TextBox)(view, "txtMonths")
+            Dim amount As TextBox = Find(Of TextBox)(view, "txtAssessedAmount")
+            Assert.Equal("$750.00", amount.Text)
+
+            ' The user puts 1 month in place of the 6, leaves the box for the amount, then leaves that.
+            months.Focus()
+            months.Text = "1"
+            amount.Focus()
+            Application.DoEvents()
+            Assert.Equal("$9,166.88", amount.Text)
+            Find(Of TextBox)(view, "txtComments").Focus()
+            Application.DoEvents()
+            Using boxes As New MessageBoxAnswers()
+                Assert.True(host.Save())
+                Assert.Empty(boxes.Texts)
+            End Using
+        End Using
+        Assert.Equal(9166.88D, ServerInvestigation(program, CompletedId).CMPAssessmentAmt.Value)
+    End Sub
+
+    <Fact>
     Public Sub CmpDetailsTakeAPaymentRowPrintTheInvoiceAfterSavingAndCloseOnlyWhenValid()
         Dim program As New ProgramFixture()
         Dim topics As ScreenTopics = ScreenTopics.Listen(program)

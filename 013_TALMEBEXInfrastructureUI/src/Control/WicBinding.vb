@@ -7,6 +7,11 @@ Namespace Control
     Public Class WicBinding
         Inherits Binding
 
+        ''' <summary>
+        ''' True once the control's value was written while it changed, until the control validates.
+        ''' </summary>
+        Private _writtenSinceValidating As Boolean
+
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String)
             MyBase.New(propertyName, dataSource, dataMember)
             Me.DataSourceNullValue = Nothing
@@ -74,6 +79,10 @@ Namespace Control
             Dim before As Object = member.GetValue(item)
             Dim written As EventHandler = Nothing
             Dim watch As CurrentRecordWatch = CurrentRecordWatch.Watch(source)
+            If Me.DataSourceUpdateMode = DataSourceUpdateMode.OnPropertyChanged AndAlso Me.Control IsNot Nothing AndAlso Not _writtenSinceValidating Then
+                _writtenSinceValidating = True
+                AddHandler Me.Control.Validating, AddressOf OnControlValidating
+            End If
             watch.Writing = Me
             written = Sub(sender As Object, e As EventArgs)
                           member.RemoveValueChanged(item, written)
@@ -83,6 +92,22 @@ Namespace Control
                           End If
                       End Sub
             member.AddValueChanged(item, written)
+        End Sub
+
+        ''' <summary>
+        ''' The control validates after its value was written while it changed (OnPropertyChanged): the
+        ''' framework writes the value once more then, and that write shows the record again in every
+        ''' control bound to the source, this one included, even when the value stays the same; Mono
+        ''' does not write it again. So what a screen set in the record itself when the control was left
+        ''' (as a Leave handler does) is shown before the next control is left.
+        ''' </summary>
+        Private Sub OnControlValidating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+            RemoveHandler DirectCast(sender, System.Windows.Forms.Control).Validating, AddressOf OnControlValidating
+            _writtenSinceValidating = False
+            Dim watch As CurrentRecordWatch = CurrentRecordWatch.Watch(Me.DataSource)
+            If watch IsNot Nothing AndAlso Me.IsBinding AndAlso Me.BindingManagerBase.Count > 0 Then
+                watch.Report(Nothing)
+            End If
         End Sub
 
         ''' <summary>
