@@ -583,8 +583,10 @@ Partial Public Class Operations
 
     Private Sub chkOnline_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOnline.CheckStateChanged
         If Not CurrentOperation Is Nothing Then
-            ' A Nothing online flag counts as not online. All four order options are cleared.
-            If CurrentOperation.OnlineVendorIn Is Nothing OrElse CurrentOperation.OnlineVendorIn = False Then
+            ' A Nothing online flag counts as not online. All four order options are cleared, but
+            ' only while a record is added or edited: a record the screen just shows (as while it
+            ' binds again after a save) keeps its options.
+            If _enableValidate AndAlso (CurrentOperation.OnlineVendorIn Is Nothing OrElse CurrentOperation.OnlineVendorIn = False) Then
                 'uncheck all
                 CurrentOperation.OOOCashierIn = Nothing
                 CurrentOperation.OOODeliveryIn = Nothing

@@ -154,6 +154,23 @@ Public Class OperationsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LeavingTheScreenAfterSavingANewRecordWithAClosedDayAsksNothing()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10003))
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1100, 800))
+            Dim view As Operations = AddCompleteRecord(host)
+            Enter(Find(Of ToggleCheckBox)(view, "chkSunday"), False)
+            Assert.True(Save(program))
+            Assert.False(view.CurrentOperation.SundayIn)
+            ' Demographics is another unit of work: leaving this one asks about changes not saved.
+            Using boxes As New MessageBoxAnswers(DialogResult.No)
+                host.Open(Of Form)("nodeVendorDemographics", "Demographics")
+                Assert.Empty(boxes.Texts)
+            End Using
+        End Using
+    End Sub
+
 #Region " Helpers "
 
     ''' <summary>
