@@ -163,7 +163,7 @@ Public Class OperationsTests
             Enter(Find(Of ToggleCheckBox)(view, "chkSunday"), False)
             Assert.True(Save(program))
             Assert.False(view.CurrentOperation.SundayIn)
-            ' Demographics is another unit of work: leaving this one asks about changes not saved.
+            ' This host makes each node a unit of work of its own: leaving it asks about changes not saved.
             Using boxes As New MessageBoxAnswers(DialogResult.No)
                 host.Open(Of Form)("nodeVendorDemographics", "Demographics")
                 Assert.Empty(boxes.Texts)
