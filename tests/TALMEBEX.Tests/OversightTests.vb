@@ -265,6 +265,12 @@ Public Class OversightTests
             actions.CurrentCell = actions.Rows(0).Cells("grdExpectedEnd")
             actions.BeginEdit(False)
             Assert.IsType(Of GridDatePickerControl)(actions.EditingControl)
+            ' The click that closes the editor's drop-down calendar reaches the grid only as a mouse-up
+            ' over the box (the calendar took the mouse-down): the box shows no tick.
+            Dim box As DataGridViewCell = actions.Rows(0).Cells("grdSASanction")
+            Dim bounds As Drawing.Rectangle = actions.GetCellDisplayRectangle(box.ColumnIndex, 0, False)
+            Invoke(actions, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, bounds.X + bounds.Width \ 2, bounds.Y + bounds.Height \ 2, 0))
+            Assert.False(CBool(DirectCast(box, IDataGridViewEditingCell).EditingCellFormattedValue))
 
             ClickCell(actions, "grdSASanction", 0)
             Assert.True(Save(program))

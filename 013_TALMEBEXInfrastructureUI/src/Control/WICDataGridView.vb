@@ -162,9 +162,15 @@ Namespace Control
         ''' turns dirty, which Mono never reports, and a cell left in edit mode breaks when the bound
         ''' list is replaced. After another cell's edit Mono still holds that cell's editor, and its
         ''' EndEdit would commit the editor's value to the box, which fails: the box's own value is
-        ''' written instead.
+        ''' written instead. Only the current cell's content takes a click, as in the framework's grid:
+        ''' Mono's passes it to the cell under the mouse, also on the mouse-up of a click whose
+        ''' mouse-down closed a date editor's drop-down calendar, and the box then showed a tick that
+        ''' was never saved.
         ''' </summary>
         Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
+            If Me.CurrentCellAddress <> New Point(e.ColumnIndex, e.RowIndex) Then
+                Return
+            End If
             MyBase.OnCellContentClick(e)
             If TypeOf Me.CurrentCell Is DataGridViewCheckBoxCell AndAlso Me.IsCurrentCellInEditMode Then
                 If Me.EditingControl Is Nothing Then
