@@ -334,6 +334,8 @@ Public Class Investigation
                     CurrentVendor.cVendorInvestigationDeletedList.Add(CurrentInvestigation)
                 End If
                 bsInvestigation.RemoveCurrent()
+                ' The next investigation takes the deleted one's place without a position change.
+                bsInvestigation_PositionChanged(bsInvestigation, EventArgs.Empty)
                 _presenter.ClearAllMessages()
                 ' If no investigation remains, PrepareRiskGrid unbinds the risk grid.
                 PrepareRiskGrid()

@@ -39,10 +39,12 @@ Public Class AutoReconFilesTests
             Assert.Equal("12300000002 First State Bank", Find(Of Label)(view, "lblAcqInstIdValue").Text)
             Assert.All(Current(files).cARFD5List, Sub(d5) Assert.Equal("12300000002 First State Bank", d5.DisplayOrigAcqInstID))
             Assert.Equal("Yes", Find(Of Label)(view, "lblAdjcreated").Text)
+            Assert.Equal("$1.89 CR", Find(Of Label)(view, "lblAmountValue").Text)
             Assert.False(NavigatorButton(view, "Edit").Enabled)
 
             MoveTo(files, FileWithoutAdjustment)
             Assert.Equal("No", Find(Of Label)(view, "lblAdjcreated").Text)
+            Assert.Equal(String.Empty, Find(Of Label)(view, "lblAmountValue").Text)
             Assert.False(Find(Of LinkLabel)(view, "lnlDetail").Enabled)
             NavigatorButton(view, "Edit").PerformClick()
             Tick(d4, 1)

@@ -113,6 +113,9 @@ Public Class InvestigationsTests
             Using boxes As New MessageBoxAnswers(DialogResult.Yes)
                 Assert.True(CBool(Invoke(view, "DeleteItem")))
             End Using
+            ' The completed investigation, shown in its place, has no risks.
+            Assert.Equal(CompletedId, view.CurrentInvestigation.ID)
+            Assert.Equal(0, DirectCast(GetField(view, "bsRisk"), BindingSource).Count)
             Assert.False(risk.VInv_ID.HasValue)
             Assert.Equal(String.Empty, risk.InvestigationStatusDisplay)
             Using boxes As New MessageBoxAnswers()
@@ -122,6 +125,18 @@ Public Class InvestigationsTests
         Dim saved = program.Server.GetVendor(program.VendorId(10001)).VendorList(0)
         Assert.DoesNotContain(saved.VendorInvestigationList, Function(i) i.ID = OngoingId)
         Assert.False(saved.VendorRiskList.Single(Function(r) r.ID = New Guid("829a0000-0000-0000-0000-000000000001")).VInv_ID.HasValue)
+    End Sub
+
+    <Fact>
+    Public Sub AVendorsFirstInvestigationIsTheCurrentOneOnceAdded()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10002))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Assert.Null(view.CurrentInvestigation)
+            Invoke(GetNavigator(view), "OnAddClick", Nothing, EventArgs.Empty)
+            Assert.True(view.CurrentInvestigation.isNew)
+        End Using
     End Sub
 
     <Fact>
@@ -376,6 +391,19 @@ Public Class InvestigationsTests
             Assert.Equal(OngoingId, view.CurrentInvestigation.ID)
             Assert.Same(buy, view.CurrentComplianceBuy)
             Assert.Equal(buy.cVendorInvestFIList.Count, Find(Of DataGridView)(DirectCast(view, Control), "grdTransaction").Rows.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ABuysListsShowItsRowsAfterAnInvestigationWithoutBuysWasShownFirst()
+        Dim program As New ProgramFixture()
+        Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
+        vendor.cVendorInvestigationList.Single(Function(i) i.ID = OngoingId).cVendorInvestActivityList.Clear()
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As IComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
+            Invoke(GetField(view, "bngPrimary"), "OnNextClick", Nothing, EventArgs.Empty)
+            Assert.Equal(CompletedId, view.CurrentInvestigation.ID)
+            Assert.Equal("Unauthorized food substitution", Find(Of DataGridView)(DirectCast(view, Control), "grdViolation").Rows(0).Cells(1).FormattedValue)
         End Using
     End Sub
 

@@ -677,12 +677,15 @@ Namespace Control
             GetType(CurrencyManager).GetField("listposition", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Private Shared ReadOnly _onCurrentChanged As Reflection.MethodInfo = _
             GetType(BindingManagerBase).GetMethod("OnCurrentChanged", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly _setList As Reflection.MethodInfo = _
+            GetType(BindingSource).GetMethod("SetList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
         ''' <summary>
         ''' Has OnRecordsChanged handle each ListChanged of the records before any other handler,
         ''' their currency manager included (Mono's binding source; the framework's needs none of it).
+        ''' The navigator's records, and the sources that bindings and grids show, are handled so.
         ''' </summary>
-        Private Shared Sub HandleListChangesFirst(ByVal records As BindingSource)
+        Friend Shared Sub HandleListChangesFirst(ByVal records As BindingSource)
             If _listChangedEvent Is Nothing Then
                 Exit Sub
             End If
@@ -701,12 +704,24 @@ Namespace Control
         ''' fails ("list position"). Records that follow a parent's record and are left with none (a
         ''' new empty list, or their last record deleted) show nothing in the controls bound to them
         ''' (Mono's bindings keep the record shown before), and a new empty list reports that its
-        ''' current record is gone (CurrentChanged; Mono's reports only the new position).
+        ''' current record is gone (CurrentChanged; Mono's reports only the new position). A chained
+        ''' list whose parent has no record is an empty list of the member's items, as the
+        ''' framework's (Mono's lists the member's list type, whose properties the controls bound to
+        ''' it then keep). The first record added to records without any becomes the current one and
+        ''' is reported so (CurrentChanged, which Mono's raises only when a record was current before).
         ''' </summary>
         Private Shared Sub OnRecordsChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
             Dim records As BindingSource = DirectCast(sender, BindingSource)
             Dim manager As CurrencyManager = records.CurrencyManager
             Dim gone As Boolean = False
+            If e.ListChangedType = ListChangedType.ItemAdded AndAlso manager.Count = 1 AndAlso manager.Position = -1 Then
+                _listPosition.SetValue(manager, 0)
+            End If
+            Dim listType As Type = ListBindingHelper.GetListItemType(records.List)
+            If e.ListChangedType = ListChangedType.PropertyDescriptorChanged AndAlso records.Count = 0 AndAlso GetType(IList).IsAssignableFrom(listType) Then
+                Dim itemType As Type = listType.GetProperty("Item", New Type() {GetType(Integer)}).PropertyType
+                _setList.Invoke(records, New Object() {Activator.CreateInstance(GetType(BindingList(Of )).MakeGenericType(itemType))})
+            End If
             If e.ListChangedType = ListChangedType.PropertyDescriptorChanged Then
                 Dim position As Integer = Math.Min(Math.Max(manager.Position, 0), manager.Count - 1)
                 gone = manager.Position >= 0 AndAlso position = -1

@@ -138,6 +138,7 @@ Namespace Control
             End If
             _boundSource = TryCast(Me.DataSource, BindingSource)
             If _boundSource IsNot Nothing Then
+                NavigatorUserControl.HandleListChangesFirst(_boundSource)
                 AddHandler _boundSource.DataSourceChanged, AddressOf OnBoundListReplaced
                 AddHandler _boundSource.DataMemberChanged, AddressOf OnBoundListReplaced
                 AddHandler _boundSource.AddingNew, AddressOf OnBoundAddingNew

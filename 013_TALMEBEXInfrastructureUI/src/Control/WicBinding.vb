@@ -142,6 +142,7 @@ Namespace Control
 
             Private Sub New(ByVal source As BindingSource)
                 _source = source
+                NavigatorUserControl.HandleListChangesFirst(source)
                 AddHandler source.CurrentChanged, AddressOf OnCurrentChanged
                 OnCurrentChanged(source, EventArgs.Empty)
             End Sub
