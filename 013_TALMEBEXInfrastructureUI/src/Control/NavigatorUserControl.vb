@@ -717,12 +717,12 @@ Namespace Control
             If e.ListChangedType = ListChangedType.ItemAdded AndAlso manager.Count = 1 AndAlso manager.Position = -1 Then
                 _listPosition.SetValue(manager, 0)
             End If
-            Dim listType As Type = ListBindingHelper.GetListItemType(records.List)
-            If e.ListChangedType = ListChangedType.PropertyDescriptorChanged AndAlso records.Count = 0 AndAlso GetType(IList).IsAssignableFrom(listType) Then
-                Dim itemType As Type = listType.GetProperty("Item", New Type() {GetType(Integer)}).PropertyType
-                _setList.Invoke(records, New Object() {Activator.CreateInstance(GetType(BindingList(Of )).MakeGenericType(itemType))})
-            End If
             If e.ListChangedType = ListChangedType.PropertyDescriptorChanged Then
+                Dim listType As Type = ListBindingHelper.GetListItemType(records.List)
+                If records.Count = 0 AndAlso GetType(IList).IsAssignableFrom(listType) Then
+                    Dim itemType As Type = listType.GetProperty("Item", New Type() {GetType(Integer)}).PropertyType
+                    _setList.Invoke(records, New Object() {Activator.CreateInstance(GetType(BindingList(Of )).MakeGenericType(itemType))})
+                End If
                 Dim position As Integer = Math.Min(Math.Max(manager.Position, 0), manager.Count - 1)
                 gone = manager.Position >= 0 AndAlso position = -1
                 _listPosition.SetValue(manager, position)
