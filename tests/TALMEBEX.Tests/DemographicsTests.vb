@@ -72,6 +72,22 @@ Public Class DemographicsTests
     End Sub
 
     <Fact>
+    Public Sub AContactWhoseEmailIsClearedIsSaved()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        NavigatorClick(view, "Edit")
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        grid.CurrentCell = grid.Rows(0).Cells("grdFirstName")
+        SetCell(grid, "grdEmailAddress", String.Empty)
+        Assert.Equal(New String() {}, Texts(shell))
+        Assert.True(Save(root))
+        Assert.True(String.IsNullOrEmpty(Server(root).GetVendor(FreshWay101).VendorList(0).VendorContactList.Single(Function(c) c.FirstName = "Gina").EmailAddress))
+        shell.Close()
+    End Sub
+
+    <Fact>
     Public Sub AnAddressOfTheChainIsShownReadOnlyAndAnAddressGoesOnlyWhenNoContactUsesItsType()
         Dim root As New WorkItem()
         Dim shell = StartShell(root)

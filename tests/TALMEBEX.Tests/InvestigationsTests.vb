@@ -412,6 +412,26 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub AUpcPickedInTheAuditIsKeptWhenTheNextCellIsClicked()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As InventoryAudit = host.Open(Of InventoryAudit)("nodeInventoryAudit", "Inventory Audit")
+            Invoke(GetNavigator(view), "OnEditClick", Nothing, EventArgs.Empty)
+            Dim food As DataGridView = Find(Of DataGridView)(view, "grdFood")
+            food.CurrentCell = food.Rows(0).Cells("ColUPCPLU")
+            food.BeginEdit(False)
+            Dim storeBrandMilk As New Guid("33000000-0000-0000-0000-000000000002")
+            DirectCast(food.EditingControl, ComboBox).SelectedValue = storeBrandMilk
+            ' The click in the next cell makes it current, so the keys typed next go to it.
+            Dim quantity As Drawing.Rectangle = food.GetCellDisplayRectangle(food.Columns("grdBeginQuantity").Index, 0, False)
+            Invoke(food, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, quantity.X + 5, quantity.Y + 5, 0))
+            Assert.Equal("grdBeginQuantity", food.CurrentCell.OwningColumn.Name)
+            Assert.Equal(storeBrandMilk, DirectCast(food.Rows(0).DataBoundItem, cVendorInvestFood).DP_ID)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheInventoryAuditIsRefusedWhileTheFoodDataIsNotAvailable()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(program.VendorId(10001))

@@ -207,6 +207,22 @@ Public Class PriceSurveysTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheResultsGridTakesTheKeysWhenClickedAfterAnApplyPricesBox()
+        Using app As New PriceSurveyProgram()
+            Dim results As Form = app.Calculate(AnnualSurvey, "FI")
+            Using boxes As New MessageBoxAnswers(DialogResult.OK)
+                Press(results, "btnApplyPrices")
+                Assert.Equal("Effective Date must have a value for this operation.", boxes.Texts.Single())
+            End Using
+            ' A click in an override price gives the grid the focus, where the keys typed go.
+            Dim grid As DataGridView = DirectCast(FindControl(results, "grdDetail"), DataGridView)
+            Dim price As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns("grdOverridePrice").Index, 0, False)
+            GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.Left, 1, price.X + 5, price.Y + 5, 0)})
+            Assert.True(grid.ContainsFocus)
+        End Using
+    End Sub
+
 #End Region
 
 #Region " Rules "

@@ -217,12 +217,18 @@ Namespace Control
         ''' A value entered in a row of the bound list is reported as a change of that item (ListChanged
         ''' ItemChanged), as the framework's binding source does for items that do not report their own
         ''' changes (Mono's does not), so the screens validate what was entered. A pick in a drop-down
-        ''' column is stored as the ValueMember of the item picked (Mono stores the text shown).
+        ''' column is stored as the ValueMember of the item picked (Mono stores the text shown). A cell
+        ''' emptied in an edit holds Nothing, the null value the framework's grid commits for an empty
+        ''' text (Mono's commits the empty text, which the records then check as a value).
         ''' </summary>
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
                 Dim column As DataGridViewComboBoxColumn = TryCast(Me.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
                 Dim cell As DataGridViewCell = Me.Rows(e.RowIndex).Cells(e.ColumnIndex)
+                If cell.IsInEditMode AndAlso Object.Equals(cell.Value, String.Empty) Then
+                    cell.Value = Nothing
+                    Return
+                End If
                 If column IsNot Nothing AndAlso cell.Value IsNot Nothing AndAlso TypeOf column.DataSource Is IList _
                     AndAlso Not String.IsNullOrEmpty(column.ValueMember) AndAlso Not String.IsNullOrEmpty(column.DisplayMember) Then
                     Dim picked As Object = Nothing
@@ -287,6 +293,26 @@ Namespace Control
             End If
             Return MyBase.BeginEdit(selectAll)
         End Function
+
+        ''' <summary>
+        ''' A click in the grid gives it the focus, as the framework's grid takes the focus on a
+        ''' mouse-down (Mono's only makes it the active control, which gets the focus only while the
+        ''' window holds it: after a message box, a popup or an edit cancelled with Escape the grid
+        ''' took no keys, and started no edit, until another control was clicked). A drop-down cell
+        ''' being edited ends its edit first, OnDataError storing the pick: Mono's EndEdit reports
+        ''' the text shown as not parsed and dropped the click, so the cell clicked was not made
+        ''' current and the next key opened the drop-down again, whose empty text then replaced the
+        ''' pick.
+        ''' </summary>
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            If e.Button = MouseButtons.Left AndAlso Not Me.ContainsFocus Then
+                Me.Focus()
+            End If
+            If TypeOf Me.EditingControl Is ComboBox AndAlso Me.IsCurrentCellInEditMode Then
+                Me.EndEdit()
+            End If
+            MyBase.OnMouseDown(e)
+        End Sub
 
         ''' <summary>
         ''' A drop-down cell's editing list is its column's list, with the cell's value selected, when
