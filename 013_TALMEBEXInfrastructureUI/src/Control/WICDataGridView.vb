@@ -19,6 +19,7 @@ Namespace Control
         Private _boundSource As BindingSource
         Private _addingNew As Boolean
         Private _editorHidden As Boolean
+        Private _emptying As Boolean
         Private _settingCurrentCell As Boolean
 
         ''' <summary>
@@ -220,14 +221,17 @@ Namespace Control
         ''' changes (Mono's does not), so the screens validate what was entered. A pick in a drop-down
         ''' column is stored as the ValueMember of the item picked (Mono stores the text shown). A cell
         ''' emptied in an edit holds Nothing, the null value the framework's grid commits for an empty
-        ''' text (Mono's commits the empty text, which the records then check as a value).
+        ''' text (Mono's commits the empty text, which the records then check as a value); once, as a
+        ''' record may give an empty text back for Nothing.
         ''' </summary>
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
             If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then
                 Dim column As DataGridViewComboBoxColumn = TryCast(Me.Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
                 Dim cell As DataGridViewCell = Me.Rows(e.RowIndex).Cells(e.ColumnIndex)
-                If cell.IsInEditMode AndAlso Object.Equals(cell.Value, String.Empty) Then
+                If cell.IsInEditMode AndAlso Not _emptying AndAlso Object.Equals(cell.Value, String.Empty) Then
+                    _emptying = True
                     cell.Value = Nothing
+                    _emptying = False
                     Return
                 End If
                 If column IsNot Nothing AndAlso cell.Value IsNot Nothing AndAlso TypeOf column.DataSource Is IList _
