@@ -216,6 +216,31 @@ Public Class InfrastructureUITests
     End Sub
 
     <Fact>
+    Public Sub AnEmptyDateBoxTakesTheDayClickedInItsCalendarTodayIncluded()
+        Dim payment As New Payment()
+        Dim picker As New WICDateTimePicker()
+        picker.DataBindings.Add(New WicBinding("NullableValue", New List(Of Payment) From {payment}, "PaidDt", True, DataSourceUpdateMode.Never))
+        Using window As New Form()
+            window.Controls.Add(picker)
+            window.Show()
+            picker.Focus()
+            Pump()
+            ' F4 opens the calendar, on today; today's day is clicked.
+            Dim raise = Sub(target As Control, name As String, e As EventArgs) target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(target, New Object() {e})
+            raise(picker, "OnKeyDown", New KeyEventArgs(Keys.F4))
+            Dim calendar = DirectCast(GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(picker), MonthCalendar)
+            Dim today As Point = (From y In Enumerable.Range(0, calendar.Height) From x In Enumerable.Range(0, calendar.Width)
+                                  Let hit = calendar.HitTest(x, y) Where hit.HitArea = MonthCalendar.HitArea.Date AndAlso hit.Time.Date = Date.Today
+                                  Select New Point(x, y)).First()
+            raise(calendar, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, today.X, today.Y, 0))
+            raise(calendar, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, today.X, today.Y, 0))
+            Assert.False(calendar.Visible)
+            Assert.Equal(New Nullable(Of Date)(Date.Today), picker.NullableValue)
+            Assert.Equal(New Nullable(Of Date)(Date.Today), payment.PaidDt)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PopupStaysOpenWhileItCannotCloseAndClosesWithItsView()
         Dim workspace As New WindowWorkspace()
         Dim popup As New Form()

@@ -62,6 +62,7 @@ Namespace Control
             MyBase.Format = DateTimePickerFormat.Custom
             _customFormat = MyBase.CustomFormat
             ShowCalendarDays()
+            RaiseCloseUpWhenCalendarHides()
         End Sub
 
         ''' <summary>
@@ -77,6 +78,19 @@ Namespace Control
             End If
             Dim dayFormat As StringFormat = DirectCast(format.GetValue(calendar.GetValue(Me)), StringFormat)
             dayFormat.FormatFlags = dayFormat.FormatFlags And Not StringFormatFlags.LineLimit
+        End Sub
+
+        ''' <summary>
+        ''' CloseUp is raised whenever the drop-down calendar closes, as the framework's picker does;
+        ''' Mono's hides its calendar without raising it, so a day clicked that was already the
+        ''' calendar's (today, on an empty box) changed nothing and the box stayed empty.
+        ''' </summary>
+        Private Sub RaiseCloseUpWhenCalendarHides()
+            Dim calendar As Reflection.FieldInfo = GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If calendar IsNot Nothing Then
+                AddHandler DirectCast(calendar.GetValue(Me), MonthCalendar).VisibleChanged, _
+                    Sub(sender As Object, e As EventArgs) If Not DirectCast(sender, MonthCalendar).Visible Then OnCloseUp(EventArgs.Empty)
+            End If
         End Sub
 
         ''' <summary>
