@@ -58,6 +58,9 @@ Namespace Control
         Public Event NullableValueChanged As EventHandler
         Public Event NullableOffsetChanged As EventHandler
 
+        Private Shared ReadOnly _monthCalendar As Reflection.FieldInfo = _
+            GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
         Public Sub New()
             MyBase.Format = DateTimePickerFormat.Custom
             _customFormat = MyBase.CustomFormat
@@ -71,12 +74,11 @@ Namespace Control
         ''' them; without LineLimit they show. (.NET's native calendar has no such format.)
         ''' </summary>
         Private Sub ShowCalendarDays()
-            Dim calendar As Reflection.FieldInfo = GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Dim format As Reflection.FieldInfo = GetType(MonthCalendar).GetField("centered_format", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            If calendar Is Nothing OrElse format Is Nothing Then
+            If _monthCalendar Is Nothing OrElse format Is Nothing Then
                 Exit Sub
             End If
-            Dim dayFormat As StringFormat = DirectCast(format.GetValue(calendar.GetValue(Me)), StringFormat)
+            Dim dayFormat As StringFormat = DirectCast(format.GetValue(_monthCalendar.GetValue(Me)), StringFormat)
             dayFormat.FormatFlags = dayFormat.FormatFlags And Not StringFormatFlags.LineLimit
         End Sub
 
@@ -86,9 +88,8 @@ Namespace Control
         ''' calendar's (today, on an empty box) changed nothing and the box stayed empty.
         ''' </summary>
         Private Sub RaiseCloseUpWhenCalendarHides()
-            Dim calendar As Reflection.FieldInfo = GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            If calendar IsNot Nothing Then
-                AddHandler DirectCast(calendar.GetValue(Me), MonthCalendar).VisibleChanged, _
+            If _monthCalendar IsNot Nothing Then
+                AddHandler DirectCast(_monthCalendar.GetValue(Me), MonthCalendar).VisibleChanged, _
                     Sub(sender As Object, e As EventArgs) If Not DirectCast(sender, MonthCalendar).Visible Then OnCloseUp(EventArgs.Empty)
             End If
         End Sub
