@@ -201,11 +201,19 @@ Public MustInherit Class ViewPresenter(Of TView)
 
     ''' <summary>
     ''' True when the screen may be left. Unsaved changes are kept without asking while the user stays
-    ''' in the unit of work; otherwise the user saves them (True when the save succeeds), drops them
-    ''' (True) or cancels (False).
+    ''' in the unit of work, unless the screen's validation holds blocking messages: these are shown
+    ''' and the screen stays (False), so its record can be completed. Otherwise the user saves them
+    ''' (True when the save succeeds), drops them (True) or cancels (False).
     ''' </summary>
     Protected Function CheckAndSave() As Boolean
-        If (Not _leavesUnitOfWork AndAlso IsGoingToSameUnitOfWork) OrElse Not IsDataChanged() Then
+        If Not _leavesUnitOfWork AndAlso IsGoingToSameUnitOfWork Then
+            If HasValidationErrors() AndAlso IsDataChanged() Then
+                MessageBox.Show(_strErrorMsg.ToString(), "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Return False
+            End If
+            Return True
+        End If
+        If Not IsDataChanged() Then
             Return True
         End If
         Select Case MessageBox.Show("The changes have not been saved. Do you want to save them?", "Save", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)

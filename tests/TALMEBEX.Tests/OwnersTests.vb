@@ -225,6 +225,45 @@ Public Class OwnersTests
     End Sub
 
     ''' <summary>
+    ''' A new owner saved at once, before anything is typed, is refused with its required fields.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewOwnerSavedAtOnceIsRefusedWithItsRequiredFields()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Dim view = DirectCast(Open(shell, "nodeOwnerInformation"), Owner)
+        Dim count As Integer = StoredOwners(root).Length
+
+        NavigatorClick(view.NavigatorControl, "Add")
+        Assert.Equal({"9001", "9001", "9001"}, Messages(shell))
+        Using boxes As New MessageBoxAnswers(DialogResult.OK, DialogResult.No)
+            Assert.False(Save(root))
+            Assert.StartsWith("Name is required.", boxes.Texts.Single())
+            shell.Close()
+        End Using
+        Assert.Equal(count, StoredOwners(root).Length)
+    End Sub
+
+    ''' <summary>
+    ''' After Edit, a move shows the next owner in browse mode: none of its fields, Deactivate
+    ''' included, can be changed until Edit.
+    ''' </summary>
+    <Fact>
+    Public Sub AnOwnerMovedToAfterEditCannotBeChangedUntilEdit()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Dim view = DirectCast(Open(shell, "nodeOwnerInformation"), Owner)
+        NavigatorClick(view.NavigatorControl, "Edit")
+        Assert.True(Find(Of CheckBox)(view, "chkDeactivate").Enabled)
+
+        NavigatorClick(view.NavigatorControl, ">")
+        Assert.Equal("Corner Pantry LLC", view.CurrentItem.Name)
+        Assert.False(Find(Of CheckBox)(view, "chkDeactivate").Enabled)
+        Assert.True(Find(Of TextBox)(view, "txtName").ReadOnly)
+        shell.Close()
+    End Sub
+
+    ''' <summary>
     ''' Chains with the same number that follow each other are listed once, also when the number
     ''' passes 255, and a save keeps the chains' status and order.
     ''' </summary>

@@ -269,9 +269,10 @@ Public Class PriceSurveysTests
                 Assert.False(app.Save())
             End Using
             Assert.Null(app.StoredSurvey("Juice survey"))
-
+        End Using
+        Using app As New PriceSurveyProgram()
             ' A list needs a name and at least one food.
-            view = app.Open("nodeSurveyList")
+            Dim view As Form = app.Open("nodeSurveyList")
             Navigate(view, "Add")
             Assert.Equal({"Survey List Name is required.", "UPC Detail Products is required."}, app.Messages())
         End Using

@@ -47,6 +47,29 @@ Public Class VMViewModuleTests
         shell.Close()
     End Sub
 
+    ''' <summary>
+    ''' A screen whose changes fail its checks is not left for another screen of the unit of work:
+    ''' its messages are shown and it stays, so the record can be completed.
+    ''' </summary>
+    <Fact>
+    Public Sub AScreenWhoseChangesFailItsChecksStaysOpenWithinTheUnitOfWork()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        root.Services.Get(Of IVendorManagementDataModuleServices)(True).GetVendor(FreshWay101)
+        Dim view = DirectCast(Open(shell, "nodeVendorDemographics"), DemographicsView)
+        Enter(view, "txtVendorAliasName", " freshway MARKET #101 ")
+
+        Using boxes As New MessageBoxAnswers(DialogResult.OK)
+            Assert.Same(view, Open(shell, "nodeOperations"))
+            Assert.Equal("Alias Name cannot be the same as Vendor Name.", boxes.Texts.Single().Trim())
+        End Using
+        Enter(view, "txtVendorAliasName", "FreshWay Newark")
+        Using boxes As New MessageBoxAnswers(DialogResult.No)
+            Assert.IsType(Of TALMEBEX.VendorOperations.Operations)(Open(shell, "nodeOperations"))
+            shell.Close()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AUnitTheUserHoldsNoRightsToGivesNoAccess()
         Dim root As New WorkItem()

@@ -518,6 +518,9 @@ Namespace Control
                 _bindingSource.Position = index
             End If
             RaiseEvent AddNewItemClick(Me, EventArgs.Empty)
+            ' What the screen found when it created the record was cleared as the record became
+            ' current; now in edit mode, the screen checks the new record as it checks any change.
+            WicBinding.ReportCurrentItem(_bindingSource)
         End Sub
 
         Private Sub OnEditClick(ByVal sender As Object, ByVal e As EventArgs) Handles _edit.Click

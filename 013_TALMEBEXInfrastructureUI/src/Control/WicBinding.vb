@@ -111,6 +111,14 @@ Namespace Control
         End Sub
 
         ''' <summary>
+        ''' Reports the current record of the binding source as changed (ListChanged ItemChanged and
+        ''' CurrentItemChanged, as the framework's ResetCurrentItem does), so the screen checks it.
+        ''' </summary>
+        Friend Shared Sub ReportCurrentItem(ByVal source As BindingSource)
+            CurrentRecordWatch.Watch(source).Report(Nothing)
+        End Sub
+
+        ''' <summary>
         ''' Does for a binding source what the framework's binding source does and Mono's does not: a
         ''' change of its current record, reported by the record (PropertyChanged) or written by a
         ''' binding, is shown by every control bound to the source (except the binding writing) and

@@ -18,8 +18,8 @@ Namespace Layout
         Protected Friend WithEvents baseNavigatorUserControl As NavigatorUserControl
 
         ''' <summary>
-        ''' True while item changes are to be validated. Set by Edit and Add; a screen clears it while
-        ''' it binds or filters its data.
+        ''' True while item changes are to be validated. Set by Edit and Add, cleared by a move or a
+        ''' delete; a screen clears it while it binds or filters its data.
         ''' </summary>
         Protected _enableValidate As Boolean
 
@@ -114,6 +114,7 @@ Namespace Layout
         ''' what the screen sets up for the record it moves to stays.
         ''' </summary>
         Protected Overridable Sub OnMoveNextItemClick()
+            _enableValidate = False
             MakeReadOnly(True)
             Me.NavigatorControl.OnMoveNextItemClick()
         End Sub
@@ -122,6 +123,7 @@ Namespace Layout
         ''' Previous was clicked: moves to the previous record, in browse mode (set first, as for Next).
         ''' </summary>
         Protected Overridable Sub OnMovePreviousItemClick()
+            _enableValidate = False
             MakeReadOnly(True)
             Me.NavigatorControl.OnMovePreviousItemClick()
         End Sub
@@ -135,6 +137,7 @@ Namespace Layout
         Private Sub OnNavigatorDeleteItemClick(ByVal sender As Object, ByVal e As EventArgs) Handles baseNavigatorUserControl.DeleteItemClick
             If DeleteItem() Then
                 Me.NavigatorControl.ResetCurrent()
+                _enableValidate = False
                 MakeReadOnly(True)
             End If
         End Sub
@@ -159,6 +162,7 @@ Namespace Layout
         End Sub
 
         Private Sub OnNavigatorSelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles baseNavigatorUserControl.cboNavigatorSelectedIndexChanged
+            _enableValidate = False
             MakeReadOnly(True)
             Me.NavigatorControl.OnCboNavigatorSelectedIndexChanged()
         End Sub
