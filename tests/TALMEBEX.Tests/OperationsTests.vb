@@ -171,6 +171,30 @@ Public Class OperationsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AControlLeftAfterItsNewRecordWasDeletedLeavesTheRecordShownAsItWas()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10003))
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1100, 800))
+            Dim view As Operations = AddCompleteRecord(host)
+            ChooseAchData(view, "V   ")
+            Dim accountType As WICComboBox = Find(Of WICComboBox)(view, "cboAccountType")
+            accountType.Focus()
+            accountType.SelectedIndex = accountType.Items.Count - 1
+            Application.DoEvents()
+            Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+                NavigatorClick(view, "Delete")
+            End Using
+            ' The record shown now takes its bank data from its owner; leaving the account type box
+            ' must not write the owner's type into the record itself.
+            Dim shown As cVendorOperations = view.CurrentOperation
+            Assert.False(shown.isNew)
+            Find(Of TextBox)(view, "txtEBTLanes").Focus()
+            Application.DoEvents()
+            Assert.True(String.IsNullOrWhiteSpace(shown.ACHAcctTypeCd))
+        End Using
+    End Sub
+
 #Region " Helpers "
 
     ''' <summary>

@@ -12,6 +12,16 @@ Namespace Control
         ''' </summary>
         Private _writtenSinceValidating As Boolean
 
+        ''' <summary>
+        ''' True when the binding writes on validation and its control reports changes of its value.
+        ''' </summary>
+        Private _writesOnValidation As Boolean
+
+        ''' <summary>
+        ''' The value the control was last given from the record, or last wrote to it.
+        ''' </summary>
+        Private _shown As Object
+
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String)
             MyBase.New(propertyName, dataSource, dataMember)
             Me.DataSourceNullValue = Nothing
@@ -48,6 +58,33 @@ Namespace Control
             If Not String.IsNullOrEmpty(Me.FormatString) AndAlso cevent.DesiredType Is GetType(String) AndAlso TypeOf cevent.Value Is IFormattable Then
                 cevent.Value = DirectCast(cevent.Value, IFormattable).ToString(Me.FormatString, Me.FormatInfo)
             End If
+            Dim changed As Reflection.EventInfo = If(Me.Control Is Nothing, Nothing, Me.Control.GetType().GetEvent(Me.PropertyName & "Changed"))
+            If Not _writesOnValidation AndAlso Me.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation _
+                AndAlso changed IsNot Nothing AndAlso changed.EventHandlerType Is GetType(EventHandler) Then
+                _writesOnValidation = True
+                changed.AddEventHandler(Me.Control, New EventHandler(AddressOf OnControlValueChanged))
+            End If
+            Shown(cevent.Value)
+        End Sub
+
+        ''' <summary>
+        ''' The control shows the record's value. As the framework does for a property that reports its
+        ''' changes, the value is written on validation only once the control has changed it; Mono writes
+        ''' it on every validation, so a control left after its record was deleted wrote what it showed of
+        ''' the next record into that record (such as its owner's account type in Operations).
+        ''' </summary>
+        Private Sub Shown(ByVal value As Object)
+            If _writesOnValidation Then
+                _shown = value
+                Me.DataSourceUpdateMode = DataSourceUpdateMode.Never
+            End If
+        End Sub
+
+        Private Sub OnControlValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+            Dim value As Object = CallByName(Me.Control, Me.PropertyName, CallType.Get)
+            If Not Object.Equals(value, _shown) AndAlso Not (Convert.ToString(value) = "" AndAlso Convert.ToString(_shown) = "") Then
+                Me.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation
+            End If
         End Sub
 
         ''' <summary>
@@ -59,6 +96,7 @@ Namespace Control
         ''' report their own changes (Mono's does not), so the screens validate what was entered.
         ''' </summary>
         Protected Overrides Sub OnParse(ByVal cevent As ConvertEventArgs)
+            Shown(cevent.Value)
             MyBase.OnParse(cevent)
             If Not String.IsNullOrEmpty(Me.FormatString) AndAlso TypeOf cevent.Value Is String _
                 AndAlso (cevent.DesiredType Is GetType(Decimal) OrElse cevent.DesiredType Is GetType(Nullable(Of Decimal))) Then
