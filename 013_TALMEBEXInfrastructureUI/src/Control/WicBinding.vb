@@ -58,11 +58,12 @@ Namespace Control
             If Not String.IsNullOrEmpty(Me.FormatString) AndAlso cevent.DesiredType Is GetType(String) AndAlso TypeOf cevent.Value Is IFormattable Then
                 cevent.Value = DirectCast(cevent.Value, IFormattable).ToString(Me.FormatString, Me.FormatInfo)
             End If
-            Dim changed As Reflection.EventInfo = If(Me.Control Is Nothing, Nothing, Me.Control.GetType().GetEvent(Me.PropertyName & "Changed"))
-            If Not _writesOnValidation AndAlso Me.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation _
-                AndAlso changed IsNot Nothing AndAlso changed.EventHandlerType Is GetType(EventHandler) Then
-                _writesOnValidation = True
-                changed.AddEventHandler(Me.Control, New EventHandler(AddressOf OnControlValueChanged))
+            If Not _writesOnValidation AndAlso Me.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation AndAlso Me.Control IsNot Nothing Then
+                Dim changed As Reflection.EventInfo = Me.Control.GetType().GetEvent(Me.PropertyName & "Changed")
+                If changed IsNot Nothing AndAlso changed.EventHandlerType Is GetType(EventHandler) Then
+                    _writesOnValidation = True
+                    changed.AddEventHandler(Me.Control, New EventHandler(AddressOf OnControlValueChanged))
+                End If
             End If
             Shown(cevent.Value)
         End Sub
@@ -80,6 +81,10 @@ Namespace Control
             End If
         End Sub
 
+        ''' <summary>
+        ''' The control's value changed: it is written on validation unless it is still the value shown
+        ''' (an empty text and Nothing being the same).
+        ''' </summary>
         Private Sub OnControlValueChanged(ByVal sender As Object, ByVal e As EventArgs)
             Dim value As Object = CallByName(Me.Control, Me.PropertyName, CallType.Get)
             If Not Object.Equals(value, _shown) AndAlso Not (Convert.ToString(value) = "" AndAlso Convert.ToString(_shown) = "") Then
