@@ -395,6 +395,31 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub ADayPickedInTheCalendarOfTheNavigatorsDateIsTheBuysDate()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As ComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
+            Dim buy As cVendorInvestActivity = DirectCast(view, IComplianceBuy).CurrentComplianceBuy
+            Dim buttons As ToolStripItemCollection = view.NavigatorControl.baseNavigator.Items
+            buttons.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Edit").PerformClick()
+            buttons.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Date").PerformClick()
+            Application.DoEvents()
+            ' F4 opens the calendar on the buy's date; another day of its month is clicked.
+            Dim picker As DateTimePicker = buttons.OfType(Of ToolStripControlHost)().Select(Function(h) h.Control).OfType(Of DateTimePicker)().Single()
+            Dim day As Date = buy.BuyDt.Value.Date.AddDays(If(buy.BuyDt.Value.Day = 1, 1, -1))
+            Invoke(picker, "OnKeyDown", New KeyEventArgs(Keys.F4))
+            Dim calendar As MonthCalendar = DirectCast(GetType(DateTimePicker).GetField("month_calendar", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(picker), MonthCalendar)
+            Dim spot As Drawing.Point = (From y In Enumerable.Range(0, calendar.Height) From x In Enumerable.Range(0, calendar.Width)
+                                         Let hit = calendar.HitTest(x, y) Where hit.HitArea = MonthCalendar.HitArea.Date AndAlso hit.Time.Date = day
+                                         Select New Drawing.Point(x, y)).First()
+            Invoke(calendar, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, spot.X, spot.Y, 0))
+            Invoke(calendar, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, spot.X, spot.Y, 0))
+            Assert.Equal(day, buy.BuyDt.Value.Date)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ABuysListsShowItsRowsAfterAnInvestigationWithoutBuysWasShownFirst()
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))

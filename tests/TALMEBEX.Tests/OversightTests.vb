@@ -156,6 +156,43 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub WhatIsBeingEnteredStaysWithItsRecordWhenTheNavigatorMoves()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As Feedback = host.Open(Of Feedback)("nodeFeedback", "Feedback")
+            Dim records As BindingSource = view.NavigatorControl.BindingSource
+            NavigatorClick(view, "Add")
+            Enter(Find(Of WICComboBox)(view, "cboType"), "OVCH")
+            Assert.True(Save(program))
+            Dim seed As cVendorFeedback = records.Cast(Of cVendorFeedback)().Single(Function(f) f.cVendorFeedbackViolationList.Count = 1)
+            view.NavigatorControl.cboNavigator.SelectedIndex = records.IndexOf(seed)
+            Application.DoEvents()
+
+            ' Edit: a comment, then a violation's details, typed and not left before a move.
+            Dim away As String = If(records.IndexOf(seed) = 0, ">", "<")
+            NavigatorClick(view, "Edit")
+            Dim comments As TextBox = Find(Of TextBox)(view, "txtComments")
+            comments.Focus()
+            comments.Text = "Typed before the move"
+            NavigatorClick(view, away)
+            Assert.NotSame(seed, records.Current)
+            Assert.Equal("Typed before the move", seed.Comment)
+
+            NavigatorClick(view, If(away = ">", "<", ">"))
+            NavigatorClick(view, "Edit")
+            Dim violations As WICDataGridView = Find(Of WICDataGridView)(view, "grdViolation")
+            violations.Focus()
+            violations.CurrentCell = violations.Rows(0).Cells("grdDetails")
+            violations.BeginEdit(True)
+            violations.EditingControl.Text = "Details typed before the move"
+            NavigatorClick(view, away)
+            Assert.Equal("Details typed before the move", seed.cVendorFeedbackViolationList(0).Details)
+            Assert.Empty(DirectCast(records.Current, cVendorFeedback).cVendorFeedbackViolationList)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RoutineMonitoringVisitWithChecklistViolationActionAndBuyTransactionsIsSaved()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)

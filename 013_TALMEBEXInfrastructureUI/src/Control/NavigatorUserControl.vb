@@ -48,7 +48,10 @@ Namespace Control
         Private WithEvents _edit As ToolStripButton
         Private WithEvents _delete As ToolStripButton
         Private WithEvents _pen As ToolStripButton
-        Private WithEvents _datePicker As DateTimePicker
+        ''' <summary>
+        ''' The pen's date box; a day picked in its calendar is taken when the calendar closes (CloseUp).
+        ''' </summary>
+        Private WithEvents _datePicker As WICDateTimePicker
         Private ReadOnly _dateHost As ToolStripControlHost
 
         Private WithEvents _bindingSource As BindingSource
@@ -104,7 +107,7 @@ Namespace Control
             _combo = New ToolStripComboBox()
             _combo.DropDownStyle = ComboBoxStyle.DropDownList
             _combo.Size = New Size(200, 25)
-            _datePicker = New DateTimePicker()
+            _datePicker = New WICDateTimePicker()
             _datePicker.Format = DateTimePickerFormat.Short
             _dateHost = New ToolStripControlHost(_datePicker)
             _dateHost.Visible = False
@@ -420,6 +423,7 @@ Namespace Control
         Public Sub OnMoveNextItemClick()
             If _bindingSource IsNot Nothing Then
                 EndAddOrEdit()
+                EndEntry(Me.FindForm())
                 _bindingSource.MoveNext()
             End If
         End Sub
@@ -430,6 +434,7 @@ Namespace Control
         Public Sub OnMovePreviousItemClick()
             If _bindingSource IsNot Nothing Then
                 EndAddOrEdit()
+                EndEntry(Me.FindForm())
                 _bindingSource.MovePrevious()
             End If
         End Sub
@@ -440,6 +445,7 @@ Namespace Control
         Public Sub OnCboNavigatorSelectedIndexChanged()
             If _bindingSource IsNot Nothing AndAlso _combo.SelectedIndex >= 0 AndAlso _combo.SelectedIndex < _bindingSource.Count Then
                 EndAddOrEdit()
+                EndEntry(Me.FindForm())
                 _bindingSource.Position = _combo.SelectedIndex
             End If
         End Sub
@@ -451,6 +457,7 @@ Namespace Control
         Private Sub OnFirstClick(ByVal sender As Object, ByVal e As EventArgs) Handles _first.Click
             If _enableNavigation AndAlso _bindingSource IsNot Nothing Then
                 EndAddOrEdit()
+                EndEntry(Me.FindForm())
                 _bindingSource.MoveFirst()
             End If
         End Sub
@@ -458,6 +465,7 @@ Namespace Control
         Private Sub OnLastClick(ByVal sender As Object, ByVal e As EventArgs) Handles _last.Click
             If _enableNavigation AndAlso _bindingSource IsNot Nothing Then
                 EndAddOrEdit()
+                EndEntry(Me.FindForm())
                 _bindingSource.MoveLast()
             End If
         End Sub
@@ -591,6 +599,47 @@ Namespace Control
             _currentlyAdding = False
             _currentlyEditing = False
         End Sub
+
+        ''' <summary>
+        ''' Before the records move, what is being entered in the screen is written to the record it
+        ''' was typed into, as the framework's currency managers do when their position changes (the
+        ''' records' ends its current edit, pulling the changed values of the controls bound to it, and
+        ''' a list chained to the records pulls its own as their record changes): a grid cell being
+        ''' edited is committed and a control changed since it was last left writes its value (its
+        ''' binding's update mode is then OnValidation). Mono's write nothing, so the value was shown
+        ''' in the record moved to, and saved there, or was lost.
+        ''' </summary>
+        Private Sub EndEntry(ByVal container As System.Windows.Forms.Control)
+            If container Is Nothing Then
+                Exit Sub
+            End If
+            For Each ctl As System.Windows.Forms.Control In container.Controls
+                Dim grid As DataGridView = TryCast(ctl, DataGridView)
+                If grid IsNot Nothing AndAlso grid.IsCurrentCellInEditMode AndAlso Follows(grid.DataSource) Then
+                    grid.EndEdit()
+                End If
+                For Each bound As Binding In ctl.DataBindings
+                    If bound.IsBinding AndAlso bound.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation AndAlso Follows(bound.DataSource) Then
+                        bound.WriteValue()
+                    End If
+                Next
+                EndEntry(ctl)
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' True when the data source is the records or a list chained below them.
+        ''' </summary>
+        Private Function Follows(ByVal dataSource As Object) As Boolean
+            Dim source As BindingSource = TryCast(dataSource, BindingSource)
+            Do While source IsNot Nothing
+                If source Is _bindingSource Then
+                    Return True
+                End If
+                source = TryCast(source.DataSource, BindingSource)
+            Loop
+            Return False
+        End Function
 
         Private Sub UpdateButtons()
             If Not _rightsKnown Then
