@@ -88,6 +88,35 @@ Public Class DemographicsTests
     End Sub
 
     <Fact>
+    Public Sub AMaskedBoxClickedAfterAContactCellHasTheFocus()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        NavigatorClick(view, "Edit")
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(1).Cells("grdFirstName")
+        grid.BeginEdit(True)
+        Application.DoEvents()
+        Dim storeNumber = Find(Of MaskedTextBox)(view, "txtGeneralStoreNumber")
+        Click(storeNumber)
+        Assert.True(storeNumber.Focused)
+        shell.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A mouse-down on the control as the program's message loop passes it on.
+    ''' </summary>
+    Private Shared Sub Click(ByVal control As Control)
+        Dim down As Message = Message.Create(control.Handle, &H201, New IntPtr(1), New IntPtr(&H50005))
+        If Not Application.FilterMessage(down) Then
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {down})
+        End If
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
     Public Sub AnAddressOfTheChainIsShownReadOnlyAndAnAddressGoesOnlyWhenNoContactUsesItsType()
         Dim root As New WorkItem()
         Dim shell = StartShell(root)

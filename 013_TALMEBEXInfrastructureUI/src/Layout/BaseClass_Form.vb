@@ -28,6 +28,10 @@ Namespace Layout
         Private _headerText As String
         Private _showDeferred As Boolean
 
+        Shared Sub New()
+            Application.AddMessageFilter(New FocusOnClick())
+        End Sub
+
         Public Sub New()
             Me.txtFocus = New TextBox()
             Me.txtFocus.Name = "txtFocus"
@@ -41,6 +45,35 @@ Namespace Layout
             Me.Controls.Add(Me.lblModifiedUser)
             Me.Controls.Add(Me.lblmodifiedDate)
         End Sub
+
+        ''' <summary>
+        ''' A control of a screen or popup that is clicked has the focus before it hears of the click,
+        ''' as the framework's controls take it on a mouse-down. Mono's make the control clicked the
+        ''' active one, but give it the focus only while the program's window still holds it: not
+        ''' after a message box, nor after a grid's editing box, which had it, was hidden as the grid
+        ''' was left. The control then took no keys and a combo wrote no pick. When the control left
+        ''' refuses to be left (its validation is cancelled), the click is not passed on, as Mono's
+        ''' own mouse-down then passes on none.
+        ''' </summary>
+        Private Class FocusOnClick
+            Implements IMessageFilter
+
+            Private Const WM_LBUTTONDOWN As Integer = &H201
+
+            Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+                If m.Msg <> WM_LBUTTONDOWN Then
+                    Return False
+                End If
+                Dim clicked As System.Windows.Forms.Control = System.Windows.Forms.Control.FromHandle(m.HWnd)
+                If clicked Is Nothing OrElse clicked.Focused OrElse Not clicked.CanSelect _
+                    OrElse Not (TypeOf clicked.FindForm() Is BaseClass_Form OrElse TypeOf clicked.FindForm() Is BaseClass_Simple_Popup) Then
+                    Return False
+                End If
+                clicked.Focus()
+                Dim container As IContainerControl = clicked.GetContainerControl()
+                Return container IsNot Nothing AndAlso container.ActiveControl IsNot clicked
+            End Function
+        End Class
 
         Friend Shared Function NewAuditLabel(ByVal name As String, ByVal location As Point) As Label
             Dim label As New Label()
