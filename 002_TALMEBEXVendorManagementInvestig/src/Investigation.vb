@@ -733,7 +733,9 @@ Public Class Investigation
     End Sub
 
     Private Sub MyNavigator_DateEntered(ByVal sender As Object, ByVal e As Infrastructure.Interface.EventArgs(Of Date)) Handles MyNavigator.DateEntered
+        ' Changing the investigation date through the navigator revalidates the investigation at once.
         CurrentInvestigation.RecordedDt = e.Data
+        ValidateData(CurrentInvestigation)
     End Sub
 
     Private Sub cboStatus_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cboStatus.SelectionChangeCommitted

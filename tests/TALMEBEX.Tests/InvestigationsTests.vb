@@ -140,6 +140,33 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub AnInvestigationDateEnteredWithTheNavigatorsPenIsCheckedAtOnce()
+        Dim program As New ProgramFixture()
+        Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Dim navigator As NavigatorUserControl = GetNavigator(view)
+            Dim pen = Sub(day As Date)
+                          Invoke(navigator, "OnPenClick", Nothing, EventArgs.Empty)
+                          DirectCast(GetField(navigator, "_datePicker"), DateTimePicker).Value = day
+                          Invoke(navigator, "OnDatePickerKeyDown", Nothing, New KeyEventArgs(Keys.Enter))
+                      End Sub
+            Invoke(view, "OnEditItemClick")
+            pen(vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId).RecordedDt.Date)
+            Using boxes As New MessageBoxAnswers(DialogResult.OK)
+                Assert.False(host.Save())
+                Assert.Contains("Investigation Date must be unique.", boxes.Texts.Single())
+            End Using
+            pen(Date.Today.AddDays(-10))
+            Using boxes As New MessageBoxAnswers()
+                Assert.True(host.Save())
+                Assert.Empty(boxes.Texts)
+            End Using
+        End Using
+        Assert.Equal(Date.Today.AddDays(-10), ServerInvestigation(program, OngoingId).RecordedDt.Date)
+    End Sub
+
+    <Fact>
     Public Sub CmpAssessmentIsComputedFromTheRedemptionsCappedAtTheMaximumAndItsBalanceChains()
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
