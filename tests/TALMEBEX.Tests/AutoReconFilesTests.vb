@@ -127,6 +127,24 @@ Public Class AutoReconFilesTests
     End Sub
 
     <Fact>
+    Public Sub LookingAtAD4sE2LinesLeavesNothingToSaveWhenTheScreenIsLeft()
+        Dim program As ProgramFixture = Offline(New ProgramFixture())
+        LoadRSR(program, 10001)
+        Using host As New ScreenHost(program, "RSR", New Drawing.Size(1200, 800), True)
+            Dim view As Recon.AutoReconFiles = host.Open(Of Recon.AutoReconFiles)("NodeAutoReconFiles", "Auto Recon")
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK, Sub(popup) Click(popup, "btnCancel"))
+                ClickCell(Find(Of DataGridView)(view, "grdD4Records"), 0, 0)
+                program.Root.State("NextUnitOfWork") = "nodeVendorSearch"
+                Dim closing As New EventArgs(Of Boolean)(True)
+                program.Root.EventTopics("CloseYourView").Fire(Nothing, closing, program.Root, PublicationScope.Global)
+                modals.Check()
+                Assert.Empty(modals.Texts)
+                Assert.True(closing.Data)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub E2AdjustmentTakesTheTickedLinesAndNeedsAnAmountAndADescriptionAndCancelUndoesIt()
         Dim program As ProgramFixture = Offline(New ProgramFixture())
         LoadRSR(program, 10001)
