@@ -156,6 +156,23 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub AVendorsFirstFeedbackTakesTheDateEnteredInAViolationRow()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10002))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As Feedback = host.Open(Of Feedback)("nodeFeedback", "Feedback")
+            NavigatorClick(view, "Add")
+            Click(view, "btnAddViolation")
+            Dim violations As WICDataGridView = Find(Of WICDataGridView)(view, "grdViolation")
+            violations.CurrentCell = violations.Rows(0).Cells("grdViolationDate")
+            violations.BeginEdit(False)
+            DirectCast(violations.EditingControl, GridDatePickerControl).NullableValue = Date.Today
+            violations.EndEdit()
+            Assert.Equal(Of Date?)(Date.Today, DirectCast(violations.Rows(0).DataBoundItem, cVendorFeedbackViolation).ViolationDtDisplay)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RoutineMonitoringVisitWithChecklistViolationActionAndBuyTransactionsIsSaved()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)

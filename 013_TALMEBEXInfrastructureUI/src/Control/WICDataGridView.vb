@@ -150,8 +150,11 @@ Namespace Control
 
         ''' <summary>
         ''' The binding source the grid is bound to was given another list (its DataSource or
-        ''' DataMember set): the grid is bound again, so its columns take their values from the new
-        ''' list (the runtime maps the columns to the list's properties only on binding).
+        ''' DataMember set) or its list's properties changed (PropertyDescriptorChanged, as when a
+        ''' chained list gets the items of its parent's first record): the grid is bound again, so
+        ''' its columns take their values from the new list, as the framework's grid maps them again
+        ''' (Mono's maps the columns to the list's properties only on binding: the cells of a list
+        ''' bound while it had none of them kept what was entered to themselves).
         ''' </summary>
         Private Sub OnBoundListReplaced(ByVal sender As Object, ByVal e As EventArgs)
             Dim source As Object = Me.DataSource
@@ -194,8 +197,12 @@ Namespace Control
         ''' <summary>
         ''' A row added through the binding source's AddNew becomes the current record and row, as the
         ''' framework's binding source makes the new item current (Mono's leaves the position as it was).
+        ''' A change of the list's properties binds the grid again (OnBoundListReplaced).
         ''' </summary>
         Private Sub OnBoundListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs)
+            If e.ListChangedType = System.ComponentModel.ListChangedType.PropertyDescriptorChanged Then
+                OnBoundListReplaced(sender, e)
+            End If
             ' The edit Mono starts on the row shown after the list was reset is dropped: left open,
             ' it would be written into whatever record that row shows after the next reset.
             If e.ListChangedType = System.ComponentModel.ListChangedType.Reset AndAlso Me.IsCurrentCellInEditMode Then
