@@ -457,6 +457,34 @@ Public Class OversightTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub APanOfTwelveDigitsIsCompletedByTypingItsLastFour()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
+            NavigatorClick(view, "Edit")
+            Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
+            Click(view, "btnAddTransaction")
+            Dim row As Integer = transactions.CurrentRow.Index
+            ClickCell(transactions, "chkManual", row)
+            TransactionOf(transactions, row).DisplayPAN = "601056000000"
+
+            ' F2, End, and four digits typed: the dash shown is not one of the 16 digits.
+            transactions.Focus()
+            transactions.CurrentCell = transactions.Rows(row).Cells("colPan")
+            transactions.BeginEdit(False)
+            Dim editor As TextBox = DirectCast(transactions.EditingControl, TextBox)
+            editor.Select(editor.TextLength, 0)
+            For Each digit As Char In "0009"
+                Dim key As New KeyPressEventArgs(digit)
+                Invoke(editor, "OnKeyPress", key)
+                If Not key.Handled Then editor.SelectedText = digit
+            Next
+            Assert.Equal("6010-560000000009", editor.Text)
+        End Using
+    End Sub
+
 #End Region
 
 #Region "Helpers"

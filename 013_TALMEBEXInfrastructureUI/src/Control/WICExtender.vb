@@ -133,8 +133,8 @@ Namespace Control
                 Return False
             End If
             If rule.IntegerLength > 0 Then
-                Dim integerPart As String = newText.Split("."c)(0).TrimStart("-"c)
-                Return integerPart.Length <= rule.IntegerLength
+                ' Only digits count: a PAN is shown with a dash before its last eight digits.
+                Return newText.Split("."c)(0).Count(AddressOf Char.IsDigit) <= rule.IntegerLength
             End If
             Return True
         End Function
