@@ -88,6 +88,35 @@ Public Class DemographicsTests
     End Sub
 
     <Fact>
+    Public Sub AContactsPhoneEditCancelledWithEscapeClosesItsBoxAndTheNextEditIsKept()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Find(Of Button)(view, "btnAddRow").PerformClick()
+        Application.DoEvents()
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        SetCell(grid, "grdFirstName", "Rita")
+        SetCell(grid, "grdLastName", "Moss")
+        grid.CurrentCell = grid.CurrentRow.Cells("grdBusinessPhoneNumber")
+        Dim before As Object = grid.CurrentCell.Value
+        grid.BeginEdit(True)
+        Dim box As Control = grid.EditingControl
+        box.Text = "1"
+        Dim escape As Message = Message.Create(box.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero)
+        box.PreProcessMessage(escape)
+        Application.DoEvents()
+        Assert.False(box.Visible)
+        Assert.Equal(before, grid.CurrentCell.Value)
+
+        SetCell(grid, "grdBusinessPhoneNumber", "(302) 555-0111")
+        Assert.Equal("(302) 555-0111", grid.CurrentCell.Value)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnAddressOfTheChainIsShownReadOnlyAndAnAddressGoesOnlyWhenNoContactUsesItsType()
         Dim root As New WorkItem()
         Dim shell = StartShell(root)

@@ -24,6 +24,17 @@ Namespace Control
                    AndAlso ((e.KeyCode >= Keys.D0 AndAlso e.KeyCode <= Keys.Z) OrElse (e.KeyCode >= Keys.NumPad0 AndAlso e.KeyCode <= Keys.NumPad9))
         End Function
 
+        ''' <summary>
+        ''' The editing control is hidden when the edit ends, as the framework's grid hides it (Mono's
+        ''' only takes away the controls of its own cells). Left shown over the cell it took the clicks
+        ''' meant for the grid; after an edit cancelled with Escape it kept what was typed and took the
+        ''' next edit, which was lost.
+        ''' </summary>
+        Public Overrides Sub DetachEditingControl()
+            MyBase.DetachEditingControl()
+            Me.DataGridView.EditingControl.Visible = False
+        End Sub
+
         Protected Overrides Sub Paint(ByVal graphics As Graphics, ByVal clipBounds As Rectangle, ByVal cellBounds As Rectangle, ByVal rowIndex As Integer, _
                                       ByVal cellState As DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, _
                                       ByVal errorText As String, ByVal cellStyle As DataGridViewCellStyle, _

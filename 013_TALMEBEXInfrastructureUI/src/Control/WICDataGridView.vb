@@ -18,7 +18,6 @@ Namespace Control
         Private _canDelete As Boolean = True
         Private _boundSource As BindingSource
         Private _addingNew As Boolean
-        Private _editorHidden As Boolean
         Private _emptying As Boolean
         Private _settingCurrentCell As Boolean
 
@@ -118,7 +117,6 @@ Namespace Control
 
         Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
             MyBase.OnCellBeginEdit(e)
-            _editorHidden = False
             If Not e.Cancel Then
                 _rowEditing = e.RowIndex
             End If
@@ -377,20 +375,6 @@ Namespace Control
                 Next
             End If
             MyBase.OnCellFormatting(e)
-        End Sub
-
-
-        ''' <summary>
-        ''' A date editor is shown only while its cell is being edited: Mono leaves it shown over the
-        ''' cell after the edit, where it takes the clicks meant for the grid, so the cell cannot be
-        ''' edited again. It is hidden once per edit.
-        ''' </summary>
-        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-            If Not _editorHidden AndAlso TypeOf Me.EditingControl Is GridDatePickerControl AndAlso Me.EditingControl.Visible AndAlso Not Me.IsCurrentCellInEditMode Then
-                _editorHidden = True
-                Me.EditingControl.Visible = False
-            End If
-            MyBase.OnPaint(e)
         End Sub
 
         ''' <summary>
