@@ -71,6 +71,27 @@ Public Class DemographicsTests
         shell.Close()
     End Sub
 
+    ''' <summary>
+    ''' A save rebinds the address many times; the bindings it replaces leave the screen, so a second
+    ''' save in one visit has no more of them to show than the first, and takes no longer.
+    ''' </summary>
+    <Fact>
+    Public Sub ASecondSaveInOneVisitLeavesNoMoreAddressBindingsThanTheFirst()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Dim counts As New List(Of Integer)
+        For Each aliasName As String In New String() {"FreshWay One", "FreshWay Two"}
+            NavigatorClick(view, "Edit")
+            Enter(view, "txtVendorAliasName", aliasName)
+            Assert.True(Save(root))
+            counts.Add(Find(Of TextBox)(view, "txtAddressLine1").DataBindings(0).BindingManagerBase.Bindings.Count)
+        Next
+        Assert.Equal(counts(0), counts(1))
+        shell.Close()
+    End Sub
+
     <Fact>
     Public Sub AContactWhoseEmailIsClearedIsSaved()
         Dim root As New WorkItem()

@@ -22,6 +22,19 @@ Namespace Control
         ''' </summary>
         Private _shown As Object
 
+        ''' <summary>
+        ''' The bindings of the control this binding joined, once it formatted its first value.
+        ''' </summary>
+        Private _bindings As ControlBindingsCollection
+
+        ''' <summary>
+        ''' Mono's handler of a binding's manager moving, and Mono's removal of a binding from a collection.
+        ''' </summary>
+        Private Shared ReadOnly _positionChangedHandler As Reflection.MethodInfo = _
+            GetType(Binding).GetMethod("PositionChangedHandler", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly _removeBinding As Reflection.MethodInfo = _
+            GetType(BindingsCollection).GetMethod("Remove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String)
             MyBase.New(propertyName, dataSource, dataMember)
             Me.DataSourceNullValue = Nothing
@@ -65,7 +78,29 @@ Namespace Control
                     changed.AddEventHandler(Me.Control, New EventHandler(AddressOf OnControlValueChanged))
                 End If
             End If
+            If _bindings Is Nothing AndAlso Me.Control IsNot Nothing Then
+                _bindings = Me.Control.DataBindings
+                AddHandler _bindings.CollectionChanged, AddressOf OnControlBindingsChanged
+            End If
             Shown(cevent.Value)
+        End Sub
+
+        ''' <summary>
+        ''' The control's bindings changed: once this binding is no longer among them it no longer
+        ''' listens to the control or writes to the record, and leaves its binding manager, as the
+        ''' framework's does when it is removed. Mono's keeps both, so the bindings a screen removed
+        ''' and added again (Demographics rebinds its address many times a save) were all still shown
+        ''' and their handlers run, and each save took longer than the one before.
+        ''' </summary>
+        Private Sub OnControlBindingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
+            If _bindings(Me.PropertyName) Is Me Then Return
+            RemoveHandler _bindings.CollectionChanged, AddressOf OnControlBindingsChanged
+            If _writesOnValidation Then
+                Me.Control.GetType().GetEvent(Me.PropertyName & "Changed").RemoveEventHandler(Me.Control, New EventHandler(AddressOf OnControlValueChanged))
+            End If
+            Me.DataSourceUpdateMode = DataSourceUpdateMode.Never
+            RemoveHandler Me.BindingManagerBase.PositionChanged, DirectCast([Delegate].CreateDelegate(GetType(EventHandler), Me, _positionChangedHandler), EventHandler)
+            _removeBinding.Invoke(Me.BindingManagerBase.Bindings, New Object() {Me})
         End Sub
 
         ''' <summary>
