@@ -423,7 +423,6 @@ Namespace Control
         Public Sub OnMoveNextItemClick()
             If _bindingSource IsNot Nothing Then
                 EndAddOrEdit()
-                EndEntry(Me.FindForm())
                 _bindingSource.MoveNext()
             End If
         End Sub
@@ -434,7 +433,6 @@ Namespace Control
         Public Sub OnMovePreviousItemClick()
             If _bindingSource IsNot Nothing Then
                 EndAddOrEdit()
-                EndEntry(Me.FindForm())
                 _bindingSource.MovePrevious()
             End If
         End Sub
@@ -445,7 +443,6 @@ Namespace Control
         Public Sub OnCboNavigatorSelectedIndexChanged()
             If _bindingSource IsNot Nothing AndAlso _combo.SelectedIndex >= 0 AndAlso _combo.SelectedIndex < _bindingSource.Count Then
                 EndAddOrEdit()
-                EndEntry(Me.FindForm())
                 _bindingSource.Position = _combo.SelectedIndex
             End If
         End Sub
@@ -457,7 +454,6 @@ Namespace Control
         Private Sub OnFirstClick(ByVal sender As Object, ByVal e As EventArgs) Handles _first.Click
             If _enableNavigation AndAlso _bindingSource IsNot Nothing Then
                 EndAddOrEdit()
-                EndEntry(Me.FindForm())
                 _bindingSource.MoveFirst()
             End If
         End Sub
@@ -465,7 +461,6 @@ Namespace Control
         Private Sub OnLastClick(ByVal sender As Object, ByVal e As EventArgs) Handles _last.Click
             If _enableNavigation AndAlso _bindingSource IsNot Nothing Then
                 EndAddOrEdit()
-                EndEntry(Me.FindForm())
                 _bindingSource.MoveLast()
             End If
         End Sub
@@ -595,7 +590,12 @@ Namespace Control
 
 #Region "List"
 
+        ''' <summary>
+        ''' Ends the add or edit before the records move; what is being entered is first written to
+        ''' its record (EndEntry).
+        ''' </summary>
         Private Sub EndAddOrEdit()
+            EndEntry(Me.FindForm())
             _currentlyAdding = False
             _currentlyEditing = False
         End Sub
