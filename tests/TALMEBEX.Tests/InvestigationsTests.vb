@@ -167,6 +167,44 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub ACommentTypedWhenTheNavigatorMovesStaysWithItsInvestigation()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Dim ongoing As cVendorInvestigation = view.CurrentInvestigation
+            Dim buttons = GetNavigator(view).baseNavigator.Items.OfType(Of ToolStripButton)()
+            buttons.Single(Function(b) b.Text = "Edit").PerformClick()
+            Dim comments As TextBox = Find(Of TextBox)(view, "txtComments")
+            comments.Focus()
+            comments.Text = "Typed before the move"
+            buttons.Single(Function(b) b.Text = ">").PerformClick()
+            Assert.NotSame(ongoing, view.CurrentInvestigation)
+            Assert.Equal("Typed before the move", ongoing.Comments)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ADateTypedAfterTheNavigatorsPenIsClickedIsTheInvestigationsDate()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Dim navigator As NavigatorUserControl = GetNavigator(view)
+            Invoke(view, "OnEditItemClick")
+            Invoke(navigator, "OnPenClick", Nothing, EventArgs.Empty)
+            Dim picker As Control = DirectCast(GetField(navigator, "_datePicker"), Control)
+            Dim day As Date = Date.Today.AddDays(-12)
+            For Each typed As Char In day.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture)
+                Dim key As Message = Message.Create(picker.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+                GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(picker, New Object() {key})
+            Next
+            Invoke(navigator, "OnDatePickerKeyDown", Nothing, New KeyEventArgs(Keys.Enter))
+            Assert.Equal(day, view.CurrentInvestigation.RecordedDt.Date)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CmpAssessmentIsComputedFromTheRedemptionsCappedAtTheMaximumAndItsBalanceChains()
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))

@@ -195,6 +195,26 @@ Public Class OperationsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The screen clears the online order options when Online Vendor is unticked, reading the box's
+    ''' new value in the record; ticking it keeps an option ticked before.
+    ''' </summary>
+    <Fact>
+    Public Sub TickingOnlineVendorKeepsAnOrderOptionAndUntickingItClearsThem()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10002))
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1100, 800))
+            Dim view As Operations = AddCompleteRecord(host)
+            Enter(Find(Of ToggleCheckBox)(view, "chkCashier"), True)
+            ' A click on the box sets its CheckState.
+            Dim online As ToggleCheckBox = Find(Of ToggleCheckBox)(view, "chkOnline")
+            online.CheckState = CheckState.Checked
+            Assert.Equal(True, view.CurrentOperation.OOOCashierIn)
+            online.CheckState = CheckState.Unchecked
+            Assert.Null(view.CurrentOperation.OOOCashierIn)
+        End Using
+    End Sub
+
 #Region " Helpers "
 
     ''' <summary>

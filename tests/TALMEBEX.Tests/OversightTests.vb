@@ -308,6 +308,25 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub ATimeCellPassedThroughWithoutAChangeLeavesTheTransactionWithoutADate()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
+            NavigatorClick(view, "Edit")
+            Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
+            Click(view, "btnAddTransaction")
+            Dim row As Integer = transactions.CurrentRow.Index
+            ClickCell(transactions, "chkManual", row)
+            transactions.Focus()
+            transactions.CurrentCell = transactions.Rows(row).Cells("colTime")
+            transactions.BeginEdit(True)
+            transactions.CurrentCell = transactions.Rows(row).Cells("colclaimAmt")
+            Assert.False(TransactionOf(transactions, row).DisplayDate.HasValue)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SASanctionTickedWhileTheActionsDateIsEditedIsSaved()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)

@@ -282,10 +282,11 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' Shows a cell's date without marking the cell changed.
+        ''' Shows a cell's date; the cell counts as unchanged until the user changes it.
         ''' </summary>
         Friend Sub LoadValue(ByVal value As Nullable(Of Date))
             _loading = True
+            _valueChanged = False
             Try
                 Me.NullableValue = value
             Finally

@@ -120,10 +120,11 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' Shows a cell's text under the mask without marking the cell changed.
+        ''' Shows a cell's text under the mask; the cell counts as unchanged until the user changes it.
         ''' </summary>
         Friend Sub LoadText(ByVal mask As String, ByVal text As String)
             _loading = True
+            _valueChanged = False
             Try
                 Me.Mask = mask
                 Me.Text = text

@@ -35,6 +35,19 @@ Namespace Control
             Me.DataGridView.EditingControl.Visible = False
         End Sub
 
+        ''' <summary>
+        ''' An edit whose editor was not changed writes nothing, as the framework's grid commits only a
+        ''' changed cell; Mono's writes the editor's value on every commit, so a time cell only passed
+        ''' through stored the time its editor starts at.
+        ''' </summary>
+        Protected Overrides Function SetValue(ByVal rowIndex As Integer, ByVal value As Object) As Boolean
+            Dim editor As IDataGridViewEditingControl = If(Me.IsInEditMode, TryCast(Me.DataGridView.EditingControl, IDataGridViewEditingControl), Nothing)
+            If editor IsNot Nothing AndAlso Not editor.EditingControlValueChanged Then
+                Return False
+            End If
+            Return MyBase.SetValue(rowIndex, value)
+        End Function
+
         Protected Overrides Sub Paint(ByVal graphics As Graphics, ByVal clipBounds As Rectangle, ByVal cellBounds As Rectangle, ByVal rowIndex As Integer, _
                                       ByVal cellState As DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, _
                                       ByVal errorText As String, ByVal cellStyle As DataGridViewCellStyle, _

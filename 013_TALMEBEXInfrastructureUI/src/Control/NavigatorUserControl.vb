@@ -469,6 +469,7 @@ Namespace Control
             If Not _enableNavigation Then
                 Exit Sub
             End If
+            EndEntry(Me.FindForm())
             If MovePreviousItemClickEvent IsNot Nothing Then
                 RaiseEvent MovePreviousItemClick(Me, EventArgs.Empty)
             Else
@@ -480,6 +481,7 @@ Namespace Control
             If Not _enableNavigation Then
                 Exit Sub
             End If
+            EndEntry(Me.FindForm())
             If MoveNextItemClickEvent IsNot Nothing Then
                 RaiseEvent MoveNextItemClick(Me, EventArgs.Empty)
             Else
@@ -491,6 +493,7 @@ Namespace Control
             If _syncing OrElse Not _enableNavigation Then
                 Exit Sub
             End If
+            EndEntry(Me.FindForm())
             If cboNavigatorSelectedIndexChangedEvent IsNot Nothing Then
                 RaiseEvent cboNavigatorSelectedIndexChanged(Me, EventArgs.Empty)
             Else
@@ -592,7 +595,8 @@ Namespace Control
 
         ''' <summary>
         ''' Ends the add or edit before the records move; what is being entered is first written to
-        ''' its record (EndEntry).
+        ''' its record (EndEntry). A move clicked in the navigator writes it before the screen hears
+        ''' of the move, so the screen's own work (browse mode) finds it in the record.
         ''' </summary>
         Private Sub EndAddOrEdit()
             EndEntry(Me.FindForm())

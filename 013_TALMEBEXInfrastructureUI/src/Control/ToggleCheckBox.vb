@@ -129,12 +129,21 @@ Namespace Control
             MyBase.OnClick(e)
         End Sub
 
+        ''' <summary>
+        ''' A change of the box is written to its record before the screen hears of it
+        ''' (CheckStateChanged), so the screen's handlers read the box's new value in the record (as
+        ''' Operations' online options do); a value the binding has just shown is not written back.
+        ''' </summary>
         Protected Overrides Sub OnCheckStateChanged(ByVal e As EventArgs)
+            RaiseEvent SelectedChanged(Me, EventArgs.Empty)
+            Dim bound As Binding = Me.DataBindings("Selected")
+            If bound IsNot Nothing AndAlso bound.IsBinding AndAlso bound.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation Then
+                bound.WriteValue()
+            End If
             MyBase.OnCheckStateChanged(e)
             If _childControl IsNot Nothing Then
                 _childControl.Enabled = Me.Checked
             End If
-            RaiseEvent SelectedChanged(Me, EventArgs.Empty)
         End Sub
 
     End Class

@@ -61,6 +61,13 @@ Namespace Control
         Private Shared ReadOnly _monthCalendar As Reflection.FieldInfo = _
             GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
+        Private Shared ReadOnly _selectNextPart As Reflection.MethodInfo = _
+            GetType(DateTimePicker).GetMethod("SelectNextPart", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly _endDateEdit As Reflection.MethodInfo = _
+            GetType(DateTimePicker).GetMethod("EndDateEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly _editingPart As Reflection.FieldInfo = _
+            GetType(DateTimePicker).GetField("editing_part_index", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
         Public Sub New()
             MyBase.Format = DateTimePickerFormat.Custom
             _customFormat = MyBase.CustomFormat
@@ -362,6 +369,34 @@ Namespace Control
                 WriteBoundValue()
             End If
             MyBase.OnCloseUp(eventargs)
+        End Sub
+
+        ''' <summary>
+        ''' A date is typed into the box as into the framework's picker: its first part is selected
+        ''' when it gets the focus, a part typed in full moves on to the next one, and a separator ends
+        ''' the part being typed. Mono's selects no part until one is clicked, and stays on a part typed
+        ''' in full, so a date typed after the navigator's Date was clicked went nowhere.
+        ''' </summary>
+        Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
+            MyBase.OnGotFocus(e)
+            If Not Me.ShowCheckBox AndAlso _selectNextPart IsNot Nothing Then
+                _selectNextPart.Invoke(Me, Nothing)
+            End If
+        End Sub
+
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            If _editingPart Is Nothing OrElse _selectNextPart Is Nothing OrElse _endDateEdit Is Nothing Then
+                MyBase.OnKeyPress(e)
+                Exit Sub
+            End If
+            Dim typing As Boolean = CInt(_editingPart.GetValue(Me)) >= 0
+            MyBase.OnKeyPress(e)
+            If Char.IsDigit(e.KeyChar) AndAlso CInt(_editingPart.GetValue(Me)) < 0 Then
+                _selectNextPart.Invoke(Me, Nothing)
+            ElseIf typing AndAlso Not Char.IsDigit(e.KeyChar) AndAlso Not Char.IsControl(e.KeyChar) Then
+                _endDateEdit.Invoke(Me, New Object() {True})
+                _selectNextPart.Invoke(Me, Nothing)
+            End If
         End Sub
 
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
