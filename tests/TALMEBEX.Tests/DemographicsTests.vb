@@ -167,6 +167,71 @@ Public Class DemographicsTests
     End Sub
 
     <Fact>
+    Public Sub APhoneTypedInAContactsCellReplacesTheAreaCodeItShowsSelected()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Find(Of Button)(view, "btnAddRow").PerformClick()
+        Application.DoEvents()
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        SetCell(grid, "grdFirstName", "Rita")
+        SetCell(grid, "grdLastName", "Moss")
+        grid.Focus()
+        grid.CurrentCell = grid.CurrentRow.Cells("grdBusinessPhoneNumber")
+        Assert.Equal("(302)    -", grid.EditingControl.Text)
+        For Each digit As Char In "3025550999"
+            Press(grid, CType(AscW(digit), Keys))
+        Next
+        Press(grid, Keys.Tab)
+        Assert.Equal("(302) 555-0999", grid.CurrentRow.Cells("grdBusinessPhoneNumber").Value)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HomeAndEndInAContactsPhoneCellStayInItsBox()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Find(Of Button)(view, "btnAddRow").PerformClick()
+        Application.DoEvents()
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        SetCell(grid, "grdFirstName", "Rita")
+        SetCell(grid, "grdLastName", "Moss")
+        grid.Focus()
+        grid.CurrentCell = grid.CurrentRow.Cells("grdBusinessPhoneNumber")
+        Press(grid, Keys.Home)
+        Assert.Equal("grdBusinessPhoneNumber", grid.CurrentCell.OwningColumn.Name)
+        Press(grid, Keys.End)
+        Assert.Equal("grdBusinessPhoneNumber", grid.CurrentCell.OwningColumn.Name)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A key pressed, as the program's message loop passes it on to whichever of the grid and its
+    ''' editor has the focus: its key-down, and for a digit the character it types.
+    ''' </summary>
+    Private Shared Sub Press(ByVal grid As DataGridView, ByVal key As Keys)
+        Dim messages As New List(Of Integer) From {&H100}
+        If key >= Keys.D0 AndAlso key <= Keys.D9 Then
+            messages.Add(&H102)
+        End If
+        For Each kind As Integer In messages
+            Dim target As Control = If(grid.EditingControl IsNot Nothing AndAlso grid.EditingControl.Focused, grid.EditingControl, grid)
+            Dim m As Message = Message.Create(target.Handle, kind, New IntPtr(key), IntPtr.Zero)
+            If Not target.PreProcessMessage(m) Then
+                GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {m})
+            End If
+        Next
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
     Public Sub AnAddressOfTheChainIsShownReadOnlyAndAnAddressGoesOnlyWhenNoContactUsesItsType()
         Dim root As New WorkItem()
         Dim shell = StartShell(root)

@@ -62,7 +62,13 @@ Namespace Control
                 Return Me.Text
             End Get
             Set(ByVal value As Object)
-                LoadText(Me.Mask, Convert.ToString(value))
+                ' Mono's grid sets the text again after PrepareEditingControlForEdit (the framework's
+                ' gives it only through the cell's InitializeEditingControl): loaded again, the box
+                ' lost the selection made there, and the digits typed went in front of the pre-filled
+                ' ones instead of replacing them. The text the box already shows is left as it is.
+                If Convert.ToString(value) <> Me.Text Then
+                    LoadText(Me.Mask, Convert.ToString(value))
+                End If
             End Set
         End Property
 
@@ -113,7 +119,15 @@ Namespace Control
             End Select
         End Function
 
+        ''' <summary>
+        ''' The box takes the focus from its grid, as the framework's grid gives it to its editing control
+        ''' (Mono's keeps the focus and passes the keys on to the box, then handles Home, End, Left and
+        ''' Right itself: they moved to another cell, which took the digits typed next).
+        ''' </summary>
         Public Sub PrepareEditingControlForEdit(ByVal selectAll As Boolean) Implements IDataGridViewEditingControl.PrepareEditingControlForEdit
+            If _dataGridView IsNot Nothing AndAlso _dataGridView.ContainsFocus Then
+                Me.Focus()
+            End If
             If selectAll Then
                 Me.SelectAll()
             End If
