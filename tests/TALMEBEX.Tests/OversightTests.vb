@@ -210,6 +210,29 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub TabAfterTheFirstTypePickedInANewViolationRowGoesOnToTheNextCell()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As Feedback = host.Open(Of Feedback)("nodeFeedback", "Feedback")
+            NavigatorClick(view, "Edit")
+            Click(view, "btnAddViolation")
+            Dim violations As WICDataGridView = Find(Of WICDataGridView)(view, "grdViolation")
+            Dim violation As cVendorFeedbackViolation = DirectCast(violations.CurrentRow.DataBoundItem, cVendorFeedbackViolation)
+            violation.ViolationDtDisplay = Date.Today
+            violations.Focus()
+            violations.CurrentCell = violations.CurrentRow.Cells("grdViolationType")
+            violations.EditingControl.Focus()
+            DirectCast(violations.EditingControl, ComboBox).SelectedValue = Overcharging
+            Invoke(violations, "ProcessDataGridViewKey", New KeyEventArgs(Keys.Tab))
+            Application.DoEvents()
+            Assert.Equal(5S, violation.SanctionPts)
+            Assert.Equal(violations.Columns("grdPoints").Index, violations.CurrentCellAddress.X)
+            Assert.True(violations.ContainsFocus)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RoutineMonitoringVisitWithChecklistViolationActionAndBuyTransactionsIsSaved()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)

@@ -267,14 +267,21 @@ Namespace Control
         ''' <summary>
         ''' A pick in a drop-down column whose values are not text (such as ids) is stored as the
         ''' ValueMember of the item picked and ends the edit: Mono tries to store the text shown, which
-        ''' fails, and would keep the cell in edit mode. Other data errors reach the screen.
+        ''' fails, and would keep the cell in edit mode. The grid keeps the focus the editor had, as the
+        ''' framework's EndEdit leaves it in the grid (Mono's drops the editor with the focus, which
+        ''' went elsewhere, as to the navigator a new row's first type enabled, and took the keys
+        ''' typed next). Other data errors reach the screen.
         ''' </summary>
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
             Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
             If picker IsNot Nothing AndAlso (e.Context And DataGridViewDataErrorContexts.Commit) <> 0 AndAlso e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 _
                 AndAlso TypeOf Me.Columns(e.ColumnIndex) Is DataGridViewComboBoxColumn AndAlso Not String.IsNullOrEmpty(picker.ValueMember) Then
+                Dim focused As Boolean = picker.ContainsFocus
                 Me.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = picker.SelectedValue
                 Me.CancelEdit()
+                If focused Then
+                    Me.Focus()
+                End If
                 e.ThrowException = False
                 OnCellEndEdit(New DataGridViewCellEventArgs(e.ColumnIndex, e.RowIndex))
                 Return
@@ -285,10 +292,16 @@ Namespace Control
         ''' <summary>
         ''' A cell made current while the grid does not have the focus (the bound list moved or was
         ''' reset) is not put in edit mode, as in the framework's grid (Mono's edits it at once, and
-        ''' the edit then lands in whatever record the row shows next).
+        ''' the edit then lands in whatever record the row shows next). A drop-down cell being edited
+        ''' ends its edit first, OnDataError storing the pick, as the framework's grid commits the
+        ''' pick and moves on (Mono's EndEdit reports the text shown as not parsed, and the move, as
+        ''' by the Tab after a pick, was refused).
         ''' </summary>
         Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, _
                                                                ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            If TypeOf Me.EditingControl Is ComboBox AndAlso Me.IsCurrentCellInEditMode AndAlso Me.CurrentCellAddress <> New Point(columnIndex, rowIndex) Then
+                Me.EndEdit()
+            End If
             _settingCurrentCell = True
             Try
                 Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
