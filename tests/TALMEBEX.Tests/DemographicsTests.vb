@@ -170,15 +170,7 @@ Public Class DemographicsTests
     Public Sub APhoneTypedInAContactsCellReplacesTheAreaCodeItShowsSelected()
         Dim root As New WorkItem()
         Dim shell = StartShell(root)
-        DataService(root).GetVendor(FreshWay101)
-        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
-        Find(Of Button)(view, "btnAddRow").PerformClick()
-        Application.DoEvents()
-        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
-        SetCell(grid, "grdFirstName", "Rita")
-        SetCell(grid, "grdLastName", "Moss")
-        grid.Focus()
-        grid.CurrentCell = grid.CurrentRow.Cells("grdBusinessPhoneNumber")
+        Dim grid = EditNewContactsPhone(shell, root)
         Assert.Equal("(302)    -", grid.EditingControl.Text)
         For Each digit As Char In "3025550999"
             Press(grid, CType(AscW(digit), Keys))
@@ -194,6 +186,20 @@ Public Class DemographicsTests
     Public Sub HomeAndEndInAContactsPhoneCellStayInItsBox()
         Dim root As New WorkItem()
         Dim shell = StartShell(root)
+        Dim grid = EditNewContactsPhone(shell, root)
+        Press(grid, Keys.Home)
+        Assert.Equal("grdBusinessPhoneNumber", grid.CurrentCell.OwningColumn.Name)
+        Press(grid, Keys.End)
+        Assert.Equal("grdBusinessPhoneNumber", grid.CurrentCell.OwningColumn.Name)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Vendor 10001's Demographics with a contact row added, named, and its phone cell being edited.
+    ''' </summary>
+    Private Shared Function EditNewContactsPhone(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal root As WorkItem) As DataGridView
         DataService(root).GetVendor(FreshWay101)
         Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
         Find(Of Button)(view, "btnAddRow").PerformClick()
@@ -203,14 +209,8 @@ Public Class DemographicsTests
         SetCell(grid, "grdLastName", "Moss")
         grid.Focus()
         grid.CurrentCell = grid.CurrentRow.Cells("grdBusinessPhoneNumber")
-        Press(grid, Keys.Home)
-        Assert.Equal("grdBusinessPhoneNumber", grid.CurrentCell.OwningColumn.Name)
-        Press(grid, Keys.End)
-        Assert.Equal("grdBusinessPhoneNumber", grid.CurrentCell.OwningColumn.Name)
-        Using New MessageBoxAnswers(DialogResult.No)
-            shell.Close()
-        End Using
-    End Sub
+        Return grid
+    End Function
 
     ''' <summary>
     ''' A key pressed, as the program's message loop passes it on to whichever of the grid and its

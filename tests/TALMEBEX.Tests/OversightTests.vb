@@ -336,11 +336,8 @@ Public Class OversightTests
         program.DataService.GetVendor(FreshWay101)
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
-            NavigatorClick(view, "Edit")
             Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
-            Click(view, "btnAddTransaction")
-            Dim row As Integer = transactions.CurrentRow.Index
-            ClickCell(transactions, "chkManual", row)
+            Dim row As Integer = AddManualTransaction(view, transactions)
             transactions.Focus()
             transactions.CurrentCell = transactions.Rows(row).Cells("colTime")
             transactions.BeginEdit(True)
@@ -559,11 +556,8 @@ Public Class OversightTests
         program.DataService.GetVendor(FreshWay101)
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
             Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
-            NavigatorClick(view, "Edit")
             Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
-            Click(view, "btnAddTransaction")
-            Dim row As Integer = transactions.CurrentRow.Index
-            ClickCell(transactions, "chkManual", row)
+            Dim row As Integer = AddManualTransaction(view, transactions)
             TransactionOf(transactions, row).DisplayPAN = "601056000000"
 
             ' F2, End, and four digits typed: the dash shown is not one of the 16 digits.
@@ -619,6 +613,17 @@ Public Class OversightTests
     ''' <summary>
     ''' A click on the content of the grid's cell (a link or a check box).
     ''' </summary>
+    ''' <summary>
+    ''' Edit, then a transaction row added and ticked Manual; returns the row.
+    ''' </summary>
+    Private Shared Function AddManualTransaction(ByVal view As RoutineMonitoring, ByVal transactions As WICDataGridView) As Integer
+        NavigatorClick(view, "Edit")
+        Click(view, "btnAddTransaction")
+        Dim row As Integer = transactions.CurrentRow.Index
+        ClickCell(transactions, "chkManual", row)
+        Return row
+    End Function
+
     Private Shared Sub ClickCell(ByVal grid As DataGridView, ByVal columnName As String, ByVal row As Integer)
         Dim column As Integer = grid.Columns(columnName).Index
         grid.CurrentCell = grid.Rows(row).Cells(column)
