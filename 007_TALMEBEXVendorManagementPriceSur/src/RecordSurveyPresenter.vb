@@ -67,10 +67,11 @@ Public Class RecordSurveyPresenter
     Protected Overrides Sub BindViewWithContext(ByVal makeReadOnly As Boolean)
         ' When no survey ID is in state, _mainViewedGuid keeps its previous value, which is
         ' Guid.Empty on the first bind. A non-GUID string makes New Guid throw
-        ' FormatException.
+        ' FormatException. A survey handed over in state is taken once.
         Dim SurveyID As String = CStr(Me.WorkItem.State("Survey ID"))
         If Not String.IsNullOrEmpty(SurveyID) Then
             _mainViewedGuid = New Guid(SurveyID)
+            Me.WorkItem.State.Remove("Survey ID")
         End If
 
 
@@ -431,8 +432,7 @@ Public Class RecordSurveyPresenter
 
         Me.WorkItem.SmartParts.Remove(recordVendorSurveyPopup)
 
-        ' Rebinds the main view. A survey ID in WorkItem state takes precedence over the one
-        ' captured by SetViewContext.
+        ' Rebinds the main view on the survey captured by SetViewContext.
         Me.BindViewWithContext(False)
 
     End Sub

@@ -304,6 +304,27 @@ Public Class PriceSurveysTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheSurveyPickedAfterOneHandedOverStaysCurrentWhenAVendorsPopupCloses()
+        Using app As New PriceSurveyProgram()
+            Dim navigator As NavigatorUserControl = NavigatorOf(app.Open("nodeRecordSurvey"))
+            navigator.BindingSource.Position = navigator.BindingSource.IndexOf(navigator.BindingSource.Cast(Of cPriceSurvey)().Single(Function(s) s.ID.Equals(AnnualSurvey)))
+            Pump()
+            app.Open("nodeSurveyList")
+            Dim view As Form = app.Open("nodeRecordSurvey")
+            navigator = NavigatorOf(view)
+            Assert.Equal(AnnualSurvey, DirectCast(navigator.BindingSource.Current, cPriceSurvey).ID)
+
+            navigator.BindingSource.Position = navigator.BindingSource.IndexOf(navigator.BindingSource.Cast(Of cPriceSurvey)().Single(Function(s) s.ID.Equals(SpotSurvey)))
+            Pump()
+            Using popup As New PopupActor(Sub(dialog As Form) Press(dialog, "btnClose"))
+                ClickLink(view, "grdVendor", "grdName", Function(v As cSurveyVendor) v.FFVendorID = 10001)
+                Assert.True(popup.Done)
+            End Using
+            Assert.Equal(SpotSurvey, DirectCast(navigator.BindingSource.Current, cPriceSurvey).ID)
+        End Using
+    End Sub
+
 #End Region
 
 #Region " Driving the screens "
