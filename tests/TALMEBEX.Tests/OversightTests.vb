@@ -210,6 +210,25 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub ADateTypedIntoAViolationsDateCellIsTheViolationsDate()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As Feedback = host.Open(Of Feedback)("nodeFeedback", "Feedback")
+            NavigatorClick(view, "Edit")
+            Dim violations As WICDataGridView = Find(Of WICDataGridView)(view, "grdViolation")
+            violations.CurrentCell = violations.Rows(0).Cells("grdViolationDate")
+            violations.BeginEdit(False)
+            For Each typed As Char In "11/20/2026"
+                Dim key As Message = Message.Create(violations.EditingControl.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+                GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(violations.EditingControl, New Object() {key})
+            Next
+            violations.EndEdit()
+            Assert.Equal(Of Date?)(New Date(2026, 11, 20), DirectCast(violations.Rows(0).DataBoundItem, cVendorFeedbackViolation).ViolationDtDisplay)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TabAfterTheFirstTypePickedInANewViolationRowGoesOnToTheNextCell()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)

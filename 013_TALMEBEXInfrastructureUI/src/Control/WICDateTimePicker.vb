@@ -67,6 +67,8 @@ Namespace Control
             GetType(DateTimePicker).GetMethod("EndDateEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Private Shared ReadOnly _editingPart As Reflection.FieldInfo = _
             GetType(DateTimePicker).GetField("editing_part_index", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly _selectedPart As Reflection.MethodInfo = _
+            GetType(DateTimePicker).GetMethod("GetSelectedPartIndex", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
         Public Sub New()
             MyBase.Format = DateTimePickerFormat.Custom
@@ -374,8 +376,11 @@ Namespace Control
         ''' <summary>
         ''' A date is typed into the box as into the framework's picker: its first part is selected
         ''' when it gets the focus, a part typed in full moves on to the next one, and a separator ends
-        ''' the part being typed. Mono's selects no part until one is clicked, and stays on a part typed
-        ''' in full, so a date typed after the navigator's Date was clicked went nowhere.
+        ''' the part being typed; a digit typed while no part is selected goes into the first part. Mono's
+        ''' selects no part until one is clicked (a click on a separator or the blank after the date
+        ''' unselects them all, and a grid's editor gets no focus event), drops a digit typed while none
+        ''' is, and stays on a part typed in full, so a date typed after the navigator's Date was clicked
+        ''' went nowhere and one typed into a grid's date cell lost its first digit.
         ''' </summary>
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
@@ -385,9 +390,12 @@ Namespace Control
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-            If _editingPart Is Nothing OrElse _selectNextPart Is Nothing OrElse _endDateEdit Is Nothing Then
+            If _editingPart Is Nothing OrElse _selectNextPart Is Nothing OrElse _endDateEdit Is Nothing OrElse _selectedPart Is Nothing Then
                 MyBase.OnKeyPress(e)
                 Exit Sub
+            End If
+            If Char.IsDigit(e.KeyChar) AndAlso CInt(_selectedPart.Invoke(Me, Nothing)) < 0 Then
+                _selectNextPart.Invoke(Me, Nothing)
             End If
             Dim typing As Boolean = CInt(_editingPart.GetValue(Me)) >= 0
             MyBase.OnKeyPress(e)
