@@ -347,6 +347,23 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub AnAmountCellPassedThroughWithoutAChangeKeepsTheAmount()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
+            Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
+            Dim row As Integer = AddManualTransaction(view, transactions)
+            TransactionOf(transactions, row).DisplayClaimedAmt = "5.40"
+            transactions.Focus()
+            transactions.CurrentCell = transactions.Rows(row).Cells("colclaimAmt")
+            transactions.BeginEdit(True)
+            transactions.CurrentCell = transactions.Rows(row).Cells("colpaidAmt")
+            Assert.Equal("$5.40", TransactionOf(transactions, row).DisplayClaimedAmt)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SASanctionTickedWhileTheActionsDateIsEditedIsSaved()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)

@@ -223,6 +223,20 @@ Public Class PriceSurveysTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnOverridePriceOnlyPassedThroughLetsTheUserMoveOn()
+        Using app As New PriceSurveyProgram()
+            Dim results As Form = app.Calculate(AnnualSurvey, "FI")
+            Dim grid As DataGridView = DirectCast(FindControl(results, "grdDetail"), DataGridView)
+            TypeInto(grid, grid.Rows(0).Cells("grdOverridePrice"), "4.99")
+            ' The editor shows "$4.99000", which is not parsed as a price; nothing was changed.
+            grid.CurrentCell = grid.Rows(0).Cells("grdOverridePrice")
+            grid.BeginEdit(True)
+            grid.CurrentCell = grid.Rows(0).Cells("grdInclude")
+            Assert.Equal("grdInclude", grid.CurrentCell.OwningColumn.Name)
+        End Using
+    End Sub
+
 #End Region
 
 #Region " Rules "

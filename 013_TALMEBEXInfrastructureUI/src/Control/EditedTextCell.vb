@@ -36,16 +36,21 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' An edit whose editor was not changed writes nothing, as the framework's grid commits only a
-        ''' changed cell; Mono's writes the editor's value on every commit, so a time cell only passed
-        ''' through stored the time its editor starts at.
+        ''' An edit whose editor was not changed writes nothing (EditorUnchanged).
         ''' </summary>
         Protected Overrides Function SetValue(ByVal rowIndex As Integer, ByVal value As Object) As Boolean
-            Dim editor As IDataGridViewEditingControl = If(Me.IsInEditMode, TryCast(Me.DataGridView.EditingControl, IDataGridViewEditingControl), Nothing)
-            If editor IsNot Nothing AndAlso Not editor.EditingControlValueChanged Then
-                Return False
-            End If
-            Return MyBase.SetValue(rowIndex, value)
+            Return Not EditorUnchanged(Me) AndAlso MyBase.SetValue(rowIndex, value)
+        End Function
+
+        ''' <summary>
+        ''' Whether the cell is being edited and its editor was not changed: the edit then writes
+        ''' nothing, as the framework's grid commits only a changed cell; Mono's writes the editor's
+        ''' value on every commit, so a time cell only passed through stored the time its editor
+        ''' starts at, and a text cell the text it shows (WICDataGridView's TextCell).
+        ''' </summary>
+        Friend Shared Function EditorUnchanged(ByVal cell As DataGridViewCell) As Boolean
+            Dim editor As IDataGridViewEditingControl = If(cell.IsInEditMode, TryCast(cell.DataGridView.EditingControl, IDataGridViewEditingControl), Nothing)
+            Return editor IsNot Nothing AndAlso Not editor.EditingControlValueChanged
         End Function
 
         Protected Overrides Sub Paint(ByVal graphics As Graphics, ByVal clipBounds As Rectangle, ByVal cellBounds As Rectangle, ByVal rowIndex As Integer, _

@@ -398,6 +398,40 @@ Namespace Control
         End Sub
 
         ''' <summary>
+        ''' A text column's cells are TextCells, which write nothing from an editor that was not changed.
+        ''' </summary>
+        Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
+            If e.Column.CellType Is GetType(DataGridViewTextBoxCell) Then
+                e.Column.CellTemplate = New TextCell()
+            End If
+            MyBase.OnColumnAdded(e)
+        End Sub
+
+        ''' <summary>
+        ''' A text cell whose editor was not changed neither parses nor writes its text when the edit
+        ''' ends, as the framework's grid commits only a changed cell (EditedTextCell.EditorUnchanged).
+        ''' Mono's wrote the text shown back on every end of an edit: an amount shown as "$5.40" went
+        ''' to a record that does not parse the "$" and was lost, and a price shown as "$4.99000",
+        ''' which does not parse, kept the edit from ending, so no other cell could be reached.
+        ''' </summary>
+        Private Class TextCell
+            Inherits DataGridViewTextBoxCell
+
+            Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, _
+                                                          ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, _
+                                                          ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
+                If EditedTextCell.EditorUnchanged(Me) Then
+                    Return Me.Value
+                End If
+                Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
+            End Function
+
+            Protected Overrides Function SetValue(ByVal rowIndex As Integer, ByVal value As Object) As Boolean
+                Return Not EditedTextCell.EditorUnchanged(Me) AndAlso MyBase.SetValue(rowIndex, value)
+            End Function
+        End Class
+
+        ''' <summary>
         ''' A column given its data property after the grid was bound takes its values from it: the
         ''' grid is bound again (the runtime maps the columns to the list's properties only on binding).
         ''' </summary>
