@@ -215,6 +215,37 @@ Public Class OperationsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TickingTwentyFourHoursStoresEveryDayTicked()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10002))
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1100, 800))
+            Dim view As Operations = AddCompleteRecord(host)
+            ' Clicks set the boxes' CheckState; the screen then sets each day's Checked.
+            Find(Of ToggleCheckBox)(view, "chkMonday").CheckState = CheckState.Unchecked
+            Find(Of ToggleCheckBox)(view, "chk24Hours").CheckState = CheckState.Checked
+            Dim added As cVendorOperations = view.CurrentOperation
+            Assert.Equal(Enumerable.Repeat(True, 7), {added.SundayIn, added.MondayIn, added.TuesdayIn, added.WednesdayIn, added.ThursdayIn, added.FridayIn, added.SaturdayIn})
+            Assert.True(Save(program))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SameEachDayStaysTickedAndCopiesSundaysHoursToEveryDay()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1100, 800))
+            Dim view As Operations = AddCompleteRecord(host)
+            Dim sameEachDay As ToggleCheckBox = Find(Of ToggleCheckBox)(view, "chkSameEachDay")
+            sameEachDay.CheckState = CheckState.Checked
+            Dim added As cVendorOperations = view.CurrentOperation
+            Assert.True(sameEachDay.Checked)
+            Assert.Equal(8, added.SaturdayBeginTime.Value.Hour)
+            Assert.Equal(added.SundayEndTime.Value, added.MondayEndTime.Value)
+            Assert.True(Save(program))
+        End Using
+    End Sub
+
 #Region " Helpers "
 
     ''' <summary>

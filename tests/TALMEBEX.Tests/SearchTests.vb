@@ -94,6 +94,25 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub AStatusTickedInTheListIsSearchedForWhenTheListIsClosedByAClickElsewhere()
+        Dim program As New ProgramFixture()
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))
+            Dim view As Basic = host.Open(Of Basic)("nodeVendorSearch", "Vendor Search")
+            Enter(Find(Of TextBox)(view, "txtCity"), "Wilmington")
+            Dim status As WICCheckBoxComboBox = Find(Of WICCheckBoxComboBox)(view, "cboStatus")
+            status.Focus()
+            GetType(ComboBox).GetMethod("OnDropDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(status, New Object() {EventArgs.Empty})
+            Dim list As CheckedListBox = DirectCast(GetType(WICCheckBoxComboBox).GetProperty("_list", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(status), CheckedListBox)
+            list.SetItemChecked(list.Items.IndexOf("Disqualified"), True)
+            ' Mono moves the focus to the box clicked before it closes the list.
+            Find(Of TextBox)(view, "txtZipCode").Focus()
+            GetType(ToolStripManager).GetMethod("FireAppClicked", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+            Click(view, "btnSearch")
+            Assert.Equal(New Integer() {10006, 10002}, VendorNumbers(Find(Of DataGridView)(view, "grdSearchResults")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub StatusAsOfCalendarShowsTheDaysOfTheMonth()
         Dim program As New ProgramFixture()
         Using host As New ScreenHost(program, Nothing, New Drawing.Size(1000, 700))

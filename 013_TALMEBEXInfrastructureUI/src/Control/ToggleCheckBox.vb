@@ -130,19 +130,30 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' A change of the box is written to its record before the screen hears of it
-        ''' (CheckStateChanged), so the screen's handlers read the box's new value in the record (as
-        ''' Operations' online options do); a value the binding has just shown is not written back.
+        ''' A change of the box, clicked or set by the screen, is written to its record before the
+        ''' screen hears of it (CheckedChanged, which comes first, or CheckStateChanged), so the
+        ''' screen's handlers read the box's new value in the record (as Operations' online options and
+        ''' days do); Mono's Checked setter raises no CheckStateChanged, so a day the screen ticked was
+        ''' never written. A value the binding has just shown is not written back.
         ''' </summary>
+        Protected Overrides Sub OnCheckedChanged(ByVal e As EventArgs)
+            WriteSelected()
+            MyBase.OnCheckedChanged(e)
+        End Sub
+
         Protected Overrides Sub OnCheckStateChanged(ByVal e As EventArgs)
+            WriteSelected()
+            MyBase.OnCheckStateChanged(e)
+            If _childControl IsNot Nothing Then
+                _childControl.Enabled = Me.Checked
+            End If
+        End Sub
+
+        Private Sub WriteSelected()
             RaiseEvent SelectedChanged(Me, EventArgs.Empty)
             Dim bound As Binding = Me.DataBindings("Selected")
             If bound IsNot Nothing AndAlso bound.IsBinding AndAlso bound.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation Then
                 bound.WriteValue()
-            End If
-            MyBase.OnCheckStateChanged(e)
-            If _childControl IsNot Nothing Then
-                _childControl.Enabled = Me.Checked
             End If
         End Sub
 

@@ -124,6 +124,12 @@ Namespace Control
             _dropDown.Show(Me, New Point(0, Me.Height))
         End Sub
 
+        ''' <summary>
+        ''' An item ticked or unticked in the list changes SelectedValues at once, and is reported
+        ''' then, as the framework's combo reports a choice in its list before the list closes: on a
+        ''' click elsewhere Mono moves the focus (validating the combo) before it closes the list, so
+        ''' a change reported only on closing was never written to the criteria.
+        ''' </summary>
         Private Sub OnListItemCheck(ByVal sender As Object, ByVal e As ItemCheckEventArgs) Handles _list.ItemCheck
             If _fillingList Then
                 Exit Sub
@@ -133,6 +139,7 @@ Namespace Control
             If e.NewValue = CheckState.Checked Then
                 _checkedValues.Add(value)
             End If
+            RaiseEvent SelectedValuesChanged(Me, EventArgs.Empty)
         End Sub
 
         Private Sub OnCheckListClosed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs)
