@@ -185,6 +185,19 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub AnInvestigationPickedInTheNavigatorsListInEditBecomesTheCurrentOne()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Dim navigator As NavigatorUserControl = GetNavigator(view)
+            navigator.baseNavigator.Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Edit").PerformClick()
+            navigator.cboNavigator.ComboBox.SelectedIndex = 1
+            Assert.Equal(CompletedId, view.CurrentInvestigation.ID)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ADateTypedAfterTheNavigatorsPenIsClickedIsTheInvestigationsDate()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(program.VendorId(10001))
@@ -481,6 +494,24 @@ Public Class InvestigationsTests
             Invoke(calendar, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, spot.X, spot.Y, 0))
             Invoke(calendar, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, spot.X, spot.Y, 0))
             Assert.Equal(day, buy.BuyDt.Value.Date)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnActionsEndTypedBeforeItsStartKeepsTheInvestigationWhenTheNavigatorIsClicked()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As ComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
+            Dim investigations As NavigatorUserControl = DirectCast(GetField(view, "bngPrimary"), NavigatorUserControl)
+            view.NavigatorControl.baseNavigator.Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Edit").PerformClick()
+            Dim actions As DataGridView = Find(Of DataGridView)(view, "grdAction")
+            actions.CurrentCell = actions.Rows(0).Cells("colExpectedEnd")
+            actions.BeginEdit(False)
+            DirectCast(actions.EditingControl, WICDateTimePicker).NullableValue = Date.Today.AddYears(-2)
+            Invoke(investigations, "OnNextClick", Nothing, EventArgs.Empty)
+            Assert.Equal(OngoingId, DirectCast(view, IComplianceBuy).CurrentInvestigation.ID)
+            Assert.False(investigations.EnableNavigation)
         End Using
     End Sub
 

@@ -58,6 +58,12 @@ Namespace Control
         Private _displayMember As String = String.Empty
         Private _valueMember As String = String.Empty
         Private _syncing As Boolean
+        ''' <summary>
+        ''' The record picked in the combo, taken when the pick happens: what is written before the
+        ''' move, and the screen's own work on hearing of it (browse mode), change the current record,
+        ''' and the combo then shows that record again (SelectCurrent).
+        ''' </summary>
+        Private _picked As Integer = -1
 
         Private _addUsed As Boolean = True
         Private _editUsed As Boolean = True
@@ -441,9 +447,9 @@ Namespace Control
         ''' Moves to the record chosen in the combo.
         ''' </summary>
         Public Sub OnCboNavigatorSelectedIndexChanged()
-            If _bindingSource IsNot Nothing AndAlso _combo.SelectedIndex >= 0 AndAlso _combo.SelectedIndex < _bindingSource.Count Then
+            If _bindingSource IsNot Nothing AndAlso _picked >= 0 AndAlso _picked < _bindingSource.Count Then
                 EndAddOrEdit()
-                _bindingSource.Position = _combo.SelectedIndex
+                _bindingSource.Position = _picked
             End If
         End Sub
 
@@ -466,10 +472,9 @@ Namespace Control
         End Sub
 
         Private Sub OnPreviousClick(ByVal sender As Object, ByVal e As EventArgs) Handles _previous.Click
-            If Not _enableNavigation Then
+            If Not (_enableNavigation AndAlso EntryWritten()) Then
                 Exit Sub
             End If
-            EndEntry(Me.FindForm())
             If MovePreviousItemClickEvent IsNot Nothing Then
                 RaiseEvent MovePreviousItemClick(Me, EventArgs.Empty)
             Else
@@ -478,10 +483,9 @@ Namespace Control
         End Sub
 
         Private Sub OnNextClick(ByVal sender As Object, ByVal e As EventArgs) Handles _next.Click
-            If Not _enableNavigation Then
+            If Not (_enableNavigation AndAlso EntryWritten()) Then
                 Exit Sub
             End If
-            EndEntry(Me.FindForm())
             If MoveNextItemClickEvent IsNot Nothing Then
                 RaiseEvent MoveNextItemClick(Me, EventArgs.Empty)
             Else
@@ -490,10 +494,14 @@ Namespace Control
         End Sub
 
         Private Sub OnComboSelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _combo.SelectedIndexChanged
-            If _syncing OrElse Not _enableNavigation Then
+            If _syncing Then
                 Exit Sub
             End If
-            EndEntry(Me.FindForm())
+            _picked = _combo.SelectedIndex
+            If Not (_enableNavigation AndAlso EntryWritten()) Then
+                SelectCurrent()
+                Exit Sub
+            End If
             If cboNavigatorSelectedIndexChangedEvent IsNot Nothing Then
                 RaiseEvent cboNavigatorSelectedIndexChanged(Me, EventArgs.Empty)
             Else
@@ -603,6 +611,17 @@ Namespace Control
             _currentlyAdding = False
             _currentlyEditing = False
         End Sub
+
+        ''' <summary>
+        ''' Writes what is being entered (EndEntry) before a move clicked in the navigator; False
+        ''' when the screen's check of what was written refused it and locked the records
+        ''' (EnableNavigation False): the move is then not made, and the screen stays on its record
+        ''' with the check's message, as after a Tab.
+        ''' </summary>
+        Private Function EntryWritten() As Boolean
+            EndEntry(Me.FindForm())
+            Return _enableNavigation
+        End Function
 
         ''' <summary>
         ''' Before the records move, what is being entered in the screen is written to the record it
