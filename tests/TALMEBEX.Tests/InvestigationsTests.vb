@@ -208,10 +208,7 @@ Public Class InvestigationsTests
             Invoke(navigator, "OnPenClick", Nothing, EventArgs.Empty)
             Dim picker As Control = DirectCast(GetField(navigator, "_datePicker"), Control)
             Dim day As Date = Date.Today.AddDays(-12)
-            For Each typed As Char In day.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture)
-                Dim key As Message = Message.Create(picker.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
-                GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(picker, New Object() {key})
-            Next
+            TypeChars(picker, day.ToString("M/d/yyyy", Globalization.CultureInfo.InvariantCulture))
             Invoke(navigator, "OnDatePickerKeyDown", Nothing, New KeyEventArgs(Keys.Enter))
             Assert.Equal(day, view.CurrentInvestigation.RecordedDt.Date)
         End Using

@@ -219,10 +219,7 @@ Public Class OversightTests
             Dim violations As WICDataGridView = Find(Of WICDataGridView)(view, "grdViolation")
             violations.CurrentCell = violations.Rows(0).Cells("grdViolationDate")
             violations.BeginEdit(False)
-            For Each typed As Char In "11/20/2026"
-                Dim key As Message = Message.Create(violations.EditingControl.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
-                GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(violations.EditingControl, New Object() {key})
-            Next
+            TypeChars(violations.EditingControl, "11/20/2026")
             violations.EndEdit()
             Assert.Equal(Of Date?)(New Date(2026, 11, 20), DirectCast(violations.Rows(0).DataBoundItem, cVendorFeedbackViolation).ViolationDtDisplay)
         End Using

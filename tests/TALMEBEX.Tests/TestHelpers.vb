@@ -38,6 +38,16 @@ Friend Module TestHelpers
         Return shell.MainWorkspace.Controls.OfType(Of T)().Single()
     End Function
 
+    ''' <summary>
+    ''' Types the text into the control as the keyboard does, a character message (WM_CHAR) each.
+    ''' </summary>
+    Public Sub TypeChars(ByVal target As Control, ByVal text As String)
+        For Each typed As Char In text
+            Dim key As Message = Message.Create(target.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero)
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {key})
+        Next
+    End Sub
+
     Private Sub ClickNode(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal nodeName As String)
         Dim tree As TreeView = DirectCast(shell.Controls.Find("tvNavigation", True)(0), TreeView)
         Dim node As TreeNode = tree.Nodes.Find(nodeName, True)(0)
