@@ -268,6 +268,8 @@ Public Class ARFE2Popup
 
                 'Bind data and paint
                 bsE2.ResetBindings(False)
+                ' The rows are made again, so each gets its lock again, as BindData gives it.
+                FormatView()
 
 
                 'draw glyph
@@ -566,9 +568,9 @@ Public Class ARFE2Popup
                     ' Is the check box value not-nullable?
                     If currentE2Record.IncludeVenAdjIn.HasValue Then
                         'Yes, disable the check box
-                        If currentE2Record.IncludeVenAdjIn.Value Then
+                        If currentE2Record.IncludeVenAdjIn.Value AndAlso Not _presenter.IncludedE2Records.ContainsKey(currentE2Record.ID) Then
                             ' A record already flagged True locks its whole row, not just the
-                            ' check box.
+                            ' check box; one ticked in this visit stays open.
                             i.ReadOnly = True
                             Continue For
                         End If

@@ -127,6 +127,36 @@ Public Class AutoReconFilesTests
     End Sub
 
     <Fact>
+    Public Sub AfterTheE2LinesAreSortedALineAlreadyInAnAdjustmentStaysLockedAndALineTickedStaysOpen()
+        Dim program As ProgramFixture = Offline(New ProgramFixture())
+        LoadRSR(program, 10001)
+        Dim d4 As cARFD4 = program.DataService.VendorRSR.cARFList.Single(Function(f) f.FileNm = FileWithoutAdjustment).cARFD4List.Single(Function(d) d.RecSeqNr = 2)
+        Dim adjusted As cARFE2 = d4.cARFE2List.Single()
+        adjusted.IncludeVenAdjIn = True
+        Dim ticked As New cARFE2 With {.ID = Guid.NewGuid(), .ARFD4_ID = d4.ID, .OrigAddSeqNr = 2, .ClaimedAmt = 4D, .PaidAmt = 3D, .MRCCd = "0002"}
+        d4.cARFE2List.Add(ticked)
+        Using host As New ScreenHost(program, "RSR", New Drawing.Size(1200, 800), True)
+            Dim view As Recon.AutoReconFiles = host.Open(Of Recon.AutoReconFiles)("NodeAutoReconFiles", "Auto Recon")
+            MoveTo(view.NavigatorControl.BindingSource, FileWithoutAdjustment)
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK,
+                Sub(popup)
+                    Dim e2 As DataGridView = Find(Of DataGridView)(popup, "grdE2Records")
+                    Tick(e2, d4.cARFE2List.IndexOf(ticked))
+                    Invoke(e2, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(e2.Columns("colClaimAmt").Index, -1, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
+                    Tick(e2, d4.cARFE2List.IndexOf(adjusted))
+                    Assert.True(adjusted.IncludeVenAdjIn.Value)
+                    Tick(e2, d4.cARFE2List.IndexOf(ticked))
+                    Assert.False(ticked.IncludeVenAdjIn.GetValueOrDefault())
+                    Assert.False(Find(Of Button)(popup, "btnCalcAdjust").Enabled)
+                    Click(popup, "btnCancel")
+                End Sub)
+                ClickCell(Find(Of DataGridView)(view, "grdD4Records"), 0, 1)
+                modals.Check()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LookingAtAD4sE2LinesLeavesNothingToSaveWhenTheScreenIsLeft()
         Dim program As ProgramFixture = Offline(New ProgramFixture())
         LoadRSR(program, 10001)

@@ -231,6 +231,23 @@ Public Class OperationsTests
     End Sub
 
     <Fact>
+    Public Sub UntickingTwentyFourHoursClearsTheWeekAndSavesWithEveryDayOff()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, Nothing, New Drawing.Size(1100, 800))
+            Dim view As Operations = AddCompleteRecord(host)
+            Dim allDay As ToggleCheckBox = Find(Of ToggleCheckBox)(view, "chk24Hours")
+            allDay.CheckState = CheckState.Checked
+            allDay.CheckState = CheckState.Unchecked
+            Dim added As cVendorOperations = view.CurrentOperation
+            Assert.Equal(Enumerable.Repeat(False, 7), {added.SundayIn, added.MondayIn, added.TuesdayIn, added.WednesdayIn, added.ThursdayIn, added.FridayIn, added.SaturdayIn})
+            Using boxes As New MessageBoxAnswers(DialogResult.OK)
+                Assert.True(Save(program))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SameEachDayStaysTickedAndCopiesSundaysHoursToEveryDay()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)

@@ -211,6 +211,7 @@ Namespace Control
             Private ReadOnly _source As BindingSource
             Private _record As System.ComponentModel.INotifyPropertyChanged
             Private _reporting As Boolean
+            Private _changedWhileReporting As Boolean
 
             ''' <summary>
             ''' The binding whose value is being written to the record, if any.
@@ -251,19 +252,27 @@ Namespace Control
             End Sub
 
             ''' <summary>
-            ''' Reports the current record as changed; a change made while reporting is part of it.
+            ''' Reports the current record as changed. A change made while reporting (by a handler of
+            ''' the report, or of a control it shows the record in) is reported again once it is done,
+            ''' as the framework reports each change, so the screen checks the record as it stands.
             ''' </summary>
             Public Sub Report(ByVal writing As Binding)
-                If _reporting Then Return
+                If _reporting Then
+                    _changedWhileReporting = True
+                    Return
+                End If
                 _reporting = True
                 Try
-                    _source.ResetCurrentItem()
-                    For Each binding As Binding In _source.CurrencyManager.Bindings
-                        If binding IsNot writing Then
-                            binding.ReadValue()
-                        End If
-                    Next
-                    _onCurrentItemChanged.Invoke(_source, New Object() {EventArgs.Empty})
+                    Do
+                        _changedWhileReporting = False
+                        _source.ResetCurrentItem()
+                        For Each binding As Binding In _source.CurrencyManager.Bindings
+                            If binding IsNot writing Then
+                                binding.ReadValue()
+                            End If
+                        Next
+                        _onCurrentItemChanged.Invoke(_source, New Object() {EventArgs.Empty})
+                    Loop While _changedWhileReporting
                 Finally
                     _reporting = False
                 End Try
