@@ -173,12 +173,11 @@ Public Class InvestigationsTests
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
             Dim ongoing As cVendorInvestigation = view.CurrentInvestigation
-            Dim buttons = GetNavigator(view).baseNavigator.Items.OfType(Of ToolStripButton)()
-            buttons.Single(Function(b) b.Text = "Edit").PerformClick()
+            NavigatorClick(GetNavigator(view), "Edit")
             Dim comments As TextBox = Find(Of TextBox)(view, "txtComments")
             comments.Focus()
             comments.Text = "Typed before the move"
-            buttons.Single(Function(b) b.Text = ">").PerformClick()
+            NavigatorClick(GetNavigator(view), ">")
             Assert.NotSame(ongoing, view.CurrentInvestigation)
             Assert.Equal("Typed before the move", ongoing.Comments)
         End Using
@@ -191,7 +190,7 @@ Public Class InvestigationsTests
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
             Dim navigator As NavigatorUserControl = GetNavigator(view)
-            navigator.baseNavigator.Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Edit").PerformClick()
+            NavigatorClick(navigator, "Edit")
             navigator.cboNavigator.ComboBox.SelectedIndex = 1
             Assert.Equal(CompletedId, view.CurrentInvestigation.ID)
         End Using
@@ -501,7 +500,7 @@ Public Class InvestigationsTests
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As ComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
             Dim investigations As NavigatorUserControl = DirectCast(GetField(view, "bngPrimary"), NavigatorUserControl)
-            view.NavigatorControl.baseNavigator.Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Edit").PerformClick()
+            NavigatorClick(view.NavigatorControl, "Edit")
             Dim actions As DataGridView = Find(Of DataGridView)(view, "grdAction")
             actions.CurrentCell = actions.Rows(0).Cells("colExpectedEnd")
             actions.BeginEdit(False)
@@ -613,6 +612,10 @@ Public Class InvestigationsTests
     Private Shared Function GetNavigator(ByVal view As Control) As NavigatorUserControl
         Return DirectCast(GetMember(view, "NavigatorControl"), NavigatorUserControl)
     End Function
+
+    Private Shared Sub NavigatorClick(ByVal navigator As NavigatorUserControl, ByVal text As String)
+        navigator.baseNavigator.Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = text).PerformClick()
+    End Sub
 
     Private Shared Function Find(Of T As Control)(ByVal view As Control, ByVal name As String) As T
         Return DirectCast(view.Controls.Find(name, True).Single(), T)
