@@ -140,6 +140,44 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub AStatusPickedThatEmptiesTheClosedDateTakesItsMessageAwayAndIsSaved()
+        Dim program As New ProgramFixture()
+        Dim topics As ScreenTopics = ScreenTopics.Listen(program)
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Dim investigation As cVendorInvestigation = view.CurrentInvestigation
+            Dim status As WICComboBox = Find(Of WICComboBox)(view, "cboStatus")
+            ' A status picked in the list, as the mouse picks it; the messages kept are those shown
+            ' once the screen has handled the pick.
+            Dim pick = Sub(code As String)
+                           status.Focus()
+                           status.SelectedItem = status.Items.Cast(Of cCode)().Single(Function(c) c.AssignedCd.Trim() = code)
+                           topics.Texts.Clear()
+                           Invoke(status, "OnSelectionChangeCommitted", EventArgs.Empty)
+                       End Sub
+            NavigatorClick(GetNavigator(view), "Edit")
+            pick("C")
+            ' A day two days before the investigation, picked in the Closed Date's calendar.
+            Find(Of DateTimePicker)(view, "dtmClosed").Value = investigation.RecordedDt.AddDays(-2)
+            Assert.Contains("Investigation Closed Date must be on or after Investigation Date.", topics.Texts)
+
+            ' Ongoing: the screen's handler of the pick empties the Closed Date, and its message goes.
+            pick("O")
+            Assert.Null(investigation.ClosedDt)
+            Assert.DoesNotContain("Investigation Closed Date must be on or after Investigation Date.", topics.Texts)
+            Assert.True(GetNavigator(view).EnableNavigation)
+            Using boxes As New MessageBoxAnswers()
+                Assert.True(host.Save())
+                Assert.Empty(boxes.Texts)
+            End Using
+        End Using
+        Dim saved = ServerInvestigation(program, OngoingId)
+        Assert.Equal("O", saved.InvestigativeStatusCd.Trim())
+        Assert.Null(saved.ClosedDt)
+    End Sub
+
+    <Fact>
     Public Sub AnInvestigationDateEnteredWithTheNavigatorsPenIsCheckedAtOnce()
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))

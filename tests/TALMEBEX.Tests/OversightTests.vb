@@ -363,6 +363,26 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub UpInATimeCellChangesTheTimeAndTheCellStaysCurrent()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
+            Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
+            Dim row As Integer = AddManualTransaction(view, transactions)
+            Assert.True(row > 0)
+            transactions.Focus()
+            transactions.CurrentCell = transactions.Rows(row).Cells("colTime")
+            transactions.BeginEdit(True)
+            Dim picker As GridDatePickerControl = DirectCast(transactions.EditingControl, GridDatePickerControl)
+            Dim shown As Date? = picker.NullableValue
+            Press(transactions, Keys.Up)
+            Assert.Equal(New Drawing.Point(transactions.Columns("colTime").Index, row), transactions.CurrentCellAddress)
+            Assert.NotEqual(shown, picker.NullableValue)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnAmountCellPassedThroughWithoutAChangeKeepsTheAmount()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)

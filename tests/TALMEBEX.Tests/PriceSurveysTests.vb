@@ -304,10 +304,15 @@ Public Class PriceSurveysTests
             Dim view As Form = app.Open("nodeSetupSurvey")
             Dim navigator As NavigatorUserControl = NavigatorOf(view)
             Assert.True(NavigatorItem(view, "Edit").Enabled)
-            navigator.BindingSource.Position = navigator.BindingSource.IndexOf(navigator.BindingSource.Cast(Of cPriceSurvey)().Single(Function(s) s.ID.Equals(AnnualSurvey)))
-            Pump()
+            Navigate(view, ">")
+            Assert.Equal(AnnualSurvey, DirectCast(navigator.BindingSource.Current, cPriceSurvey).ID)
             Assert.False(NavigatorItem(view, "Edit").Enabled)
             Assert.False(NavigatorItem(view, "Delete").Enabled)
+
+            ' Back on a survey without returns, both are offered again.
+            Navigate(view, "<")
+            Assert.True(NavigatorItem(view, "Edit").Enabled)
+            Assert.True(NavigatorItem(view, "Delete").Enabled)
 
             ' A list used by a survey may not be edited either.
             view = app.Open("nodeSurveyList")
@@ -365,7 +370,7 @@ Public Class PriceSurveysTests
         Return NavigatorOf(view).baseNavigator.Items.Cast(Of ToolStripItem)().First(Function(i) i.Text = text)
     End Function
 
-    ''' <summary>Clicks Add, Edit or Delete on the screen's navigator.</summary>
+    ''' <summary>Clicks a button of the screen's navigator.</summary>
     Private Shared Sub Navigate(ByVal view As Control, ByVal text As String)
         NavigatorItem(view, text).PerformClick()
         Pump()

@@ -278,7 +278,16 @@ Namespace Control
             End Select
         End Function
 
+        ''' <summary>
+        ''' The picker takes the focus from its grid, as the framework's grid gives it to its editing
+        ''' control (Mono's keeps the focus and passes the keys on to the picker, then handles them
+        ''' itself as well: Up and Down changed the part and also moved to another row, which took
+        ''' what was typed next).
+        ''' </summary>
         Public Sub PrepareEditingControlForEdit(ByVal selectAll As Boolean) Implements IDataGridViewEditingControl.PrepareEditingControlForEdit
+            If _dataGridView IsNot Nothing AndAlso _dataGridView.ContainsFocus Then
+                Me.Focus()
+            End If
         End Sub
 
         ''' <summary>

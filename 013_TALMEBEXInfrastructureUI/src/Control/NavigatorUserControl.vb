@@ -428,8 +428,7 @@ Namespace Control
         ''' </summary>
         Public Sub OnMoveNextItemClick()
             If _bindingSource IsNot Nothing Then
-                EndAddOrEdit()
-                _bindingSource.MoveNext()
+                MoveTo(_bindingSource.Position + 1)
             End If
         End Sub
 
@@ -438,8 +437,7 @@ Namespace Control
         ''' </summary>
         Public Sub OnMovePreviousItemClick()
             If _bindingSource IsNot Nothing Then
-                EndAddOrEdit()
-                _bindingSource.MovePrevious()
+                MoveTo(_bindingSource.Position - 1)
             End If
         End Sub
 
@@ -448,8 +446,7 @@ Namespace Control
         ''' </summary>
         Public Sub OnCboNavigatorSelectedIndexChanged()
             If _bindingSource IsNot Nothing AndAlso _picked >= 0 AndAlso _picked < _bindingSource.Count Then
-                EndAddOrEdit()
-                _bindingSource.Position = _picked
+                MoveTo(_picked)
             End If
         End Sub
 
@@ -459,15 +456,13 @@ Namespace Control
 
         Private Sub OnFirstClick(ByVal sender As Object, ByVal e As EventArgs) Handles _first.Click
             If _enableNavigation AndAlso _bindingSource IsNot Nothing Then
-                EndAddOrEdit()
-                _bindingSource.MoveFirst()
+                MoveTo(0)
             End If
         End Sub
 
         Private Sub OnLastClick(ByVal sender As Object, ByVal e As EventArgs) Handles _last.Click
             If _enableNavigation AndAlso _bindingSource IsNot Nothing Then
-                EndAddOrEdit()
-                _bindingSource.MoveLast()
+                MoveTo(_bindingSource.Count - 1)
             End If
         End Sub
 
@@ -613,6 +608,22 @@ Namespace Control
         End Sub
 
         ''' <summary>
+        ''' Ends the add or edit and moves to the record at the position, kept within the records. A
+        ''' move to another record first gives Edit, Delete and Add again from the user's rights, before
+        ''' the screen hears of the record: the screen's own handler of the record then turns off what
+        ''' that record does not allow (a survey with recorded returns), so what it turned off for the
+        ''' record before is on again for one that allows it.
+        ''' </summary>
+        Private Sub MoveTo(ByVal position As Integer)
+            EndAddOrEdit()
+            position = Math.Max(0, Math.Min(position, _bindingSource.Count - 1))
+            If position <> _bindingSource.Position Then
+                UpdateButtons()
+                _bindingSource.Position = position
+            End If
+        End Sub
+
+        ''' <summary>
         ''' Writes what is being entered (EndEntry) before a move clicked in the navigator; False
         ''' when the screen's check of what was written refused it and locked the records
         ''' (EnableNavigation False): the move is then not made, and the screen stays on its record
@@ -664,13 +675,17 @@ Namespace Control
             Return False
         End Function
 
+        ''' <summary>
+        ''' Enables the buttons from the rights; Add comes last, so a screen that answers Add being
+        ''' turned on (Compliance Buys, for an investigation no longer ongoing) has the last word.
+        ''' </summary>
         Private Sub UpdateButtons()
             If Not _rightsKnown Then
                 Exit Sub
             End If
-            Me.NavigatorAddIsEnabled = _canAdd
             Me.NavigatorEditIsEnabled = _canEdit AndAlso HasCurrent
             Me.NavigatorDeleteIsEnabled = _canDelete AndAlso HasCurrent
+            Me.NavigatorAddIsEnabled = _canAdd
         End Sub
 
         Private Shared Function ItemValue(ByVal item As Object, ByVal member As String) As Object

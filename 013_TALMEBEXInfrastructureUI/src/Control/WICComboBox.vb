@@ -234,6 +234,25 @@ Namespace Control
             End If
         End Sub
 
+        ''' <summary>
+        ''' Once the screen has handled a pick (SelectionChangeCommitted), the record is reported again,
+        ''' so the screen checks it as its handlers left it: they may set the record's other fields
+        ''' without reporting them (Investigation Details empties the Closed Date of a status that is
+        ''' not closed). The framework's binding writes the pick only when the combo is left, after
+        ''' those handlers; here it was written, and checked, before them.
+        ''' </summary>
+        Protected Overrides Sub OnSelectionChangeCommitted(ByVal e As EventArgs)
+            MyBase.OnSelectionChangeCommitted(e)
+            If Me.ContainsFocus AndAlso Not _readOnly Then
+                For Each b As Binding In Me.DataBindings
+                    Dim source As BindingSource = TryCast(b.DataSource, BindingSource)
+                    If (b.PropertyName = "SelectedValue" OrElse b.PropertyName = "NullableValue") AndAlso source IsNot Nothing AndAlso source.Count > 0 Then
+                        WicBinding.ReportCurrentItem(source)
+                    End If
+                Next
+            End If
+        End Sub
+
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             If _allowNull AndAlso Not _readOnly AndAlso (e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Back) Then
                 Me.SelectedIndex = -1

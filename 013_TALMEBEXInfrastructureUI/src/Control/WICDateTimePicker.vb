@@ -378,9 +378,9 @@ Namespace Control
         ''' when it gets the focus, a part typed in full moves on to the next one, and a separator ends
         ''' the part being typed; a digit typed while no part is selected goes into the first part. Mono's
         ''' selects no part until one is clicked (a click on a separator or the blank after the date
-        ''' unselects them all, and a grid's editor gets no focus event), drops a digit typed while none
-        ''' is, and stays on a part typed in full, so a date typed after the navigator's Date was clicked
-        ''' went nowhere and one typed into a grid's date cell lost its first digit.
+        ''' unselects them all), drops a digit typed while none is, and stays on a part typed in full, so
+        ''' a date typed after the navigator's Date was clicked went nowhere and one typed into a grid's
+        ''' date cell lost its first digit.
         ''' </summary>
         Protected Overrides Sub OnGotFocus(ByVal e As EventArgs)
             MyBase.OnGotFocus(e)
