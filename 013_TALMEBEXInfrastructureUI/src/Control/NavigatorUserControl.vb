@@ -15,9 +15,9 @@ Namespace Control
     ''' Add raises AddingNew (setting e.Data to True cancels), adds a record through the
     ''' BindingSource and raises AddNewItemClick. Edit and Delete only raise their events: removing a
     ''' record is the host's work. Once SetSecurity has given the user's rights, Add is enabled only
-    ''' with the add right, Edit and Delete only with their right and a current record; until then
-    ''' the buttons keep the state they were given. While EnableNavigation is False neither moving
-    ''' nor adding is possible.
+    ''' with the add right, Edit and Delete only with their right and a current record, and so again
+    ''' at each move; until then the buttons keep the state they were given. While EnableNavigation is
+    ''' False neither moving nor adding is possible.
     ''' </remarks>
     Public Class NavigatorUserControl
         Inherits UserControl
