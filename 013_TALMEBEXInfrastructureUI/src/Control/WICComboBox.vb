@@ -159,7 +159,7 @@ Namespace Control
         Private Sub OnBindingsChanged(ByVal sender As Object, ByVal e As System.ComponentModel.CollectionChangeEventArgs)
             Dim binding As Binding = TryCast(e.Element, Binding)
             If e.Action = System.ComponentModel.CollectionChangeAction.Add AndAlso binding IsNot Nothing _
-                AndAlso (binding.PropertyName = "SelectedValue" OrElse binding.PropertyName = "NullableValue") Then
+                AndAlso BindsValue(binding) Then
                 AddHandler binding.Format, AddressOf OnBoundValueShown
                 ' The binding showed its value as it was added, before this handler was there.
                 binding.ReadValue()
@@ -189,6 +189,13 @@ Namespace Control
             Next
         End Sub
 
+        ''' <summary>
+        ''' True for a binding of the combo's value (SelectedValue or NullableValue).
+        ''' </summary>
+        Private Shared Function BindsValue(ByVal binding As Binding) As Boolean
+            Return binding.PropertyName = "SelectedValue" OrElse binding.PropertyName = "NullableValue"
+        End Function
+
         Private Function HasValue(ByVal list As IList, ByVal value As Object) As Boolean
             For Each item As Object In list
                 If Object.Equals(Me.FilterItemOnProperty(item, Me.ValueMember), value) Then
@@ -206,7 +213,7 @@ Namespace Control
         Protected Overrides Sub OnSelectedValueChanged(ByVal e As EventArgs)
             If Me.ContainsFocus AndAlso Not _readOnly AndAlso Not _settingList AndAlso Me.SelectedIndex >= 0 Then
                 For Each b As Binding In Me.DataBindings
-                    If b.PropertyName = "SelectedValue" OrElse b.PropertyName = "NullableValue" Then
+                    If BindsValue(b) Then
                         b.WriteValue()
                         _pickWritten = b
                     End If
@@ -246,7 +253,7 @@ Namespace Control
             If Me.ContainsFocus AndAlso Not _readOnly Then
                 For Each b As Binding In Me.DataBindings
                     Dim source As BindingSource = TryCast(b.DataSource, BindingSource)
-                    If (b.PropertyName = "SelectedValue" OrElse b.PropertyName = "NullableValue") AndAlso source IsNot Nothing AndAlso source.Count > 0 Then
+                    If BindsValue(b) AndAlso source IsNot Nothing AndAlso source.Count > 0 Then
                         WicBinding.ReportCurrentItem(source)
                     End If
                 Next
