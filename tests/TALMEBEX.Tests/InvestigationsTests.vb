@@ -178,6 +178,26 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub AStatusChangedWithTheArrowKeysIsHandledAsAPickFromTheList()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Dim investigation As cVendorInvestigation = view.CurrentInvestigation
+            Dim status As WICComboBox = Find(Of WICComboBox)(view, "cboStatus")
+            NavigatorClick(GetNavigator(view), "Edit")
+            status.Focus()
+            Press(status, Keys.Down)
+            Find(Of DateTimePicker)(view, "dtmClosed").Value = investigation.RecordedDt
+            status.Focus()
+            Press(status, Keys.Up)
+            ' Ongoing again: the screen's handler of the change empties the Closed Date.
+            Assert.Equal("O", investigation.InvestigativeStatusCd.Trim())
+            Assert.Null(investigation.ClosedDt)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnInvestigationDateEnteredWithTheNavigatorsPenIsCheckedAtOnce()
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))

@@ -49,16 +49,18 @@ Friend Module TestHelpers
     End Sub
 
     ''' <summary>
-    ''' A key pressed, as the program's message loop passes it on to whichever of the grid and its
-    ''' editor has the focus: its key-down, and for a digit the character it types.
+    ''' A key pressed on a control, as the program's message loop passes it on (for a grid, to
+    ''' whichever of the grid and its editor has the focus): its key-down, and for a digit the
+    ''' character it types.
     ''' </summary>
-    Public Sub Press(ByVal grid As DataGridView, ByVal key As Keys)
+    Public Sub Press(ByVal control As Control, ByVal key As Keys)
         Dim messages As New List(Of Integer) From {&H100}
         If key >= Keys.D0 AndAlso key <= Keys.D9 Then
             messages.Add(&H102)
         End If
         For Each kind As Integer In messages
-            Dim target As Control = If(grid.EditingControl IsNot Nothing AndAlso grid.EditingControl.Focused, grid.EditingControl, grid)
+            Dim grid As DataGridView = TryCast(control, DataGridView)
+            Dim target As Control = If(grid IsNot Nothing AndAlso grid.EditingControl IsNot Nothing AndAlso grid.EditingControl.Focused, grid.EditingControl, control)
             Dim m As Message = Message.Create(target.Handle, kind, New IntPtr(key), IntPtr.Zero)
             If Not target.PreProcessMessage(m) Then
                 GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {m})

@@ -265,7 +265,27 @@ Namespace Control
                 Me.SelectedIndex = -1
                 e.Handled = True
             End If
+            Dim before As Integer = Me.SelectedIndex
             MyBase.OnKeyDown(e)
+            CommitKeyedChange(before)
+        End Sub
+
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            Dim before As Integer = Me.SelectedIndex
+            MyBase.OnKeyPress(e)
+            CommitKeyedChange(before)
+        End Sub
+
+        ''' <summary>
+        ''' A selection the user changes with the keys (arrow keys, Home/End, Page Up/Down, a letter
+        ''' typed into the list) raises SelectionChangeCommitted, as a pick with the mouse does and as
+        ''' the framework's combo does for either; Mono's raises it for a mouse pick only, so the
+        ''' screen's handler of a pick never ran for a change made with the keys.
+        ''' </summary>
+        Private Sub CommitKeyedChange(ByVal before As Integer)
+            If Me.SelectedIndex <> before Then
+                OnSelectionChangeCommitted(EventArgs.Empty)
+            End If
         End Sub
 
         ''' <summary>
