@@ -66,6 +66,8 @@ Partial Public Class SurveySetup
         ' While this is False, the ListChanged handlers skip validation and SortGrid sorts the
         ' included list.
         _enableValidate = False
+        ' The navigator gave Edit and Delete from the rights again when BindAll handed it the surveys.
+        HandleIfHasRecordedResponses()
 
     End Sub
 

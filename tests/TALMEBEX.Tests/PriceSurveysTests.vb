@@ -324,6 +324,37 @@ Public Class PriceSurveysTests
     End Sub
 
     <Fact>
+    Public Sub ASurveyWithRecordedResponsesStaysLockedAfterASaveAndAfterAnotherSurveyIsDeleted()
+        Using app As New PriceSurveyProgram()
+            Dim view As Form = app.Open("nodeSetupSurvey")
+            Navigate(view, ">")
+            Using boxes As New MessageBoxAnswers(DialogResult.OK)
+                Assert.True(app.Save())
+            End Using
+            Assert.False(NavigatorItem(view, "Edit").Enabled)
+            Assert.False(NavigatorItem(view, "Delete").Enabled)
+
+            ' A survey added from there and saved has no returns: both are offered.
+            Navigate(view, "Add")
+            SetText(view, "txtName", "Winter survey")
+            PickDate(view, "dtmDueDate", Date.Today.AddDays(20))
+            Choose(view, "cboSurveyList", StandardList)
+            Press(view, "btnSelectAll")
+            Assert.True(app.Save())
+            Assert.True(NavigatorItem(view, "Edit").Enabled)
+            Assert.True(NavigatorItem(view, "Delete").Enabled)
+
+            NavigatorOf(view).BindingSource.Position = NavigatorOf(view).BindingSource.IndexOf(NavigatorOf(view).BindingSource.Cast(Of cPriceSurvey)().Single(Function(s) s.ID.Equals(SpotSurvey)))
+            Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+                Navigate(view, "Delete")
+            End Using
+            Assert.Equal(AnnualSurvey, DirectCast(NavigatorOf(view).BindingSource.Current, cPriceSurvey).ID)
+            Assert.False(NavigatorItem(view, "Edit").Enabled)
+            Assert.False(NavigatorItem(view, "Delete").Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheSurveyPickedAfterOneHandedOverStaysCurrentWhenAVendorsPopupCloses()
         Using app As New PriceSurveyProgram()
             Dim navigator As NavigatorUserControl = NavigatorOf(app.Open("nodeRecordSurvey"))

@@ -69,7 +69,8 @@ Namespace Layout
         End Sub
 
         ''' <summary>
-        ''' Called at the end of SetSecurity.
+        ''' Called at the end of SetSecurity, and after a delete, once the navigator has given the
+        ''' rights again for the record that becomes current.
         ''' </summary>
         Protected Overridable Sub OverrideSecurity()
         End Sub
@@ -137,6 +138,7 @@ Namespace Layout
         Private Sub OnNavigatorDeleteItemClick(ByVal sender As Object, ByVal e As EventArgs) Handles baseNavigatorUserControl.DeleteItemClick
             If DeleteItem() Then
                 Me.NavigatorControl.ResetCurrent()
+                OverrideSecurity()
                 _enableValidate = False
                 MakeReadOnly(True)
             End If
