@@ -246,6 +246,7 @@ Namespace Global.TALMEBEX.Services.VendorManagement.BusinessObjects
         Public Property Name As String
         Public Property ID As Guid
         Public Property PCon_ID As Guid
+        Public Property CashValueVoucherIn As Boolean
     End Class
 
     Public Class EducationalBuyChecklist : Inherits ServiceEntityBase

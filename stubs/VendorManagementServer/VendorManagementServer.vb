@@ -107,7 +107,7 @@ Namespace Global.TALMEBEX.VendorManagementProxyService
             SyncLock _lock
                 Return New PriceSurveyDatasetEntity With {
                     .SurveyListList = CopyAll(_data.SurveyLists),
-                    .PriceSurveyList = CopyAll(_data.PriceSurveys),
+                    .PriceSurveyList = _data.PriceSurveys.Select(Function(s) ReadSurvey(s)).ToArray(),
                     .DetailProductsList = CopyAll(_data.DetailProducts),
                     .PeerGroupVendorList = _data.Vendors.Select(Function(v) PeerGroupVendorRow(v)).Where(Function(r) r IsNot Nothing).ToArray(),
                     .ContainerPeerGroupList = CopyAll(_data.ContainerPeerGroups),
@@ -142,6 +142,20 @@ Namespace Global.TALMEBEX.VendorManagementProxyService
                 _data.ContainerPeerGroups = Merge(_data.ContainerPeerGroups, data.ContainerPeerGroupList, data.ContainerPeerGroupDeletedList)
                 Return GetPriceSurvey()
             End SyncLock
+        End Function
+
+        ''' <summary>
+        ''' The survey with the response counts of each of its vendors worked out from the prices
+        ''' stored for it: all of them, and those of foods that are not cash-value-voucher foods.
+        ''' </summary>
+        Private Function ReadSurvey(ByVal stored As PriceSurvey) As PriceSurvey
+            Dim survey As PriceSurvey = Copy(stored)
+            For Each vendor As SurveyVendor In survey.SurveyVendorList
+                Dim priced As SurveyProduct() = _data.SurveyProducts.Where(Function(p) p.SV_ID = vendor.ID AndAlso p.PriceAmt.HasValue).ToArray()
+                vendor.ProductResponses = priced.Length
+                vendor.NonCVVProductResponses = priced.Count(Function(p) _data.DetailProducts.Any(Function(d) d.ID = p.DP_ID AndAlso Not d.CashValueVoucherIn))
+            Next
+            Return survey
         End Function
 
         ''' <summary>The vendor with the peer group of its latest peer-group factors, if it has one.</summary>

@@ -344,6 +344,33 @@ Public Class PriceSurveysTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CalculateIsOfferedAgainWhenASurveyIsOpenedAfterItsRecordedPricesAreSaved()
+        Using app As New PriceSurveyProgram()
+            Dim view As Form = app.OpenWithParameters("nodeRecordSurvey", "FI", "AVG")
+            Using popup As New PopupActor(
+                Sub(dialog As Form)
+                    Dim grid As DataGridView = DirectCast(FindControl(dialog, "grdSurveyProduct"), DataGridView)
+                    For Each row As DataGridViewRow In grid.Rows
+                        TypeInto(grid, row.Cells("grdPrice"), "3.49")
+                    Next
+                    PickDate(dialog, "dtmReceivedDate", Date.Today)
+                    PickDate(dialog, "dtmEnteredDate", Date.Today)
+                    Press(dialog, "btnClose")
+                End Sub)
+                ClickLink(view, "grdVendor", "grdName", Function(v As cSurveyVendor) v.FFVendorID = 10001)
+                Assert.True(popup.Done)
+            End Using
+            Assert.True(FindControl(view, "btnCalculate").Enabled)
+            Assert.True(app.Save())
+
+            app.Open("nodeSurveyList")
+            view = app.Open("nodeRecordSurvey")
+            Assert.Equal(SpotSurvey, DirectCast(NavigatorOf(view).BindingSource.Current, cPriceSurvey).ID)
+            Assert.True(FindControl(view, "btnCalculate").Enabled)
+        End Using
+    End Sub
+
 #End Region
 
 #Region " Driving the screens "
