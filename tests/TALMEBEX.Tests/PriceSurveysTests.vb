@@ -324,6 +324,21 @@ Public Class PriceSurveysTests
     End Sub
 
     <Fact>
+    Public Sub TheDueDateLeftWithTheFocusOnAMoveToBrowseModeTakesNoKeys()
+        Using app As New PriceSurveyProgram()
+            Dim view As Form = app.Open("nodeSetupSurvey")
+            Navigate(view, "Edit")
+            FindControl(view, "dtmDueDate").Focus()
+            Navigate(view, ">")
+            Dim survey As cPriceSurvey = DirectCast(NavigatorOf(view).BindingSource.Current, cPriceSurvey)
+            Dim dueDate As Nullable(Of Date) = survey.DueDt
+            PressKey(view, "dtmDueDate", Keys.Up)
+            PressKey(view, "dtmDueDate", Keys.Delete)
+            Assert.Equal(dueDate, survey.DueDt)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheSurveyPickedAfterOneHandedOverStaysCurrentWhenAVendorsPopupCloses()
         Using app As New PriceSurveyProgram()
             Dim navigator As NavigatorUserControl = NavigatorOf(app.Open("nodeRecordSurvey"))
@@ -378,6 +393,16 @@ Public Class PriceSurveysTests
 
     Private Shared Sub Press(ByVal view As Control, ByVal name As String)
         DirectCast(FindControl(view, name), Button).PerformClick()
+        Pump()
+    End Sub
+
+    ''' <summary>A key pressed in the control, as the program's message loop passes on its key-down.</summary>
+    Private Shared Sub PressKey(ByVal view As Control, ByVal name As String, ByVal key As Keys)
+        Dim target As Control = FindControl(view, name)
+        Dim m As Message = Message.Create(target.Handle, &H100, New IntPtr(key), IntPtr.Zero)
+        If Not target.PreProcessMessage(m) Then
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, New Object() {m})
+        End If
         Pump()
     End Sub
 

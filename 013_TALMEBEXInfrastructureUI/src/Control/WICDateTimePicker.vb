@@ -390,6 +390,9 @@ Namespace Control
         End Sub
 
         Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            If _readOnly Then
+                Exit Sub
+            End If
             If _editingPart Is Nothing OrElse _selectNextPart Is Nothing OrElse _endDateEdit Is Nothing OrElse _selectedPart Is Nothing Then
                 MyBase.OnKeyPress(e)
                 Exit Sub
@@ -407,7 +410,16 @@ Namespace Control
             End If
         End Sub
 
+        ''' <summary>
+        ''' A read-only picker takes no keys (nor, in OnKeyPress, characters), as the framework's,
+        ''' which is disabled and so gets none. Mono leaves the focus in a picker disabled while it has
+        ''' it and passes it the keys, so Up, Down, digits, Delete and F4 (the calendar) changed the
+        ''' record.
+        ''' </summary>
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            If _readOnly Then
+                Exit Sub
+            End If
             If _canBeNull AndAlso (e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Back) Then
                 Me.NullableValue = Nothing
                 WriteBoundValue()
