@@ -355,6 +355,21 @@ Public Class PriceSurveysTests
     End Sub
 
     <Fact>
+    Public Sub TheDueDateLeftWithTheFocusOnAMoveToBrowseModeTakesNoKeys()
+        Using app As New PriceSurveyProgram()
+            Dim view As Form = app.Open("nodeSetupSurvey")
+            Navigate(view, "Edit")
+            FindControl(view, "dtmDueDate").Focus()
+            Navigate(view, ">")
+            Dim survey As cPriceSurvey = DirectCast(NavigatorOf(view).BindingSource.Current, cPriceSurvey)
+            Dim dueDate As Nullable(Of Date) = survey.DueDt
+            TestHelpers.Press(FindControl(view, "dtmDueDate"), Keys.Up)
+            TestHelpers.Press(FindControl(view, "dtmDueDate"), Keys.Delete)
+            Assert.Equal(dueDate, survey.DueDt)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheSurveyPickedAfterOneHandedOverStaysCurrentWhenAVendorsPopupCloses()
         Using app As New PriceSurveyProgram()
             Dim navigator As NavigatorUserControl = NavigatorOf(app.Open("nodeRecordSurvey"))
