@@ -139,20 +139,7 @@ Public Class PriceSurveysTests
     Public Sub AVendorsReturnIsRecordedInThePricePopup()
         Using app As New PriceSurveyProgram()
             Dim view As Form = app.Open("nodeRecordSurvey")
-            Dim prices As New Queue(Of String)({"3.89", "4.79", "2.89", "3.95", "3.35", "3.29", "3.59", "3.15"})
-            Using popup As New PopupActor(
-                Sub(dialog As Form)
-                    Dim grid As DataGridView = DirectCast(FindControl(dialog, "grdSurveyProduct"), DataGridView)
-                    For Each row As DataGridViewRow In grid.Rows
-                        TypeInto(grid, row.Cells("grdPrice"), prices.Dequeue())
-                    Next
-                    PickDate(dialog, "dtmReceivedDate", Date.Today.AddDays(-1))
-                    PickDate(dialog, "dtmEnteredDate", Date.Today)
-                    Press(dialog, "btnClose")
-                End Sub)
-                ClickLink(view, "grdVendor", "grdName", Function(v As cSurveyVendor) v.FFVendorID = 10001)
-                Assert.True(popup.Done)
-            End Using
+            RecordPrices(view, 10001, {"3.89", "4.79", "2.89", "3.95", "3.35", "3.29", "3.59", "3.15"})
             Dim vendor As cSurveyVendor = GridItems(Of cSurveyVendor)(view, "grdVendor").Single(Function(v) v.FFVendorID = 10001)
             Assert.Equal("Yes", vendor.IsEnteredString)
             Assert.Equal("1", FindControl(view, "lblEnteredCount").Text)
@@ -394,19 +381,7 @@ Public Class PriceSurveysTests
     Public Sub CalculateIsOfferedAgainWhenASurveyIsOpenedAfterItsRecordedPricesAreSaved()
         Using app As New PriceSurveyProgram()
             Dim view As Form = app.OpenWithParameters("nodeRecordSurvey", "FI", "AVG")
-            Using popup As New PopupActor(
-                Sub(dialog As Form)
-                    Dim grid As DataGridView = DirectCast(FindControl(dialog, "grdSurveyProduct"), DataGridView)
-                    For Each row As DataGridViewRow In grid.Rows
-                        TypeInto(grid, row.Cells("grdPrice"), "3.49")
-                    Next
-                    PickDate(dialog, "dtmReceivedDate", Date.Today)
-                    PickDate(dialog, "dtmEnteredDate", Date.Today)
-                    Press(dialog, "btnClose")
-                End Sub)
-                ClickLink(view, "grdVendor", "grdName", Function(v As cSurveyVendor) v.FFVendorID = 10001)
-                Assert.True(popup.Done)
-            End Using
+            RecordPrices(view, 10001, Enumerable.Repeat("3.49", 8))
             Assert.True(FindControl(view, "btnCalculate").Enabled)
             Assert.True(app.Save())
 
@@ -452,6 +427,27 @@ Public Class PriceSurveysTests
     Private Shared Sub Press(ByVal view As Control, ByVal name As String)
         DirectCast(FindControl(view, name), Button).PerformClick()
         Pump()
+    End Sub
+
+    ''' <summary>
+    ''' Records a vendor's prices in its popup, one for each food in turn, received yesterday and
+    ''' entered today.
+    ''' </summary>
+    Private Shared Sub RecordPrices(ByVal view As Form, ByVal ffVendorId As Integer, ByVal prices As IEnumerable(Of String))
+        Dim queued As New Queue(Of String)(prices)
+        Using popup As New PopupActor(
+            Sub(dialog As Form)
+                Dim grid As DataGridView = DirectCast(FindControl(dialog, "grdSurveyProduct"), DataGridView)
+                For Each row As DataGridViewRow In grid.Rows
+                    TypeInto(grid, row.Cells("grdPrice"), queued.Dequeue())
+                Next
+                PickDate(dialog, "dtmReceivedDate", Date.Today.AddDays(-1))
+                PickDate(dialog, "dtmEnteredDate", Date.Today)
+                Press(dialog, "btnClose")
+            End Sub)
+            ClickLink(view, "grdVendor", "grdName", Function(v As cSurveyVendor) v.FFVendorID = ffVendorId)
+            Assert.True(popup.Done)
+        End Using
     End Sub
 
     ''' <summary>Runs a handler of the view as its control's event would.</summary>
