@@ -351,12 +351,8 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
-            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
-            Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
-            Dim row As Integer = AddManualTransaction(view, transactions)
-            transactions.Focus()
-            transactions.CurrentCell = transactions.Rows(row).Cells("colTime")
-            transactions.BeginEdit(True)
+            Dim transactions As WICDataGridView = EditNewTransactionsTime(host)
+            Dim row As Integer = transactions.CurrentCell.RowIndex
             transactions.CurrentCell = transactions.Rows(row).Cells("colclaimAmt")
             Assert.False(TransactionOf(transactions, row).DisplayDate.HasValue)
         End Using
@@ -367,13 +363,9 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
-            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
-            Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
-            Dim row As Integer = AddManualTransaction(view, transactions)
+            Dim transactions As WICDataGridView = EditNewTransactionsTime(host)
+            Dim row As Integer = transactions.CurrentCell.RowIndex
             Assert.True(row > 0)
-            transactions.Focus()
-            transactions.CurrentCell = transactions.Rows(row).Cells("colTime")
-            transactions.BeginEdit(True)
             Dim picker As GridDatePickerControl = DirectCast(transactions.EditingControl, GridDatePickerControl)
             Dim shown As Date? = picker.NullableValue
             Press(transactions, Keys.Up)
@@ -664,9 +656,6 @@ Public Class OversightTests
     End Sub
 
     ''' <summary>
-    ''' A click on the content of the grid's cell (a link or a check box).
-    ''' </summary>
-    ''' <summary>
     ''' Edit, then a transaction row added and ticked Manual; returns the row.
     ''' </summary>
     Private Shared Function AddManualTransaction(ByVal view As RoutineMonitoring, ByVal transactions As WICDataGridView) As Integer
@@ -677,6 +666,22 @@ Public Class OversightTests
         Return row
     End Function
 
+    ''' <summary>
+    ''' Opens Routine Monitoring, adds a manual transaction and starts editing its Time cell.
+    ''' </summary>
+    Private Shared Function EditNewTransactionsTime(ByVal host As ScreenHost) As WICDataGridView
+        Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
+        Dim transactions As WICDataGridView = Find(Of WICDataGridView)(view, "grdTransactionManual")
+        Dim row As Integer = AddManualTransaction(view, transactions)
+        transactions.Focus()
+        transactions.CurrentCell = transactions.Rows(row).Cells("colTime")
+        transactions.BeginEdit(True)
+        Return transactions
+    End Function
+
+    ''' <summary>
+    ''' A click on the content of the grid's cell (a link or a check box).
+    ''' </summary>
     Private Shared Sub ClickCell(ByVal grid As DataGridView, ByVal columnName As String, ByVal row As Integer)
         Dim column As Integer = grid.Columns(columnName).Index
         grid.CurrentCell = grid.Rows(row).Cells(column)

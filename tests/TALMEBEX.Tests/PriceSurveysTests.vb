@@ -314,6 +314,7 @@ Public Class PriceSurveysTests
     Public Sub ASurveyWithRecordedResponsesStaysLockedAfterASaveAndAfterAnotherSurveyIsDeleted()
         Using app As New PriceSurveyProgram()
             Dim view As Form = app.Open("nodeSetupSurvey")
+            Dim navigator As NavigatorUserControl = NavigatorOf(view)
             Navigate(view, ">")
             Using boxes As New MessageBoxAnswers(DialogResult.OK)
                 Assert.True(app.Save())
@@ -331,11 +332,11 @@ Public Class PriceSurveysTests
             Assert.True(NavigatorItem(view, "Edit").Enabled)
             Assert.True(NavigatorItem(view, "Delete").Enabled)
 
-            NavigatorOf(view).BindingSource.Position = NavigatorOf(view).BindingSource.IndexOf(NavigatorOf(view).BindingSource.Cast(Of cPriceSurvey)().Single(Function(s) s.ID.Equals(SpotSurvey)))
+            navigator.BindingSource.Position = navigator.BindingSource.IndexOf(navigator.BindingSource.Cast(Of cPriceSurvey)().Single(Function(s) s.ID.Equals(SpotSurvey)))
             Using boxes As New MessageBoxAnswers(DialogResult.Yes)
                 Navigate(view, "Delete")
             End Using
-            Assert.Equal(AnnualSurvey, DirectCast(NavigatorOf(view).BindingSource.Current, cPriceSurvey).ID)
+            Assert.Equal(AnnualSurvey, DirectCast(navigator.BindingSource.Current, cPriceSurvey).ID)
             Assert.False(NavigatorItem(view, "Edit").Enabled)
             Assert.False(NavigatorItem(view, "Delete").Enabled)
         End Using
@@ -345,13 +346,14 @@ Public Class PriceSurveysTests
     Public Sub TheDueDateLeftWithTheFocusOnAMoveToBrowseModeTakesNoKeys()
         Using app As New PriceSurveyProgram()
             Dim view As Form = app.Open("nodeSetupSurvey")
+            Dim box As Control = FindControl(view, "dtmDueDate")
             Navigate(view, "Edit")
-            FindControl(view, "dtmDueDate").Focus()
+            box.Focus()
             Navigate(view, ">")
             Dim survey As cPriceSurvey = DirectCast(NavigatorOf(view).BindingSource.Current, cPriceSurvey)
             Dim dueDate As Nullable(Of Date) = survey.DueDt
-            TestHelpers.Press(FindControl(view, "dtmDueDate"), Keys.Up)
-            TestHelpers.Press(FindControl(view, "dtmDueDate"), Keys.Delete)
+            TestHelpers.Press(box, Keys.Up)
+            TestHelpers.Press(box, Keys.Delete)
             Assert.Equal(dueDate, survey.DueDt)
         End Using
     End Sub
