@@ -249,6 +249,31 @@ Public Class OversightTests
     End Sub
 
     <Fact>
+    Public Sub UpAndDownInAViolationTypesOpenListChangeOnlyThatRow()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As Feedback = host.Open(Of Feedback)("nodeFeedback", "Feedback")
+            NavigatorClick(view, "Edit")
+            Click(view, "btnAddViolation")
+            Dim violations As WICDataGridView = Find(Of WICDataGridView)(view, "grdViolation")
+            violations.Focus()
+            violations.CurrentCell = violations.Rows(0).Cells("grdViolationType")
+            violations.BeginEdit(False)
+            Dim list As ComboBox = DirectCast(violations.EditingControl, ComboBox)
+            list.DroppedDown = True
+            Dim shown As Integer = list.SelectedIndex
+            Press(violations, Keys.Down)
+            Assert.Equal(New Drawing.Point(violations.Columns("grdViolationType").Index, 0), violations.CurrentCellAddress)
+            Press(violations, Keys.Down)
+            Press(violations, Keys.Up)
+            Assert.True(list.DroppedDown)
+            Assert.Equal(shown + 1, list.SelectedIndex)
+            list.DroppedDown = False
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RoutineMonitoringVisitWithChecklistViolationActionAndBuyTransactionsIsSaved()
         Dim program As New ProgramFixture()
         Dim topics As ShellTopics = ShellTopics.Listen(program)

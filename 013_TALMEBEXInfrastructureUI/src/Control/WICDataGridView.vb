@@ -338,6 +338,19 @@ Namespace Control
         End Sub
 
         ''' <summary>
+        ''' Up and Down while a drop-down cell's list is open move only within that list, as in the
+        ''' framework's grid: Mono's grid, which keeps the focus while the cell is edited, hands the
+        ''' key to the list and then also moved to the next row, ending the edit.
+        ''' </summary>
+        Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+            Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
+            If picker IsNot Nothing AndAlso picker.DroppedDown AndAlso (e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down) Then
+                Return True
+            End If
+            Return MyBase.ProcessDataGridViewKey(e)
+        End Function
+
+        ''' <summary>
         ''' A drop-down cell's editing list is its column's list, with the cell's value selected, when
         ''' the screen gets it, as the framework's grid does (Mono's may give rows bound later an
         ''' empty list, and leaves the first item selected).
