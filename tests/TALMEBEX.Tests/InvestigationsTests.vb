@@ -198,6 +198,21 @@ Public Class InvestigationsTests
     End Sub
 
     <Fact>
+    Public Sub AReadOnlyStatusNeitherOpensNorChangesWithAltDown()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Dim status As WICComboBox = Find(Of WICComboBox)(view, "cboStatus")
+            Dim shown As Object = status.SelectedValue
+            status.Focus()
+            Press(status, Keys.Down Or Keys.Alt)
+            Assert.False(status.DroppedDown)
+            Assert.Equal(shown, status.SelectedValue)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnInvestigationDateEnteredWithTheNavigatorsPenIsCheckedAtOnce()
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))

@@ -50,11 +50,11 @@ Friend Module TestHelpers
 
     ''' <summary>
     ''' A key pressed on a control, as the program's message loop passes it on (for a grid, to
-    ''' whichever of the grid and its editor has the focus): its key-down, and for a digit the
-    ''' character it types.
+    ''' whichever of the grid and its editor has the focus): its key-down (a system key-down with
+    ''' Alt), and for a digit the character it types.
     ''' </summary>
     Public Sub Press(ByVal control As Control, ByVal key As Keys)
-        Dim messages As New List(Of Integer) From {&H100}
+        Dim messages As New List(Of Integer) From {If((key And Keys.Alt) = Keys.Alt, &H104, &H100)}
         If key >= Keys.D0 AndAlso key <= Keys.D9 Then
             messages.Add(&H102)
         End If

@@ -11,6 +11,7 @@ Namespace Control
 
         Private Const WM_KEYDOWN As Integer = &H100
         Private Const WM_CHAR As Integer = &H102
+        Private Const WM_SYSKEYDOWN As Integer = &H104
         Private Const WM_LBUTTONDOWN As Integer = &H201
         Private Const WM_LBUTTONDBLCLK As Integer = &H203
         Private Const WM_MOUSEWHEEL As Integer = &H20A
@@ -289,12 +290,13 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' A read-only combo takes no keys, clicks or wheel turns (Tab still moves on).
+        ''' A read-only combo takes no keys, clicks or wheel turns (Tab still moves on); nor Alt+Down,
+        ''' which comes as a system key and opens Mono's list.
         ''' </summary>
         Protected Overrides Sub WndProc(ByRef m As Message)
             If _readOnly Then
                 Select Case m.Msg
-                    Case WM_KEYDOWN, WM_CHAR, WM_MOUSEWHEEL
+                    Case WM_KEYDOWN, WM_SYSKEYDOWN, WM_CHAR, WM_MOUSEWHEEL
                         Exit Sub
                     Case WM_LBUTTONDOWN, WM_LBUTTONDBLCLK
                         Me.Focus()
