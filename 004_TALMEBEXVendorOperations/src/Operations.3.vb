@@ -596,6 +596,7 @@ Exit_Sub:
             ' this method sets it back.
             _enableValidate = False
             _presenter.ClearAllMessages()
+            Me.NavigatorControl.EnableNavigation = True
             ' Only records already saved go to the deleted list. A new, unsaved record is simply
             ' dropped from the binding source.
             If Not CurrentOperation.isNew Then

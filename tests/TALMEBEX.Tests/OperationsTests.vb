@@ -195,6 +195,23 @@ Public Class OperationsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DeletingAnUnsavedRecordThatShowsMessagesLeavesTheRecordShownFreeToLeaveAndAddTo()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800))
+            Dim view As Operations = host.Open(Of Operations)("nodeOperations", "Operations")
+            NavigatorClick(view, "Add")
+            Assert.False(view.NavigatorControl.EnableNavigation)
+            Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+                NavigatorClick(view, "Delete")
+            End Using
+            Assert.False(view.CurrentOperation.isNew)
+            Assert.True(view.NavigatorControl.EnableNavigation)
+            Assert.True(view.NavigatorControl.baseNavigator.Items.OfType(Of ToolStripButton)().Single(Function(b) b.Text = "Add").Enabled)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' The screen clears the online order options when Online Vendor is unticked, reading the box's
     ''' new value in the record; ticking it keeps an option ticked before.
