@@ -392,6 +392,8 @@ Public Class OversightTests
             Dim row As Integer = transactions.CurrentCell.RowIndex
             Assert.True(row > 0)
             Dim picker As GridDatePickerControl = DirectCast(transactions.EditingControl, GridDatePickerControl)
+            ' A time of mid-day: the picker shows the time of day, whose hour Up would not step past 11 PM.
+            picker.NullableValue = Date.Today.AddHours(15)
             Dim shown As Date? = picker.NullableValue
             Press(transactions, Keys.Up)
             Assert.Equal(New Drawing.Point(transactions.Columns("colTime").Index, row), transactions.CurrentCellAddress)
