@@ -339,7 +339,7 @@ Namespace Control
 
         ''' <summary>
         ''' Up and Down while a drop-down cell's list is open move only within that list, as in the
-        ''' framework's grid: Mono's grid, which keeps the focus while the cell is edited, hands the
+        ''' framework's grid: Mono's grid, which keeps the focus while the cell is edited, handed the
         ''' key to the list and then also moved to the next row, ending the edit.
         ''' </summary>
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
