@@ -197,6 +197,61 @@ Public Class DemographicsTests
     End Sub
 
     ''' <summary>
+    ''' A new contact's Type editor, opened after another row's type was edited, shows no type, and
+    ''' Tab out of it stores none.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewContactsTypeShowsAndStoresNoTypeAfterAnotherRowsTypeWasEdited()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(1).Cells("grdContactTypeCd")
+        grid.BeginEdit(False)
+        grid.EndEdit()
+        Find(Of Button)(view, "btnAddRow").PerformClick()
+        Application.DoEvents()
+        grid.CurrentCell = grid.CurrentRow.Cells("grdContactTypeCd")
+        grid.BeginEdit(False)
+        Assert.Equal(String.Empty, grid.EditingControl.Text)
+        Press(grid, Keys.Tab)
+        Assert.True(String.IsNullOrEmpty(view.CurrentContact.ContactTypeCd))
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Up and Down in a contact's Type editor with its list closed change only that contact's type,
+    ''' and Alt+Down opens the list, the grid staying on its row.
+    ''' </summary>
+    <Fact>
+    Public Sub UpAndDownInAContactsClosedTypeListChangeOnlyThatRowAndAltDownOpensIt()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(0).Cells("grdContactTypeCd")
+        grid.BeginEdit(False)
+        Dim list As ComboBox = DirectCast(grid.EditingControl, ComboBox)
+        Dim shown As Integer = list.SelectedIndex
+        Press(grid, Keys.Down)
+        Assert.Equal(New Drawing.Point(grid.Columns("grdContactTypeCd").Index, 0), grid.CurrentCellAddress)
+        Assert.Equal(shown + 1, list.SelectedIndex)
+        Press(grid, Keys.Alt Or Keys.Down)
+        Assert.Equal(0, grid.CurrentCellAddress.Y)
+        Assert.True(list.DroppedDown)
+        list.DroppedDown = False
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Vendor 10001's Demographics with a contact row added, named, and its phone cell being edited.
     ''' </summary>
     Private Shared Function EditNewContactsPhone(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal root As WorkItem) As DataGridView

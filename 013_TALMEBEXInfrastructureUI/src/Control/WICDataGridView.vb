@@ -338,22 +338,28 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' Up and Down while a drop-down cell's list is open move only within that list, as in the
-        ''' framework's grid: Mono's grid, which keeps the focus while the cell is edited, handed the
-        ''' key to the list and then also moved to the next row, ending the edit.
+        ''' Up and Down while a drop-down cell is edited move only within its list, open or closed, and
+        ''' Alt+Up or Alt+Down opens or closes the list, as in the framework's grid: Mono's grid, which
+        ''' keeps the focus while the cell is edited, handed the key to the list and then also moved to
+        ''' the next row, ending the edit (and gave the list no Alt key at all).
         ''' </summary>
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
             Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
-            If picker IsNot Nothing AndAlso picker.DroppedDown AndAlso (e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down) Then
+            If picker IsNot Nothing AndAlso Me.IsCurrentCellInEditMode AndAlso (e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down) Then
+                If e.Alt Then
+                    picker.DroppedDown = Not picker.DroppedDown
+                End If
                 Return True
             End If
             Return MyBase.ProcessDataGridViewKey(e)
         End Function
 
         ''' <summary>
-        ''' A drop-down cell's editing list is its column's list, with the cell's value selected, when
-        ''' the screen gets it, as the framework's grid does (Mono's may give rows bound later an
-        ''' empty list, and leaves the first item selected).
+        ''' A drop-down cell's editing list is its column's list, with the cell's value selected, or
+        ''' for an empty cell the list's blank item (none when it has no blank), when the screen gets
+        ''' it, as the framework's grid does (Mono's may give rows bound later an empty list, and
+        ''' leaves selected the first item or the item last picked in the column, which leaving the
+        ''' cell then stored).
         ''' </summary>
         Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
             Dim combo As ComboBox = TryCast(e.Control, ComboBox)
@@ -366,8 +372,9 @@ Namespace Control
                 combo.ValueMember = column.ValueMember
                 combo.DisplayMember = column.DisplayMember
             End If
-            If column IsNot Nothing AndAlso Not String.IsNullOrEmpty(combo.ValueMember) _
-                AndAlso Me.CurrentCell.Value IsNot Nothing AndAlso Not TypeOf Me.CurrentCell.Value Is DBNull Then
+            If column IsNot Nothing AndAlso (Me.CurrentCell.Value Is Nothing OrElse TypeOf Me.CurrentCell.Value Is DBNull) Then
+                combo.SelectedIndex = combo.FindStringExact(String.Empty)
+            ElseIf column IsNot Nothing AndAlso Not String.IsNullOrEmpty(combo.ValueMember) Then
                 Dim shown As Integer = combo.SelectedIndex
                 combo.SelectedValue = Me.CurrentCell.Value
                 If combo.SelectedIndex < 0 Then
