@@ -504,10 +504,12 @@ Partial Public Class SurveySetup
     Private Sub OnPrintSingle_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrintSingle.Click
         ' Only an included vendor may be printed singly. RefreshPrintButtonsEnabled also disables
         ' the button for other rows.
-        If CurrentSurveyVendor.Include Then
+        ' The vendor is taken before the save, which binds the screen again on its first row.
+        Dim vendor As cSurveyVendor = CurrentSurveyVendor
+        If vendor.Include Then
             If SaveBeforePrint() Then
                 Me.Cursor = Cursors.WaitCursor
-                OnPrint_Click(CurrentSurveyVendor.FFVendorID.ToString(), CurrentSurveyVendor.VendorName, CurrentSurveyVendor.LaGuid)
+                OnPrint_Click(vendor.FFVendorID.ToString(), vendor.VendorName, vendor.LaGuid)
                 Me.Cursor = Cursors.Default
             End If
         Else

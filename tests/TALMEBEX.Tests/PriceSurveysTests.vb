@@ -117,9 +117,9 @@ Public Class PriceSurveysTests
             End Using
 
             ' Return to the local agency: the vendor's own agency (not the user's) signs the form.
+            ' Print Single saves these changes first, and prints the vendor chosen.
             TickInclude(view, "grdVendor", Function(v As cSurveyVendor) v.FFVendorID = 10002)
             SetChecked(view, "chkReturnToLocalAgency", True)
-            Assert.True(app.Save())
             SelectRow(view, "grdVendor", Function(v As cSurveyVendor) v.FFVendorID = 10002)
             before = app.ReportFiles()
             Press(view, "btnPrintSingle")
