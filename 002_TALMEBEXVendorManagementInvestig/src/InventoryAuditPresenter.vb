@@ -71,6 +71,13 @@ Public Class InventoryAuditPresenter
         ' so the user sees every problem in one display.
         Me.ValidateWicObject(vRsultBase, activity, currentObject, valid)
         Me.ValidateWicObject(vRsultBase, food, currentObject, valid)
+        ' The activity's other food lines are checked too: a line left incomplete when another row
+        ' is made current keeps its messages, and the save stays refused, until it is completed.
+        If Not activity Is Nothing Then
+            For Each line As cVendorInvestFood In activity.cVendorInvestFoodList
+                If Not line Is food Then Me.ValidateWicObject(vRsultBase, line, currentObject, valid)
+            Next
+        End If
         Me.ValidateWicObject(vRsultBase, violation, currentObject, valid)
         Me.ValidateWicObject(vRsultBase, action, currentObject, valid)
         Me.ShowValidationResults(vRsultBase)

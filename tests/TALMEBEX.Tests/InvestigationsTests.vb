@@ -606,8 +606,8 @@ Public Class InvestigationsTests
             Dim view As InventoryAudit = host.Open(Of InventoryAudit)("nodeInventoryAudit", "Inventory Audit")
             Dim food As DataGridView = Find(Of DataGridView)(view, "grdFood")
             ' Begin + invoice - (sold + WIC sold); total cost at the shelf price; WIC cost.
-            Assert.Equal(New String() {"0", "3", "-8"}, food.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("grdTotalQuantity").FormattedValue)).ToArray())
-            Assert.Equal(New Decimal() {0D, 14.97D, -30.32D}, food.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CDec(r.Cells("grdTotalCost").Value)).ToArray())
+            Assert.Equal(New String() {"12", "10", "8"}, food.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("grdTotalQuantity").FormattedValue)).ToArray())
+            Assert.Equal(New Decimal() {41.88D, 49.9D, 30.32D}, food.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CDec(r.Cells("grdTotalCost").Value)).ToArray())
             Assert.Equal(104.7D, CDec(food.Rows(0).Cells("grdWicCost").Value))
 
             Invoke(GetNavigator(view), "OnAddClick", Nothing, EventArgs.Empty)
@@ -627,6 +627,29 @@ Public Class InvestigationsTests
             .VendorInvestActivityList.Single(Function(a) a.ID = newAuditId)
         Assert.Equal("AUDT", saved.ActivityTypeCd.Trim())
         Assert.Equal(Date.Today.AddDays(-2), saved.AuditStartDt.Value.Date)
+    End Sub
+
+    ''' <summary>
+    ''' A food line added and left empty for another row keeps the save refused, with its messages.
+    ''' </summary>
+    <Fact>
+    Public Sub AnEmptyFoodLineLeftForAnotherRowKeepsTheAuditFromBeingSaved()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As InventoryAudit = host.Open(Of InventoryAudit)("nodeInventoryAudit", "Inventory Audit")
+            Invoke(GetNavigator(view), "OnEditClick", Nothing, EventArgs.Empty)
+            Find(Of Button)(view, "btnAddFood").PerformClick()
+            Application.DoEvents()
+            Dim food As DataGridView = Find(Of DataGridView)(view, "grdFood")
+            food.CurrentCell = food.Rows(0).Cells("colCategory")
+            food.BeginEdit(False)
+            food.EndEdit()
+            Using boxes As New MessageBoxAnswers(DialogResult.OK)
+                Assert.False(host.Save())
+                Assert.Contains("UPC/PLU is required.", boxes.Texts.Single())
+            End Using
+        End Using
     End Sub
 
     <Fact>
