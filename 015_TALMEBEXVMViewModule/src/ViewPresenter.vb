@@ -552,14 +552,16 @@ Public MustInherit Class ViewPresenter(Of TView)
 
     ''' <summary>
     ''' Gives a grid's drop-down editing control the list to choose from (the active codes) while it
-    ''' keeps the cell's value.
+    ''' keeps the cell's value; an empty cell keeps nothing selected, not the list's first item.
     ''' </summary>
     Public Sub OnShowGridCboColumn(Of T)(ByVal control As Control, ByVal list As ClientList(Of T))
         Dim comboBox As ComboBox = TryCast(control, ComboBox)
         If comboBox Is Nothing Then Return
         Dim value As Object = comboBox.SelectedValue
         comboBox.DataSource = list
-        If value IsNot Nothing AndAlso Not String.IsNullOrEmpty(comboBox.ValueMember) Then
+        If value Is Nothing Then
+            comboBox.SelectedIndex = -1
+        ElseIf Not String.IsNullOrEmpty(comboBox.ValueMember) Then
             comboBox.SelectedValue = value
         End If
     End Sub

@@ -98,6 +98,11 @@ Public Class OwnersTests
         Assert.True(view.CurrentContact.isNew)
         Dim grid = Find(Of DataGridView)(view, "grdContact")
         Dim row As DataGridViewRow = grid.Rows(view.CurrentOwner.cOwnerContactList.IndexOf(view.CurrentContact))
+        ' The new contact's Type editor shows no type, not the first of the active types.
+        grid.CurrentCell = row.Cells("grdContactTypeCd")
+        grid.BeginEdit(False)
+        Assert.Equal(String.Empty, grid.EditingControl.Text)
+        grid.CancelEdit()
         row.Cells("grdFirstName").Value = "Sam"
         row.Cells("grdAddressTypeCd").Value = "M   "
         Application.DoEvents()
