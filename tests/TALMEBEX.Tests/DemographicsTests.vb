@@ -204,12 +204,8 @@ Public Class DemographicsTests
     Public Sub ANewContactsTypeShowsAndStoresNoTypeAfterAnotherRowsTypeWasEdited()
         Dim root As New WorkItem()
         Dim shell = StartShell(root)
-        DataService(root).GetVendor(FreshWay101)
-        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
-        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
-        grid.Focus()
-        grid.CurrentCell = grid.Rows(1).Cells("grdContactTypeCd")
-        grid.BeginEdit(False)
+        Dim grid = EditContactsType(shell, root, 1)
+        Dim view = DirectCast(grid.FindForm(), DemographicsView)
         grid.EndEdit()
         Find(Of Button)(view, "btnAddRow").PerformClick()
         Application.DoEvents()
@@ -231,12 +227,7 @@ Public Class DemographicsTests
     Public Sub UpAndDownInAContactsClosedTypeListChangeOnlyThatRowAndAltDownOpensIt()
         Dim root As New WorkItem()
         Dim shell = StartShell(root)
-        DataService(root).GetVendor(FreshWay101)
-        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
-        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
-        grid.Focus()
-        grid.CurrentCell = grid.Rows(0).Cells("grdContactTypeCd")
-        grid.BeginEdit(False)
+        Dim grid = EditContactsType(shell, root, 0)
         Dim list As ComboBox = DirectCast(grid.EditingControl, ComboBox)
         Dim shown As Integer = list.SelectedIndex
         Press(grid, Keys.Down)
@@ -250,6 +241,19 @@ Public Class DemographicsTests
             shell.Close()
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Vendor 10001's Demographics with the Type cell of its contact row being edited.
+    ''' </summary>
+    Private Shared Function EditContactsType(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal root As WorkItem, ByVal row As Integer) As DataGridView
+        DataService(root).GetVendor(FreshWay101)
+        Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
+        Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(row).Cells("grdContactTypeCd")
+        grid.BeginEdit(False)
+        Return grid
+    End Function
 
     ''' <summary>
     ''' Vendor 10001's Demographics with a contact row added, named, and its phone cell being edited.
