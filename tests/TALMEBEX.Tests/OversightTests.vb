@@ -273,6 +273,26 @@ Public Class OversightTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A comment typed into a visit stays with that visit when Add is clicked.
+    ''' </summary>
+    <Fact>
+    Public Sub ACommentTypedBeforeAddStaysWithItsVisit()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
+            Dim visit As cVendorRoutineMonitoring = DirectCast(view.NavigatorControl.BindingSource.Current, cVendorRoutineMonitoring)
+            NavigatorClick(view, "Edit")
+            Dim comments As TextBox = Find(Of TextBox)(view, "txtComments")
+            comments.Focus()
+            comments.SelectionStart = comments.TextLength
+            TypeChars(comments, " - third")
+            NavigatorClick(view, "Add")
+            Assert.Equal("Stock of eggs below minimum - third", visit.Comments)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RoutineMonitoringVisitWithChecklistViolationActionAndBuyTransactionsIsSaved()
         Dim program As New ProgramFixture()

@@ -505,7 +505,9 @@ Namespace Control
         End Sub
 
         Private Sub OnAddClick(ByVal sender As Object, ByVal e As EventArgs) Handles _add.Click
-            If Not (_addEnabled AndAlso _enableNavigation) OrElse _bindingSource Is Nothing Then
+            ' What is being entered is written to the record shown before the new record becomes
+            ' current, as before a move (Routine Monitoring lost a comment typed before Add).
+            If Not (_addEnabled AndAlso _enableNavigation) OrElse _bindingSource Is Nothing OrElse Not EntryWritten() Then
                 Exit Sub
             End If
             Dim adding As New EventArgs(Of Boolean)(False)
@@ -624,7 +626,7 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' Writes what is being entered (EndEntry) before a move clicked in the navigator; False
+        ''' Writes what is being entered (EndEntry) before a move or an Add clicked in the navigator; False
         ''' when the screen's check of what was written refused it and locked the records
         ''' (EnableNavigation False): the move is then not made, and the screen stays on its record
         ''' with the check's message, as after a Tab.
