@@ -249,7 +249,7 @@ Public Class OversightTests
     End Sub
 
     <Fact>
-    Public Sub UpAndDownInAViolationTypesOpenListChangeOnlyThatRow()
+    Public Sub UpDownEndHomeAndPageKeysInAViolationTypesOpenListChangeOnlyThatRow()
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
@@ -269,6 +269,13 @@ Public Class OversightTests
             Press(violations, Keys.Up)
             Assert.True(list.DroppedDown)
             Assert.Equal(shown + 1, list.SelectedIndex)
+            Press(violations, Keys.End)
+            Assert.Equal(list.Items.Count - 1, list.SelectedIndex)
+            For Each key As Keys In {Keys.Home, Keys.PageDown, Keys.PageUp}
+                Press(violations, key)
+            Next
+            Assert.Equal(New Drawing.Point(violations.Columns("grdViolationType").Index, 0), violations.CurrentCellAddress)
+            Assert.True(list.DroppedDown)
             list.DroppedDown = False
         End Using
     End Sub

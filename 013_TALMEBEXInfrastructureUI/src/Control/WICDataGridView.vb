@@ -339,17 +339,25 @@ Namespace Control
 
         ''' <summary>
         ''' Up and Down while a drop-down cell is edited move only within its list, open or closed, and
-        ''' Alt+Up or Alt+Down opens or closes the list, as in the framework's grid: Mono's grid, which
-        ''' keeps the focus while the cell is edited, handed the key to the list and then also moved to
-        ''' the next row, ending the edit (and gave the list no Alt key at all).
+        ''' Alt+Up or Alt+Down opens or closes the list, as in the framework's grid; Home, End, Page Up
+        ''' and Page Down move only within an open list. Mono's grid, which keeps the focus while the
+        ''' cell is edited, handed the key to the list and then also moved to another row or cell,
+        ''' ending the edit (and gave the list no Alt key at all).
         ''' </summary>
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
             Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
-            If picker IsNot Nothing AndAlso Me.IsCurrentCellInEditMode AndAlso (e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down) Then
-                If e.Alt Then
-                    picker.DroppedDown = Not picker.DroppedDown
-                End If
-                Return True
+            If picker IsNot Nothing AndAlso Me.IsCurrentCellInEditMode Then
+                Select Case e.KeyCode
+                    Case Keys.Up, Keys.Down
+                        If e.Alt Then
+                            picker.DroppedDown = Not picker.DroppedDown
+                        End If
+                        Return True
+                    Case Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
+                        If picker.DroppedDown Then
+                            Return True
+                        End If
+                End Select
             End If
             Return MyBase.ProcessDataGridViewKey(e)
         End Function
