@@ -560,7 +560,7 @@ Public MustInherit Class ViewPresenter(Of TView)
         Dim value As Object = comboBox.SelectedValue
         comboBox.DataSource = list
         If value Is Nothing Then
-            comboBox.SelectedIndex = -1
+            WICDataGridView.SelectIndex(comboBox, -1)
         ElseIf Not String.IsNullOrEmpty(comboBox.ValueMember) Then
             comboBox.SelectedValue = value
         End If

@@ -134,6 +134,38 @@ Public Class OwnersTests
     End Sub
 
     ''' <summary>
+    ''' A new contact's Type editor shows no type, and Tab stores none, after another contact's
+    ''' type was changed and its editor opened again (the types have no blank item).
+    ''' </summary>
+    <Fact>
+    Public Sub ANewContactsTypeStaysEmptyAfterAnotherContactsTypeWasChanged()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Dim chooser As New ChooserAnswer("Newark")
+        Dim view = DirectCast(Open(shell, "nodeOwnerContacts"), OwnerContacts)
+        NavigatorClick(view.NavigatorControl, "Edit")
+        Dim grid = Find(Of DataGridView)(view, "grdContact")
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(0).Cells("grdContactTypeCd")
+        grid.BeginEdit(False)
+        Press(grid, Keys.Down)
+        grid.EndEdit()
+        grid.BeginEdit(False)
+        grid.CancelEdit()
+        Find(Of Button)(view, "btnAddRow").PerformClick()
+        Application.DoEvents()
+        grid.CurrentCell = grid.CurrentRow.Cells("grdContactTypeCd")
+        grid.BeginEdit(False)
+        Assert.Equal(String.Empty, grid.EditingControl.Text)
+        Press(grid, Keys.Tab)
+        Assert.True(String.IsNullOrEmpty(view.CurrentContact.ContactTypeCd))
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+        chooser.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' After an owner with an address, an owner without one shows no address and offers none to
     ''' edit or delete.
     ''' </summary>

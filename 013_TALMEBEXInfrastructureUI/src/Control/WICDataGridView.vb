@@ -381,7 +381,7 @@ Namespace Control
                 combo.DisplayMember = column.DisplayMember
             End If
             If column IsNot Nothing AndAlso (Me.CurrentCell.Value Is Nothing OrElse TypeOf Me.CurrentCell.Value Is DBNull) Then
-                combo.SelectedIndex = combo.FindStringExact(String.Empty)
+                SelectIndex(combo, combo.FindStringExact(String.Empty))
             ElseIf column IsNot Nothing AndAlso Not String.IsNullOrEmpty(combo.ValueMember) Then
                 Dim shown As Integer = combo.SelectedIndex
                 combo.SelectedValue = Me.CurrentCell.Value
@@ -390,6 +390,17 @@ Namespace Control
                 End If
             End If
             MyBase.OnEditingControlShowing(e)
+        End Sub
+
+        ''' <summary>
+        ''' Selects the item at the index (-1 for none) in a drop-down bound to a list. Mono's moves
+        ''' the list's position with its selection, taking a position of -1 as 0, and selects the
+        ''' item at the position when it moves: from another position the move selected the first
+        ''' item, which leaving the cell then stored. Set again, from the first item, nothing moves.
+        ''' </summary>
+        Public Shared Sub SelectIndex(ByVal combo As ComboBox, ByVal index As Integer)
+            combo.SelectedIndex = index
+            combo.SelectedIndex = index
         End Sub
 
         ''' <summary>
