@@ -300,6 +300,31 @@ Public Class OversightTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A new action row that fails its checks stays current when another row is clicked or Up is
+    ''' pressed, so its messages stay and Save is refused, saying why.
+    ''' </summary>
+    <Fact>
+    Public Sub AnActionRowThatFailsItsChecksIsKeptAndNotSaved()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
+            NavigatorClick(view, "Edit")
+            Click(view, "btnAddAction")
+            Dim actions As WICDataGridView = Find(Of WICDataGridView)(view, "grdAction")
+            actions.Focus()
+            Dim other As Drawing.Rectangle = actions.GetCellDisplayRectangle(actions.Columns("grdActualEnd").Index, 0, False)
+            Invoke(actions, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, other.X + 5, other.Y + 5, 0))
+            Press(actions, Keys.Up)
+            Assert.Equal(1, actions.CurrentCellAddress.Y)
+            Using boxes As New MessageBoxAnswers(DialogResult.OK)
+                Assert.False(Save(program))
+                Assert.StartsWith("Start Date is required.", boxes.Texts.Single())
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RoutineMonitoringVisitWithChecklistViolationActionAndBuyTransactionsIsSaved()
         Dim program As New ProgramFixture()

@@ -4,7 +4,7 @@ Namespace Control
     ''' Grid of a child list. It keeps the index of the row being edited (RowEditing, -1 for none),
     ''' and enables its Add Row and Remove Row buttons from the user's rights, its read-only state
     ''' and whether the current row is valid: a new row can only be added while the current one is
-    ''' valid.
+    ''' valid, and the user makes no other row current while it is not.
     ''' </summary>
     Public Class WICDataGridView
         Inherits DataGridView
@@ -20,6 +20,8 @@ Namespace Control
         Private _addingNew As Boolean
         Private _emptying As Boolean
         Private _settingCurrentCell As Boolean
+        Private _movingByKey As Boolean
+        Private _rowKept As Boolean
 
         ''' <summary>
         ''' The grid shows the columns the screen gives it, none generated from the bound list.
@@ -299,6 +301,10 @@ Namespace Control
         ''' </summary>
         Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, _
                                                                ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            If _movingByKey AndAlso KeepsFailingRow(rowIndex) Then
+                _rowKept = True
+                Return False
+            End If
             If TypeOf Me.EditingControl Is ComboBox AndAlso Me.IsCurrentCellInEditMode AndAlso Me.CurrentCellAddress <> New Point(columnIndex, rowIndex) Then
                 Me.EndEdit()
             End If
@@ -334,8 +340,28 @@ Namespace Control
             If TypeOf Me.EditingControl Is ComboBox AndAlso Me.IsCurrentCellInEditMode Then
                 Me.EndEdit()
             End If
+            If KeepsFailingRow(Me.HitTest(e.X, e.Y).RowIndex) Then
+                Return
+            End If
             MyBase.OnMouseDown(e)
         End Sub
+
+        ''' <summary>
+        ''' True when a click or a key of the user would make another row current while the current
+        ''' row fails its checks (RowValid False): the row is kept, with its messages, so it is not
+        ''' saved until it is completed or removed (Mono's grid raises no RowValidating to refuse the
+        ''' move, and the screens check only the current row). What is being entered in the row is
+        ''' written first, which checks it again.
+        ''' </summary>
+        Private Function KeepsFailingRow(ByVal rowIndex As Integer) As Boolean
+            If _rowValid OrElse Me.ReadOnly OrElse rowIndex < 0 OrElse Me.CurrentCellAddress.Y < 0 OrElse rowIndex = Me.CurrentCellAddress.Y Then
+                Return False
+            End If
+            If Me.IsCurrentCellInEditMode Then
+                Me.EndEdit()
+            End If
+            Return Not _rowValid
+        End Function
 
         ''' <summary>
         ''' Up and Down while a drop-down cell is edited move only within its list, open or closed, and
@@ -359,7 +385,17 @@ Namespace Control
                         End If
                 End Select
             End If
-            Return MyBase.ProcessDataGridViewKey(e)
+            _movingByKey = True
+            _rowKept = False
+            Try
+                Return MyBase.ProcessDataGridViewKey(e)
+            Finally
+                _movingByKey = False
+                ' The refused move cleared the selection; the row kept is shown selected again.
+                If _rowKept AndAlso Me.CurrentCell IsNot Nothing Then
+                    Me.CurrentCell.Selected = True
+                End If
+            End Try
         End Function
 
         ''' <summary>
