@@ -314,13 +314,36 @@ Public Class OversightTests
             Click(view, "btnAddAction")
             Dim actions As WICDataGridView = Find(Of WICDataGridView)(view, "grdAction")
             actions.Focus()
-            Dim other As Drawing.Rectangle = actions.GetCellDisplayRectangle(actions.Columns("grdActualEnd").Index, 0, False)
-            Invoke(actions, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, other.X + 5, other.Y + 5, 0))
+            MouseDownOnCell(actions, "grdActualEnd", 0)
             Press(actions, Keys.Up)
             Assert.Equal(1, actions.CurrentCellAddress.Y)
             Using boxes As New MessageBoxAnswers(DialogResult.OK)
                 Assert.False(Save(program))
                 Assert.StartsWith("Start Date is required.", boxes.Texts.Single())
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A risk's Effective Date typed after its End Date, and not yet written, is written and
+    ''' checked when another row is clicked: the row stays current and Save is refused (9022).
+    ''' </summary>
+    <Fact>
+    Public Sub ARiskDateBeingEnteredIsCheckedBeforeAnotherRowIsMadeCurrent()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As Risk = host.Open(Of Risk)("nodeRisk", "Risk")
+            Dim grid As WICDataGridView = Find(Of WICDataGridView)(view, "grdRisk")
+            grid.Focus()
+            grid.CurrentCell = grid.Rows(1).Cells("grdEffectiveDate")
+            grid.BeginEdit(False)
+            TypeChars(grid.EditingControl, "09/15/2026")
+            MouseDownOnCell(grid, "grdRiskEndDate", 0)
+            Assert.Equal(1, grid.CurrentCellAddress.Y)
+            Using boxes As New MessageBoxAnswers(DialogResult.OK)
+                Assert.False(Save(program))
+                Assert.StartsWith("Risk End Date must be on or after Effective Date.", boxes.Texts.Single())
             End Using
         End Using
     End Sub
@@ -765,6 +788,15 @@ Public Class OversightTests
         Dim column As Integer = grid.Columns(columnName).Index
         grid.CurrentCell = grid.Rows(row).Cells(column)
         Invoke(grid, "OnCellContentClick", New DataGridViewCellEventArgs(column, row))
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' A left mouse-down on the grid's cell, as a click begins.
+    ''' </summary>
+    Private Shared Sub MouseDownOnCell(ByVal grid As DataGridView, ByVal columnName As String, ByVal row As Integer)
+        Dim cell As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns(columnName).Index, row, False)
+        Invoke(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 5, cell.Y + 5, 0))
         Application.DoEvents()
     End Sub
 

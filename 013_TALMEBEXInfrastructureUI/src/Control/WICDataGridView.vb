@@ -351,10 +351,10 @@ Namespace Control
         ''' row fails its checks (RowValid False): the row is kept, with its messages, so it is not
         ''' saved until it is completed or removed (Mono's grid raises no RowValidating to refuse the
         ''' move, and the screens check only the current row). What is being entered in the row is
-        ''' written first, which checks it again.
+        ''' written first, as before any move to another row, which checks it again.
         ''' </summary>
         Private Function KeepsFailingRow(ByVal rowIndex As Integer) As Boolean
-            If _rowValid OrElse Me.ReadOnly OrElse rowIndex < 0 OrElse Me.CurrentCellAddress.Y < 0 OrElse rowIndex = Me.CurrentCellAddress.Y Then
+            If Me.ReadOnly OrElse rowIndex < 0 OrElse Me.CurrentCellAddress.Y < 0 OrElse rowIndex = Me.CurrentCellAddress.Y Then
                 Return False
             End If
             If Me.IsCurrentCellInEditMode Then
