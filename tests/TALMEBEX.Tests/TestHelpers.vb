@@ -69,6 +69,20 @@ Friend Module TestHelpers
         Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' Adds a contact row with the screen's Add Row button, edits the new row's Type and leaves it
+    ''' with Tab; returns the text the Type editor showed.
+    ''' </summary>
+    Public Function TypeShownInANewRow(ByVal view As Form, ByVal grid As DataGridView) As String
+        DirectCast(view.Controls.Find("btnAddRow", True)(0), Button).PerformClick()
+        Application.DoEvents()
+        grid.CurrentCell = grid.CurrentRow.Cells("grdContactTypeCd")
+        grid.BeginEdit(False)
+        Dim shown As String = grid.EditingControl.Text
+        Press(grid, Keys.Tab)
+        Return shown
+    End Function
+
     Private Sub ClickNode(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal nodeName As String)
         Dim tree As TreeView = DirectCast(shell.Controls.Find("tvNavigation", True)(0), TreeView)
         Dim node As TreeNode = tree.Nodes.Find(nodeName, True)(0)
