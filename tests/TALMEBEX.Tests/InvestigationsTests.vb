@@ -405,6 +405,51 @@ Public Class InvestigationsTests
         Assert.Contains("@description = Civil money penalty in lieu of disqualification", report)
     End Sub
 
+    ''' <summary>
+    ''' CMP Details' Remove Row follows the current payment: off for the paid one, on for an unpaid
+    ''' one, also once a row was removed and when the row is checked again.
+    ''' </summary>
+    <Fact>
+    Public Sub CmpDetailsRemoveRowFollowsTheCurrentPaymentAlsoAfterARemoval()
+        Dim program As New ProgramFixture()
+        program.Root.Workspaces.Add(New WindowWorkspace(), "ModalWindows")
+        Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
+        Dim removable As New List(Of Boolean)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+            Dim navigator As BindingSource = DirectCast(GetField(view, "bsInvestigation"), BindingSource)
+            navigator.Position = navigator.IndexOf(vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId))
+            Invoke(view, "OnEditItemClick")
+            Using popup As New WhileShown(Of CivilMoneyPenalty)(
+                Sub(cmp)
+                    Dim grid As DataGridView = Find(Of DataGridView)(cmp, "grdCivilMoneyPenalty")
+                    Dim remove As Button = Find(Of Button)(cmp, "btnRemoveRow")
+                    Find(Of Button)(cmp, "btnAddRow").PerformClick()
+                    Dim payment As cCivilMoneyPenalty = DirectCast(grid.CurrentRow.DataBoundItem, cCivilMoneyPenalty)
+                    payment.DueDtDisplay = Date.Today.AddDays(30)
+                    payment.DueAmt = 250D
+                    DirectCast(GetField(cmp, "bsCivilMoneyPenalty"), BindingSource).ResetCurrentItem()
+                    removable.Add(remove.Enabled)
+                    grid.CurrentCell = grid(1, 0)
+                    removable.Add(remove.Enabled)
+                    grid.CurrentCell = grid(1, 1)
+                    removable.Add(remove.Enabled)
+                    Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+                        remove.PerformClick()
+                    End Using
+                    removable.Add(remove.Enabled)
+                    grid.CurrentCell = grid(1, 0)
+                    DirectCast(GetField(cmp, "bsCivilMoneyPenalty"), BindingSource).ResetCurrentItem()
+                    removable.Add(remove.Enabled)
+                    Find(Of Button)(cmp, "btnClose").PerformClick()
+                End Sub)
+                Invoke(view, "OnCMPDetailsLinkClicked", view, New LinkLabelLinkClickedEventArgs(Nothing))
+                Assert.True(popup.Done)
+            End Using
+        End Using
+        Assert.Equal(New Boolean() {True, False, True, False, False}, removable.ToArray())
+    End Sub
+
     <Fact>
     Public Sub ComplianceBuyRulesRefuseASecondBuyOnTheSameDayAndAnUnknownFoodBenefitNumber()
         Dim program As New ProgramFixture()

@@ -22,6 +22,7 @@ Namespace Control
         Private _settingCurrentCell As Boolean
         Private _movingByKey As Boolean
         Private _rowKept As Boolean
+        Private _removeRowRefused As Boolean
 
         ''' <summary>
         ''' The grid shows the columns the screen gives it, none generated from the bound list.
@@ -108,8 +109,21 @@ Namespace Control
                 _addRowButton.Enabled = _canAdd AndAlso _rowValid AndAlso Not Me.ReadOnly
             End If
             If _removeRowButton IsNot Nothing Then
-                _removeRowButton.Enabled = _canDelete AndAlso Not Me.ReadOnly AndAlso Me.Rows.Count > 0
+                _removeRowButton.Enabled = _canDelete AndAlso Not Me.ReadOnly AndAlso Me.Rows.Count > 0 AndAlso Not _removeRowRefused
             End If
+        End Sub
+
+        ''' <summary>
+        ''' Remove Row follows the row made current: it is turned on as the grid's rules allow before
+        ''' the screen's RowEnter handlers run, and one that turns it off for the row (a payment
+        ''' already paid) keeps it off while the row stays current, also when the row is checked.
+        ''' </summary>
+        Protected Overrides Sub OnRowEnter(ByVal e As DataGridViewCellEventArgs)
+            _removeRowRefused = False
+            UpdateRowButtons()
+            Dim allowed As Boolean = _removeRowButton IsNot Nothing AndAlso _removeRowButton.Enabled
+            MyBase.OnRowEnter(e)
+            _removeRowRefused = allowed AndAlso Not _removeRowButton.Enabled
         End Sub
 
         Protected Overrides Sub OnReadOnlyChanged(ByVal e As EventArgs)
