@@ -64,7 +64,8 @@ Public Class FoodWaiverPopup
     End Sub
 
     ''' <summary>
-    ''' A new row is added only while the current one is valid.
+    ''' A new row is added only while the current one is valid, and is checked at once, so it shows
+    ''' its messages and stays current until it is completed or removed.
     ''' </summary>
     Private Sub btnAddRow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddRow.Click
         If ValidateData(CurrentFoodWaiver) Then
@@ -72,6 +73,7 @@ Public Class FoodWaiverPopup
             grdFoodWaiver.CurrentCell = grdFoodWaiver(colWaiverType.Index, grdFoodWaiver.CurrentRow.Index)
             grdFoodWaiver.BeginEdit(False)
             grdFoodWaiver.EndEdit()
+            ValidateData(CurrentFoodWaiver)
         End If
     End Sub
 

@@ -569,6 +569,37 @@ Public Class OversightTests
 
 #Region "Rules"
 
+    ''' <summary>
+    ''' A new food waiver is checked at once and stays current until it is completed or removed,
+    ''' so Remove Row takes it and not the saved waiver.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewFoodWaiverIsCheckedAtOnceAndIsWhatRemoveRowTakes()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As RoutineMonitoring = host.Open(Of RoutineMonitoring)("nodeRoutineMonitoring", "Routine Monitoring")
+            NavigatorClick(view, "Edit")
+            Using modals As MessageBoxAnswers = MessageBoxAnswers.WithPopups(DialogResult.OK,
+                Sub(popup)
+                    Dim waivers As DataGridView = Find(Of DataGridView)(popup, "grdFoodWaiver")
+                    Click(popup, "btnAddRow")
+                    Assert.Equal("Begin Date is required.", Find(Of Label)(popup, "lblBaseStatus").Text)
+                    waivers.Focus()
+                    Press(waivers, Keys.Up)
+                    Assert.Equal(1, waivers.CurrentCellAddress.Y)
+                    Using New MessageBoxAnswers(DialogResult.Yes)
+                        Click(popup, "btnRemoveRow")
+                    End Using
+                    Click(popup, "btnClose")
+                End Sub)
+                ClickLink(view, "lnkFoodWaiver")
+                modals.Check()
+            End Using
+            Assert.Equal("STCK", program.DataService.Vendor.cFoodWaiverList.Single().WaiverType.Trim())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ReceivedAmountAndReceivedDateAreRequiredTogether()
         Dim program As New ProgramFixture()
