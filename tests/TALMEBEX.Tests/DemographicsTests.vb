@@ -238,6 +238,25 @@ Public Class DemographicsTests
     End Sub
 
     ''' <summary>
+    ''' After Escape in a contact's text cell the grid has the focus again, so it takes the keys.
+    ''' </summary>
+    <Fact>
+    Public Sub AfterEscapeInAContactsTextCellTheGridKeepsTheKeys()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Dim grid = EditContactsType(shell, root, 0)
+        grid.CurrentCell = grid.Rows(0).Cells("grdLastName")
+        grid.BeginEdit(True)
+        grid.EditingControl.Focus()
+        Press(grid, Keys.Escape)
+        Assert.False(grid.IsCurrentCellInEditMode)
+        Assert.True(grid.Focused)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Vendor 10001's Demographics with the Type cell of its contact row being edited.
     ''' </summary>
     Private Shared Function EditContactsType(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal root As WorkItem, ByVal row As Integer) As DataGridView

@@ -382,7 +382,8 @@ Namespace Control
         ''' Alt+Up or Alt+Down opens or closes the list, as in the framework's grid; Home, End, Page Up
         ''' and Page Down move only within an open list. Mono's grid, which keeps the focus while the
         ''' cell is edited, handed the key to the list and then also moved to another row or cell,
-        ''' ending the edit (and gave the list no Alt key at all).
+        ''' ending the edit (and gave the list no Alt key at all). After Escape has cancelled an edit,
+        ''' the grid keeps the keys.
         ''' </summary>
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
             Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
@@ -399,6 +400,7 @@ Namespace Control
                         End If
                 End Select
             End If
+            Dim focused As Boolean = Me.ContainsFocus
             _movingByKey = True
             _rowKept = False
             Try
@@ -408,6 +410,11 @@ Namespace Control
                 ' The refused move cleared the selection; the row kept is shown selected again.
                 If _rowKept AndAlso Me.CurrentCell IsNot Nothing Then
                     Me.CurrentCell.Selected = True
+                End If
+                ' An edit cancelled with Escape took the focus away with its editor; the grid takes
+                ' it back, as after an edit that ended (Mono's CancelEdit leaves it nowhere).
+                If focused AndAlso Not Me.ContainsFocus AndAlso e.KeyCode = Keys.Escape Then
+                    Me.Focus()
                 End If
             End Try
         End Function
