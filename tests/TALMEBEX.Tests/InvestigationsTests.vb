@@ -697,6 +697,26 @@ Public Class InvestigationsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Add Row, greyed by the new food line's messages, hands the focus to the grid, so the next
+    ''' keys act on the new line and not on the screen's other fields.
+    ''' </summary>
+    <Fact>
+    Public Sub AddRowGreyedByItsNewLineLeavesTheKeysToTheGrid()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As InventoryAudit = host.Open(Of InventoryAudit)("nodeInventoryAudit", "Inventory Audit")
+            Invoke(GetNavigator(view), "OnEditClick", Nothing, EventArgs.Empty)
+            Dim add As Button = Find(Of Button)(view, "btnAddFood")
+            add.Focus()
+            add.PerformClick()
+            Application.DoEvents()
+            Assert.False(add.Enabled)
+            Assert.True(Find(Of DataGridView)(view, "grdFood").Focused)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AUpcPickedInTheAuditIsKeptWhenTheNextCellIsClicked()
         Dim program As New ProgramFixture()

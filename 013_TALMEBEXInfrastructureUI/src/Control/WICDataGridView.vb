@@ -106,11 +106,24 @@ Namespace Control
 
         Private Sub UpdateRowButtons()
             If _addRowButton IsNot Nothing Then
-                _addRowButton.Enabled = _canAdd AndAlso _rowValid AndAlso Not Me.ReadOnly
+                EnableRowButton(_addRowButton, _canAdd AndAlso _rowValid AndAlso Not Me.ReadOnly)
             End If
             If _removeRowButton IsNot Nothing Then
-                _removeRowButton.Enabled = _canDelete AndAlso Not Me.ReadOnly AndAlso Me.Rows.Count > 0 AndAlso Not _removeRowRefused
+                EnableRowButton(_removeRowButton, _canDelete AndAlso Not Me.ReadOnly AndAlso Me.Rows.Count > 0 AndAlso Not _removeRowRefused)
             End If
+        End Sub
+
+        ''' <summary>
+        ''' A row button that goes grey while it has the focus, as Add Row does on its own click when
+        ''' the new row fails its checks, hands the focus to the grid, so the keys act on the grid's
+        ''' rows (Mono's button kept the focus, and its arrow keys moved on to the screen's other
+        ''' fields and changed them).
+        ''' </summary>
+        Private Sub EnableRowButton(ByVal button As Button, ByVal enabled As Boolean)
+            If Not enabled AndAlso button.Focused Then
+                Me.Focus()
+            End If
+            button.Enabled = enabled
         End Sub
 
         ''' <summary>
