@@ -362,37 +362,23 @@ Public Class InvestigationsTests
     Public Sub CmpDetailsTakeAPaymentRowPrintTheInvoiceAfterSavingAndCloseOnlyWhenValid()
         Dim program As New ProgramFixture()
         Dim topics As ScreenTopics = ScreenTopics.Listen(program)
-        program.Root.Workspaces.Add(New WindowWorkspace(), "ModalWindows")
-        Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
         Dim closeEnabled As New List(Of Boolean)
         Dim rowsSeen As Integer = 0
-        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
-            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
-            Dim navigator As BindingSource = DirectCast(GetField(view, "bsInvestigation"), BindingSource)
-            navigator.Position = navigator.IndexOf(vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId))
-            Invoke(view, "OnEditItemClick")
-            Using popup As New WhileShown(Of CivilMoneyPenalty)(
-                Sub(cmp)
-                    Dim grid As DataGridView = Find(Of DataGridView)(cmp, "grdCivilMoneyPenalty")
-                    Dim close As Button = Find(Of Button)(cmp, "btnClose")
-                    rowsSeen = grid.Rows.Count
-                    closeEnabled.Add(close.Enabled)
-                    Find(Of Button)(cmp, "btnAddRow").PerformClick()
-                    closeEnabled.Add(close.Enabled)
-                    Dim payment As cCivilMoneyPenalty = DirectCast(grid.CurrentRow.DataBoundItem, cCivilMoneyPenalty)
-                    payment.DueDtDisplay = Date.Today.AddDays(30)
-                    payment.DueAmt = 250D
-                    DirectCast(GetField(cmp, "bsCivilMoneyPenalty"), BindingSource).ResetCurrentItem()
-                    closeEnabled.Add(close.Enabled)
-                    Using boxes As New MessageBoxAnswers(DialogResult.Yes)
-                        Find(Of Button)(cmp, "btnPrintVendorInvoice").PerformClick()
-                    End Using
-                    close.PerformClick()
-                End Sub)
-                Invoke(view, "OnCMPDetailsLinkClicked", view, New LinkLabelLinkClickedEventArgs(Nothing))
-                Assert.True(popup.Done)
-            End Using
-        End Using
+        InCmpDetails(program,
+            Sub(cmp)
+                Dim grid As DataGridView = Find(Of DataGridView)(cmp, "grdCivilMoneyPenalty")
+                Dim close As Button = Find(Of Button)(cmp, "btnClose")
+                rowsSeen = grid.Rows.Count
+                closeEnabled.Add(close.Enabled)
+                Find(Of Button)(cmp, "btnAddRow").PerformClick()
+                closeEnabled.Add(close.Enabled)
+                GiveTheNewPaymentItsDue(cmp, grid)
+                closeEnabled.Add(close.Enabled)
+                Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+                    Find(Of Button)(cmp, "btnPrintVendorInvoice").PerformClick()
+                End Using
+                close.PerformClick()
+            End Sub)
         Assert.Equal(1, rowsSeen)
         ' Valid on opening; a new row without due date refuses the close until it has one.
         Assert.Equal(New Boolean() {True, False, True}, closeEnabled.ToArray())
@@ -412,42 +398,57 @@ Public Class InvestigationsTests
     <Fact>
     Public Sub CmpDetailsRemoveRowFollowsTheCurrentPaymentAlsoAfterARemoval()
         Dim program As New ProgramFixture()
+        Dim removable As New List(Of Boolean)
+        InCmpDetails(program,
+            Sub(cmp)
+                Dim grid As DataGridView = Find(Of DataGridView)(cmp, "grdCivilMoneyPenalty")
+                Dim remove As Button = Find(Of Button)(cmp, "btnRemoveRow")
+                Find(Of Button)(cmp, "btnAddRow").PerformClick()
+                GiveTheNewPaymentItsDue(cmp, grid)
+                removable.Add(remove.Enabled)
+                grid.CurrentCell = grid(1, 0)
+                removable.Add(remove.Enabled)
+                grid.CurrentCell = grid(1, 1)
+                removable.Add(remove.Enabled)
+                Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+                    remove.PerformClick()
+                End Using
+                removable.Add(remove.Enabled)
+                grid.CurrentCell = grid(1, 0)
+                DirectCast(GetField(cmp, "bsCivilMoneyPenalty"), BindingSource).ResetCurrentItem()
+                removable.Add(remove.Enabled)
+                Find(Of Button)(cmp, "btnClose").PerformClick()
+            End Sub)
+        Assert.Equal(New Boolean() {True, False, True, False, False}, removable.ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' Vendor 10001's completed investigation (a civil money penalty, one payment paid) in Edit,
+    ''' with its CMP Details link clicked: the action is given the popup.
+    ''' </summary>
+    Private Shared Sub InCmpDetails(ByVal program As ProgramFixture, ByVal action As Action(Of CivilMoneyPenalty))
         program.Root.Workspaces.Add(New WindowWorkspace(), "ModalWindows")
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
-        Dim removable As New List(Of Boolean)
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
             Dim navigator As BindingSource = DirectCast(GetField(view, "bsInvestigation"), BindingSource)
             navigator.Position = navigator.IndexOf(vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId))
             Invoke(view, "OnEditItemClick")
-            Using popup As New WhileShown(Of CivilMoneyPenalty)(
-                Sub(cmp)
-                    Dim grid As DataGridView = Find(Of DataGridView)(cmp, "grdCivilMoneyPenalty")
-                    Dim remove As Button = Find(Of Button)(cmp, "btnRemoveRow")
-                    Find(Of Button)(cmp, "btnAddRow").PerformClick()
-                    Dim payment As cCivilMoneyPenalty = DirectCast(grid.CurrentRow.DataBoundItem, cCivilMoneyPenalty)
-                    payment.DueDtDisplay = Date.Today.AddDays(30)
-                    payment.DueAmt = 250D
-                    DirectCast(GetField(cmp, "bsCivilMoneyPenalty"), BindingSource).ResetCurrentItem()
-                    removable.Add(remove.Enabled)
-                    grid.CurrentCell = grid(1, 0)
-                    removable.Add(remove.Enabled)
-                    grid.CurrentCell = grid(1, 1)
-                    removable.Add(remove.Enabled)
-                    Using boxes As New MessageBoxAnswers(DialogResult.Yes)
-                        remove.PerformClick()
-                    End Using
-                    removable.Add(remove.Enabled)
-                    grid.CurrentCell = grid(1, 0)
-                    DirectCast(GetField(cmp, "bsCivilMoneyPenalty"), BindingSource).ResetCurrentItem()
-                    removable.Add(remove.Enabled)
-                    Find(Of Button)(cmp, "btnClose").PerformClick()
-                End Sub)
+            Using popup As New WhileShown(Of CivilMoneyPenalty)(action)
                 Invoke(view, "OnCMPDetailsLinkClicked", view, New LinkLabelLinkClickedEventArgs(Nothing))
                 Assert.True(popup.Done)
             End Using
         End Using
-        Assert.Equal(New Boolean() {True, False, True, False, False}, removable.ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' The payment added to CMP Details gets a due date and a due amount of 250, as entered.
+    ''' </summary>
+    Private Shared Sub GiveTheNewPaymentItsDue(ByVal cmp As CivilMoneyPenalty, ByVal grid As DataGridView)
+        Dim payment As cCivilMoneyPenalty = DirectCast(grid.CurrentRow.DataBoundItem, cCivilMoneyPenalty)
+        payment.DueDtDisplay = Date.Today.AddDays(30)
+        payment.DueAmt = 250D
+        DirectCast(GetField(cmp, "bsCivilMoneyPenalty"), BindingSource).ResetCurrentItem()
     End Sub
 
     <Fact>
