@@ -334,10 +334,7 @@ Public Class InvestigationsTests
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
-            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
-            Dim navigator As BindingSource = DirectCast(GetField(view, "bsInvestigation"), BindingSource)
-            navigator.Position = navigator.IndexOf(vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId))
-            Invoke(view, "OnEditItemClick")
+            Dim view As Investigation = EditCompletedInvestigation(host, vendor)
             Dim months As TextBox = Find(Of TextBox)(view, "txtMonths")
             Dim amount As TextBox = Find(Of TextBox)(view, "txtAssessedAmount")
             Assert.Equal("$750.00", amount.Text)
@@ -423,17 +420,26 @@ Public Class InvestigationsTests
     End Sub
 
     ''' <summary>
-    ''' Vendor 10001's completed investigation (a civil money penalty, one payment paid) in Edit,
-    ''' with its CMP Details link clicked: the action is given the popup.
+    ''' Investigation Details on the vendor's completed investigation (a civil money penalty, one
+    ''' payment paid), in Edit.
+    ''' </summary>
+    Private Shared Function EditCompletedInvestigation(ByVal host As ScreenHost, ByVal vendor As cVendor) As Investigation
+        Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
+        Dim navigator As BindingSource = DirectCast(GetField(view, "bsInvestigation"), BindingSource)
+        navigator.Position = navigator.IndexOf(vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId))
+        Invoke(view, "OnEditItemClick")
+        Return view
+    End Function
+
+    ''' <summary>
+    ''' Vendor 10001's completed investigation in Edit, with its CMP Details link clicked: the
+    ''' action is given the popup.
     ''' </summary>
     Private Shared Sub InCmpDetails(ByVal program As ProgramFixture, ByVal action As Action(Of CivilMoneyPenalty))
         program.Root.Workspaces.Add(New WindowWorkspace(), "ModalWindows")
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
-            Dim view As Investigation = host.Open(Of Investigation)("nodeInvestigationDetails", "Investigations")
-            Dim navigator As BindingSource = DirectCast(GetField(view, "bsInvestigation"), BindingSource)
-            navigator.Position = navigator.IndexOf(vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId))
-            Invoke(view, "OnEditItemClick")
+            Dim view As Investigation = EditCompletedInvestigation(host, vendor)
             Using popup As New WhileShown(Of CivilMoneyPenalty)(action)
                 Invoke(view, "OnCMPDetailsLinkClicked", view, New LinkLabelLinkClickedEventArgs(Nothing))
                 Assert.True(popup.Done)
@@ -680,22 +686,19 @@ Public Class InvestigationsTests
     ''' </summary>
     <Fact>
     Public Sub AnEmptyFoodLineLeftForAnotherRowKeepsTheAuditFromBeingSaved()
-        Dim program As New ProgramFixture()
-        program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
-            Dim view As InventoryAudit = host.Open(Of InventoryAudit)("nodeInventoryAudit", "Inventory Audit")
-            Invoke(GetNavigator(view), "OnEditClick", Nothing, EventArgs.Empty)
-            Find(Of Button)(view, "btnAddFood").PerformClick()
-            Application.DoEvents()
-            Dim food As DataGridView = Find(Of DataGridView)(view, "grdFood")
-            food.CurrentCell = food.Rows(0).Cells("colCategory")
-            food.BeginEdit(False)
-            food.EndEdit()
-            Using boxes As New MessageBoxAnswers(DialogResult.OK)
-                Assert.False(host.Save())
-                Assert.Contains("UPC/PLU is required.", boxes.Texts.Single())
-            End Using
-        End Using
+        InEditedAudit(
+            Sub(host, view)
+                Find(Of Button)(view, "btnAddFood").PerformClick()
+                Application.DoEvents()
+                Dim food As DataGridView = Find(Of DataGridView)(view, "grdFood")
+                food.CurrentCell = food.Rows(0).Cells("colCategory")
+                food.BeginEdit(False)
+                food.EndEdit()
+                Using boxes As New MessageBoxAnswers(DialogResult.OK)
+                    Assert.False(host.Save())
+                    Assert.Contains("UPC/PLU is required.", boxes.Texts.Single())
+                End Using
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -704,38 +707,32 @@ Public Class InvestigationsTests
     ''' </summary>
     <Fact>
     Public Sub AddRowGreyedByItsNewLineLeavesTheKeysToTheGrid()
-        Dim program As New ProgramFixture()
-        program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
-            Dim view As InventoryAudit = host.Open(Of InventoryAudit)("nodeInventoryAudit", "Inventory Audit")
-            Invoke(GetNavigator(view), "OnEditClick", Nothing, EventArgs.Empty)
-            Dim add As Button = Find(Of Button)(view, "btnAddFood")
-            add.Focus()
-            add.PerformClick()
-            Application.DoEvents()
-            Assert.False(add.Enabled)
-            Assert.True(Find(Of DataGridView)(view, "grdFood").Focused)
-        End Using
+        InEditedAudit(
+            Sub(host, view)
+                Dim add As Button = Find(Of Button)(view, "btnAddFood")
+                add.Focus()
+                add.PerformClick()
+                Application.DoEvents()
+                Assert.False(add.Enabled)
+                Assert.True(Find(Of DataGridView)(view, "grdFood").Focused)
+            End Sub)
     End Sub
 
     <Fact>
     Public Sub AUpcPickedInTheAuditIsKeptWhenTheNextCellIsClicked()
-        Dim program As New ProgramFixture()
-        program.DataService.GetVendor(program.VendorId(10001))
-        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
-            Dim view As InventoryAudit = host.Open(Of InventoryAudit)("nodeInventoryAudit", "Inventory Audit")
-            Invoke(GetNavigator(view), "OnEditClick", Nothing, EventArgs.Empty)
-            Dim food As DataGridView = Find(Of DataGridView)(view, "grdFood")
-            food.CurrentCell = food.Rows(0).Cells("ColUPCPLU")
-            food.BeginEdit(False)
-            Dim storeBrandMilk As New Guid("33000000-0000-0000-0000-000000000002")
-            DirectCast(food.EditingControl, ComboBox).SelectedValue = storeBrandMilk
-            ' The click in the next cell makes it current, so the keys typed next go to it.
-            Dim quantity As Drawing.Rectangle = food.GetCellDisplayRectangle(food.Columns("grdBeginQuantity").Index, 0, False)
-            Invoke(food, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, quantity.X + 5, quantity.Y + 5, 0))
-            Assert.Equal("grdBeginQuantity", food.CurrentCell.OwningColumn.Name)
-            Assert.Equal(storeBrandMilk, DirectCast(food.Rows(0).DataBoundItem, cVendorInvestFood).DP_ID)
-        End Using
+        InEditedAudit(
+            Sub(host, view)
+                Dim food As DataGridView = Find(Of DataGridView)(view, "grdFood")
+                food.CurrentCell = food.Rows(0).Cells("ColUPCPLU")
+                food.BeginEdit(False)
+                Dim storeBrandMilk As New Guid("33000000-0000-0000-0000-000000000002")
+                DirectCast(food.EditingControl, ComboBox).SelectedValue = storeBrandMilk
+                ' The click in the next cell makes it current, so the keys typed next go to it.
+                Dim quantity As Drawing.Rectangle = food.GetCellDisplayRectangle(food.Columns("grdBeginQuantity").Index, 0, False)
+                Invoke(food, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, quantity.X + 5, quantity.Y + 5, 0))
+                Assert.Equal("grdBeginQuantity", food.CurrentCell.OwningColumn.Name)
+                Assert.Equal(storeBrandMilk, DirectCast(food.Rows(0).DataBoundItem, cVendorInvestFood).DP_ID)
+            End Sub)
     End Sub
 
     <Fact>
@@ -770,6 +767,19 @@ Public Class InvestigationsTests
     Private Shared Function ServerInvestigation(ByVal program As ProgramFixture, ByVal id As Guid) As Global.TALMEBEX.Services.VendorManagement.BusinessObjects.VendorInvestigation
         Return program.Server.GetVendor(program.VendorId(10001)).VendorList(0).VendorInvestigationList.Single(Function(i) i.ID = id)
     End Function
+
+    ''' <summary>
+    ''' Vendor 10001's Inventory Audits in Edit: the action is given the host and the screen.
+    ''' </summary>
+    Private Shared Sub InEditedAudit(ByVal action As Action(Of ScreenHost, InventoryAudit))
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As InventoryAudit = host.Open(Of InventoryAudit)("nodeInventoryAudit", "Inventory Audit")
+            Invoke(GetNavigator(view), "OnEditClick", Nothing, EventArgs.Empty)
+            action(host, view)
+        End Using
+    End Sub
 
     Private Shared Function GetNavigator(ByVal view As Control) As NavigatorUserControl
         Return DirectCast(GetMember(view, "NavigatorControl"), NavigatorUserControl)
