@@ -238,10 +238,12 @@ Public Class DemographicsTests
     End Sub
 
     ''' <summary>
-    ''' After Escape in a contact's text cell the grid has the focus again, so it takes the keys.
+    ''' After Escape in a contact's text or phone cell the grid has the focus again, so it takes the
+    ''' keys, and so does it after Alt+Down in a Title editor. Down in an open phone editor moves to
+    ''' the next contact, as in a text cell.
     ''' </summary>
     <Fact>
-    Public Sub AfterEscapeInAContactsTextCellTheGridKeepsTheKeys()
+    Public Sub AfterEscapeOrAltDownInAContactsCellTheGridKeepsTheKeys()
         Dim root As New WorkItem()
         Dim shell = StartShell(root)
         Dim grid = EditContactsType(shell, root, 0)
@@ -251,6 +253,16 @@ Public Class DemographicsTests
         Press(grid, Keys.Escape)
         Assert.False(grid.IsCurrentCellInEditMode)
         Assert.True(grid.Focused)
+        grid.CurrentCell = grid.Rows(0).Cells("grdBusinessPhoneNumber")
+        Press(grid, Keys.Down)
+        Assert.Equal(1, grid.CurrentCellAddress.Y)
+        Press(grid, Keys.Escape)
+        Assert.True(grid.Focused)
+        grid.CurrentCell = grid.Rows(0).Cells("grdContactTitle")
+        Press(grid, Keys.Alt Or Keys.Down)
+        Assert.True(grid.ContainsFocus)
+        Press(grid, Keys.Down)
+        Assert.Equal(1, grid.CurrentCellAddress.Y)
         Using New MessageBoxAnswers(DialogResult.No)
             shell.Close()
         End Using

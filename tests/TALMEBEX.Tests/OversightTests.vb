@@ -333,11 +333,7 @@ Public Class OversightTests
         Dim program As New ProgramFixture()
         program.DataService.GetVendor(FreshWay101)
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
-            Dim view As Risk = host.Open(Of Risk)("nodeRisk", "Risk")
-            Dim grid As WICDataGridView = Find(Of WICDataGridView)(view, "grdRisk")
-            grid.Focus()
-            grid.CurrentCell = grid.Rows(1).Cells("grdEffectiveDate")
-            grid.BeginEdit(False)
+            Dim grid As WICDataGridView = EditRisksDate(host, 1)
             TypeChars(grid.EditingControl, "09/15/2026")
             MouseDownOnCell(grid, "grdRiskEndDate", 0)
             Assert.Equal(1, grid.CurrentCellAddress.Y)
@@ -345,6 +341,28 @@ Public Class OversightTests
                 Assert.False(Save(program))
                 Assert.StartsWith("Risk End Date must be on or after Effective Date.", boxes.Texts.Single())
             End Using
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' After Escape in a risk's date editor the grid keeps the keys, and Alt+Down in the editor
+    ''' opens its calendar.
+    ''' </summary>
+    <Fact>
+    Public Sub AfterEscapeInARisksDateTheGridKeepsTheKeysAndAltDownOpensTheCalendar()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim grid As WICDataGridView = EditRisksDate(host, 0)
+            Press(grid, Keys.Escape)
+            Assert.True(grid.Focused)
+            Press(grid, Keys.Down)
+            Assert.Equal(1, grid.CurrentCellAddress.Y)
+            grid.BeginEdit(False)
+            Press(grid, Keys.Alt Or Keys.Down)
+            Dim calendar As Control = DirectCast(GetType(DateTimePicker).GetField("month_calendar", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(grid.EditingControl), Control)
+            Assert.True(calendar.Visible)
+            calendar.Hide()
         End Using
     End Sub
 
@@ -810,6 +828,18 @@ Public Class OversightTests
         transactions.CurrentCell = transactions.Rows(row).Cells("colTime")
         transactions.BeginEdit(True)
         Return transactions
+    End Function
+
+    ''' <summary>
+    ''' Opens Risk and starts editing the Effective Date of the risk in the row.
+    ''' </summary>
+    Private Shared Function EditRisksDate(ByVal host As ScreenHost, ByVal row As Integer) As WICDataGridView
+        Dim view As Risk = host.Open(Of Risk)("nodeRisk", "Risk")
+        Dim grid As WICDataGridView = Find(Of WICDataGridView)(view, "grdRisk")
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(row).Cells("grdEffectiveDate")
+        grid.BeginEdit(False)
+        Return grid
     End Function
 
     ''' <summary>

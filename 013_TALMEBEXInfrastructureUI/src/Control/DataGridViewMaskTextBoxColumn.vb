@@ -114,6 +114,10 @@ Namespace Control
             Select Case keyData And Keys.KeyCode
                 Case Keys.Left, Keys.Right, Keys.Home, Keys.End, Keys.Delete, Keys.Back
                     Return True
+                Case Keys.Up, Keys.Down
+                    ' The box has one line: Up and Down go to the grid, as from a text cell (Mono's
+                    ' grid asks without saying that it wants them, and the box kept them).
+                    Return False
                 Case Else
                     Return Not dataGridViewWantsInputKey
             End Select

@@ -396,7 +396,8 @@ Namespace Control
         ''' and Page Down move only within an open list. Mono's grid, which keeps the focus while the
         ''' cell is edited, handed the key to the list and then also moved to another row or cell,
         ''' ending the edit (and gave the list no Alt key at all). After Escape has cancelled an edit,
-        ''' the grid keeps the keys.
+        ''' the grid keeps the keys, whatever the editor (Mono's CancelEdit gives the focus back to
+        ''' nothing: a text editor took it away, and a hidden phone or date editor kept it).
         ''' </summary>
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
             Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
@@ -424,12 +425,24 @@ Namespace Control
                 If _rowKept AndAlso Me.CurrentCell IsNot Nothing Then
                     Me.CurrentCell.Selected = True
                 End If
-                ' An edit cancelled with Escape took the focus away with its editor; the grid takes
-                ' it back, as after an edit that ended (Mono's CancelEdit leaves it nowhere).
-                If focused AndAlso Not Me.ContainsFocus AndAlso e.KeyCode = Keys.Escape Then
+                ' An edit cancelled with Escape took the focus away with its editor, or left it in the
+                ' hidden one; the grid takes it back, as after an edit that ended.
+                If focused AndAlso Not Me.Focused AndAlso Not Me.IsCurrentCellInEditMode AndAlso e.KeyCode = Keys.Escape Then
                     Me.Focus()
                 End If
             End Try
+        End Function
+
+        ''' <summary>
+        ''' Alt+Up and Alt+Down in a cell's editor leave the keys with the grid, the editor staying
+        ''' open (Mono's form took them as arrow keys and moved the focus on to its next control).
+        ''' A date editor takes them itself and opens its calendar.
+        ''' </summary>
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            If Me.IsCurrentCellInEditMode AndAlso (keyData = (Keys.Alt Or Keys.Down) OrElse keyData = (Keys.Alt Or Keys.Up)) Then
+                Return True
+            End If
+            Return MyBase.ProcessDialogKey(keyData)
         End Function
 
         ''' <summary>

@@ -420,6 +420,9 @@ Namespace Control
             If _readOnly Then
                 Exit Sub
             End If
+            If e.Alt AndAlso (e.KeyCode = Keys.Down OrElse e.KeyCode = Keys.Up) Then
+                e = New KeyEventArgs(Keys.F4)
+            End If
             If _canBeNull AndAlso (e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Back) Then
                 Me.NullableValue = Nothing
                 WriteBoundValue()
@@ -427,6 +430,14 @@ Namespace Control
             End If
             MyBase.OnKeyDown(e)
         End Sub
+
+        ''' <summary>
+        ''' Alt+Down and Alt+Up open the calendar, as F4 does and as the framework's picker does
+        ''' (Mono's form took them as arrow keys and moved the focus on to its next control).
+        ''' </summary>
+        Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+            Return keyData = (Keys.Alt Or Keys.Down) OrElse keyData = (Keys.Alt Or Keys.Up) OrElse MyBase.IsInputKey(keyData)
+        End Function
 
         ''' <summary>
         ''' A date the user picks or clears is written to the record at once, whatever the update mode
