@@ -366,6 +366,23 @@ Public Class OversightTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A letter typed in a risk's date editor presses no button by its underlined letter: "r" is
+    ''' not Remove Row.
+    ''' </summary>
+    <Fact>
+    Public Sub ALetterInARisksDateEditorPressesNoButton()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim grid As WICDataGridView = EditRisksDate(host, 0)
+            Using boxes As New MessageBoxAnswers(DialogResult.No)
+                Press(grid, Keys.R)
+                Assert.Empty(boxes.Texts)
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RoutineMonitoringVisitWithChecklistViolationActionAndBuyTransactionsIsSaved()
         Dim program As New ProgramFixture()

@@ -51,17 +51,18 @@ Friend Module TestHelpers
     ''' <summary>
     ''' A key pressed on a control, as the program's message loop passes it on (for a grid, to
     ''' whichever of the grid and its editor has the focus): its key-down (a system key-down with
-    ''' Alt), and for a digit the character it types.
+    ''' Alt), and for a digit or a letter the character it types (a small letter).
     ''' </summary>
     Public Sub Press(ByVal control As Control, ByVal key As Keys)
         Dim messages As New List(Of Integer) From {If((key And Keys.Alt) = Keys.Alt, &H104, &H100)}
-        If key >= Keys.D0 AndAlso key <= Keys.D9 Then
+        If (key >= Keys.D0 AndAlso key <= Keys.D9) OrElse (key >= Keys.A AndAlso key <= Keys.Z) Then
             messages.Add(&H102)
         End If
         For Each kind As Integer In messages
             Dim grid As DataGridView = TryCast(control, DataGridView)
             Dim target As Control = If(grid IsNot Nothing AndAlso grid.EditingControl IsNot Nothing AndAlso grid.EditingControl.Focused, grid.EditingControl, control)
-            Dim m As Message = Message.Create(target.Handle, kind, New IntPtr(key), IntPtr.Zero)
+            Dim typed As Integer = If(kind = &H102, AscW(Char.ToLower(ChrW(key))), key)
+            Dim m As Message = Message.Create(target.Handle, kind, New IntPtr(typed), IntPtr.Zero)
             If Not target.PreProcessMessage(m) Then
                 GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {m})
             End If

@@ -440,6 +440,15 @@ Namespace Control
         End Function
 
         ''' <summary>
+        ''' A character typed in the picker is the picker's, as the framework's picker takes every
+        ''' character: a letter presses no button of the form by its underlined letter (Mono's
+        ''' picker left it to the form, so "r" asked to remove a row).
+        ''' </summary>
+        Protected Overrides Function IsInputChar(ByVal charCode As Char) As Boolean
+            Return True
+        End Function
+
+        ''' <summary>
         ''' A date the user picks or clears is written to the record at once, whatever the update mode
         ''' of the binding (the screens bind the picker's value with Never and leave the write to it).
         ''' </summary>
