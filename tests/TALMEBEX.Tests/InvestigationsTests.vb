@@ -420,6 +420,30 @@ Public Class InvestigationsTests
     End Sub
 
     ''' <summary>
+    ''' CMP Details' Remove Row, greyed by the dialog when the paid payment becomes current after a
+    ''' removal, leaves the keys to the grid.
+    ''' </summary>
+    <Fact>
+    Public Sub CmpDetailsRemoveRowGreyedOnThePaidPaymentLeavesTheKeysToTheGrid()
+        Dim program As New ProgramFixture()
+        Dim gridFocused As Boolean
+        InCmpDetails(program,
+            Sub(cmp)
+                Dim remove As Button = Find(Of Button)(cmp, "btnRemoveRow")
+                Find(Of Button)(cmp, "btnAddRow").PerformClick()
+                GiveTheNewPaymentItsDue(cmp, Find(Of DataGridView)(cmp, "grdCivilMoneyPenalty"))
+                remove.Focus()
+                Using boxes As New MessageBoxAnswers(DialogResult.Yes)
+                    remove.PerformClick()
+                End Using
+                Assert.False(remove.Enabled)
+                gridFocused = Find(Of DataGridView)(cmp, "grdCivilMoneyPenalty").Focused
+                Find(Of Button)(cmp, "btnClose").PerformClick()
+            End Sub)
+        Assert.True(gridFocused)
+    End Sub
+
+    ''' <summary>
     ''' Investigation Details on the vendor's completed investigation (a civil money penalty, one
     ''' payment paid), in Edit.
     ''' </summary>

@@ -65,6 +65,7 @@ Namespace Control
                 Return _addRowButton
             End Get
             Set(ByVal value As Button)
+                WatchRowButton(_addRowButton, value)
                 _addRowButton = value
             End Set
         End Property
@@ -77,6 +78,7 @@ Namespace Control
                 Return _removeRowButton
             End Get
             Set(ByVal value As Button)
+                WatchRowButton(_removeRowButton, value)
                 _removeRowButton = value
             End Set
         End Property
@@ -106,24 +108,36 @@ Namespace Control
 
         Private Sub UpdateRowButtons()
             If _addRowButton IsNot Nothing Then
-                EnableRowButton(_addRowButton, _canAdd AndAlso _rowValid AndAlso Not Me.ReadOnly)
+                _addRowButton.Enabled = _canAdd AndAlso _rowValid AndAlso Not Me.ReadOnly
             End If
             If _removeRowButton IsNot Nothing Then
-                EnableRowButton(_removeRowButton, _canDelete AndAlso Not Me.ReadOnly AndAlso Me.Rows.Count > 0 AndAlso Not _removeRowRefused)
+                _removeRowButton.Enabled = _canDelete AndAlso Not Me.ReadOnly AndAlso Me.Rows.Count > 0 AndAlso Not _removeRowRefused
+            End If
+        End Sub
+
+        Private Sub WatchRowButton(ByVal previous As Button, ByVal button As Button)
+            If previous IsNot Nothing Then
+                RemoveHandler previous.EnabledChanged, AddressOf OnRowButtonEnabledChanged
+            End If
+            If button IsNot Nothing Then
+                AddHandler button.EnabledChanged, AddressOf OnRowButtonEnabledChanged
             End If
         End Sub
 
         ''' <summary>
-        ''' A row button that goes grey while it has the focus, as Add Row does on its own click when
-        ''' the new row fails its checks, hands the focus to the grid, so the keys act on the grid's
-        ''' rows (Mono's button kept the focus, and its arrow keys moved on to the screen's other
-        ''' fields and changed them).
+        ''' A row button that goes grey while it has the focus, or is to get it back when its window
+        ''' does (after its question was answered), hands the focus to the grid, whoever greys it: the
+        ''' grid, as Add Row on its own click when the new row fails its checks, or the screen, as CMP
+        ''' Details' Remove Row when the paid payment becomes current. The keys then act on the
+        ''' grid's rows (Mono's button kept the focus, and its arrow keys moved on to the screen's
+        ''' other fields and changed them, or, given back to the grey button, took no keys at all).
         ''' </summary>
-        Private Sub EnableRowButton(ByVal button As Button, ByVal enabled As Boolean)
-            If Not enabled AndAlso button.Focused Then
+        Private Sub OnRowButtonEnabledChanged(ByVal sender As Object, ByVal e As EventArgs)
+            Dim button As Button = DirectCast(sender, Button)
+            Dim container As IContainerControl = button.GetContainerControl()
+            If Not button.Enabled AndAlso (button.Focused OrElse (container IsNot Nothing AndAlso container.ActiveControl Is button)) Then
                 Me.Focus()
             End If
-            button.Enabled = enabled
         End Sub
 
         ''' <summary>
