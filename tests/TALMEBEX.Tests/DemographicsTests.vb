@@ -238,6 +238,24 @@ Public Class DemographicsTests
     End Sub
 
     ''' <summary>
+    ''' End in a contact's Type editor with its list closed moves to the row's last cell, as the
+    ''' grid's End does, and leaves the type as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub EndInAContactsClosedTypeListMovesAndKeepsTheType()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Dim grid = EditContactsType(shell, root, 1)
+        Dim type As Object = grid.CurrentCell.Value
+        Press(grid, Keys.End)
+        Assert.Equal("grdAddressTypeCd", grid.CurrentCell.OwningColumn.Name)
+        Assert.Equal(type, grid.Rows(1).Cells("grdContactTypeCd").Value)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' After Escape in a contact's text or phone cell the grid has the focus again, so it takes the
     ''' keys, and so does it after Alt+Down in a Title editor. Down in an open phone editor moves to
     ''' the next contact, as in a text cell.

@@ -448,6 +448,25 @@ Namespace Control
         End Function
 
         ''' <summary>
+        ''' Home, End, Page Up and Page Down while a drop-down cell is edited with its list closed
+        ''' move in the grid, and the list does not take them, as the framework's list editor leaves
+        ''' them to the grid (Mono's grid handed them to the list first, which changed the value the
+        ''' move then stored).
+        ''' </summary>
+        Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
+            Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
+            If m.Msg = &H100 AndAlso picker IsNot Nothing AndAlso Me.IsCurrentCellInEditMode AndAlso Not picker.DroppedDown Then
+                Dim e As New KeyEventArgs(CType(m.WParam.ToInt32(), Keys) Or ModifierKeys)
+                Select Case e.KeyCode
+                    Case Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
+                        OnKeyDown(e)
+                        Return e.Handled
+                End Select
+            End If
+            Return MyBase.ProcessKeyEventArgs(m)
+        End Function
+
+        ''' <summary>
         ''' Alt+Up and Alt+Down in a cell's editor leave the keys with the grid, the editor staying
         ''' open (Mono's form took them as arrow keys and moved the focus on to its next control).
         ''' A date editor takes them itself and opens its calendar.
