@@ -330,18 +330,16 @@ Public Class OversightTests
     ''' </summary>
     <Fact>
     Public Sub ARiskDateBeingEnteredIsCheckedBeforeAnotherRowIsMadeCurrent()
-        Dim program As New ProgramFixture()
-        program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
-            Dim grid As WICDataGridView = EditRisksDate(host, 1)
-            TypeChars(grid.EditingControl, "09/15/2026")
-            MouseDownOnCell(grid, "grdRiskEndDate", 0)
-            Assert.Equal(1, grid.CurrentCellAddress.Y)
-            Using boxes As New MessageBoxAnswers(DialogResult.OK)
-                Assert.False(Save(program))
-                Assert.StartsWith("Risk End Date must be on or after Effective Date.", boxes.Texts.Single())
-            End Using
-        End Using
+        InRisksDate(1,
+            Sub(program, grid)
+                TypeChars(grid.EditingControl, "09/15/2026")
+                MouseDownOnCell(grid, "grdRiskEndDate", 0)
+                Assert.Equal(1, grid.CurrentCellAddress.Y)
+                Using boxes As New MessageBoxAnswers(DialogResult.OK)
+                    Assert.False(Save(program))
+                    Assert.StartsWith("Risk End Date must be on or after Effective Date.", boxes.Texts.Single())
+                End Using
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -350,20 +348,18 @@ Public Class OversightTests
     ''' </summary>
     <Fact>
     Public Sub AfterEscapeInARisksDateTheGridKeepsTheKeysAndAltDownOpensTheCalendar()
-        Dim program As New ProgramFixture()
-        program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
-            Dim grid As WICDataGridView = EditRisksDate(host, 0)
-            Press(grid, Keys.Escape)
-            Assert.True(grid.Focused)
-            Press(grid, Keys.Down)
-            Assert.Equal(1, grid.CurrentCellAddress.Y)
-            grid.BeginEdit(False)
-            Press(grid, Keys.Alt Or Keys.Down)
-            Dim calendar As Control = DirectCast(GetType(DateTimePicker).GetField("month_calendar", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(grid.EditingControl), Control)
-            Assert.True(calendar.Visible)
-            calendar.Hide()
-        End Using
+        InRisksDate(0,
+            Sub(program, grid)
+                Press(grid, Keys.Escape)
+                Assert.True(grid.Focused)
+                Press(grid, Keys.Down)
+                Assert.Equal(1, grid.CurrentCellAddress.Y)
+                grid.BeginEdit(False)
+                Press(grid, Keys.Alt Or Keys.Down)
+                Dim calendar As Control = DirectCast(GetType(DateTimePicker).GetField("month_calendar", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(grid.EditingControl), Control)
+                Assert.True(calendar.Visible)
+                calendar.Hide()
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -372,15 +368,13 @@ Public Class OversightTests
     ''' </summary>
     <Fact>
     Public Sub ALetterInARisksDateEditorPressesNoButton()
-        Dim program As New ProgramFixture()
-        program.DataService.GetVendor(FreshWay101)
-        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
-            Dim grid As WICDataGridView = EditRisksDate(host, 0)
-            Using boxes As New MessageBoxAnswers(DialogResult.No)
-                Press(grid, Keys.R)
-                Assert.Empty(boxes.Texts)
-            End Using
-        End Using
+        InRisksDate(0,
+            Sub(program, grid)
+                Using boxes As New MessageBoxAnswers(DialogResult.No)
+                    Press(grid, Keys.R)
+                    Assert.Empty(boxes.Texts)
+                End Using
+            End Sub)
     End Sub
 
     <Fact>
@@ -848,16 +842,20 @@ Public Class OversightTests
     End Function
 
     ''' <summary>
-    ''' Opens Risk and starts editing the Effective Date of the risk in the row.
+    ''' Risk opened on vendor 10001, with the Effective Date of the risk in the row being edited.
     ''' </summary>
-    Private Shared Function EditRisksDate(ByVal host As ScreenHost, ByVal row As Integer) As WICDataGridView
-        Dim view As Risk = host.Open(Of Risk)("nodeRisk", "Risk")
-        Dim grid As WICDataGridView = Find(Of WICDataGridView)(view, "grdRisk")
-        grid.Focus()
-        grid.CurrentCell = grid.Rows(row).Cells("grdEffectiveDate")
-        grid.BeginEdit(False)
-        Return grid
-    End Function
+    Private Shared Sub InRisksDate(ByVal row As Integer, ByVal test As Action(Of ProgramFixture, WICDataGridView))
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(FreshWay101)
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 800), True)
+            Dim view As Risk = host.Open(Of Risk)("nodeRisk", "Risk")
+            Dim grid As WICDataGridView = Find(Of WICDataGridView)(view, "grdRisk")
+            grid.Focus()
+            grid.CurrentCell = grid.Rows(row).Cells("grdEffectiveDate")
+            grid.BeginEdit(False)
+            test(program, grid)
+        End Using
+    End Sub
 
     ''' <summary>
     ''' A click on the content of the grid's cell (a link or a check box).
