@@ -202,16 +202,13 @@ Public Class DemographicsTests
     ''' </summary>
     <Fact>
     Public Sub ANewContactsTypeShowsAndStoresNoTypeAfterAnotherRowsTypeWasEdited()
-        Dim root As New WorkItem()
-        Dim shell = StartShell(root)
-        Dim grid = EditContactsType(shell, root, 1)
-        Dim view = DirectCast(grid.FindForm(), DemographicsView)
-        grid.EndEdit()
-        Assert.Equal(String.Empty, TypeShownInANewRow(view, grid))
-        Assert.True(String.IsNullOrEmpty(view.CurrentContact.ContactTypeCd))
-        Using New MessageBoxAnswers(DialogResult.No)
-            shell.Close()
-        End Using
+        InContactsType(1,
+            Sub(grid)
+                Dim view = DirectCast(grid.FindForm(), DemographicsView)
+                grid.EndEdit()
+                Assert.Equal(String.Empty, TypeShownInANewRow(view, grid))
+                Assert.True(String.IsNullOrEmpty(view.CurrentContact.ContactTypeCd))
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -220,21 +217,18 @@ Public Class DemographicsTests
     ''' </summary>
     <Fact>
     Public Sub UpAndDownInAContactsClosedTypeListChangeOnlyThatRowAndAltDownOpensIt()
-        Dim root As New WorkItem()
-        Dim shell = StartShell(root)
-        Dim grid = EditContactsType(shell, root, 0)
-        Dim list As ComboBox = DirectCast(grid.EditingControl, ComboBox)
-        Dim shown As Integer = list.SelectedIndex
-        Press(grid, Keys.Down)
-        Assert.Equal(New Drawing.Point(grid.Columns("grdContactTypeCd").Index, 0), grid.CurrentCellAddress)
-        Assert.Equal(shown + 1, list.SelectedIndex)
-        Press(grid, Keys.Alt Or Keys.Down)
-        Assert.Equal(0, grid.CurrentCellAddress.Y)
-        Assert.True(list.DroppedDown)
-        list.DroppedDown = False
-        Using New MessageBoxAnswers(DialogResult.No)
-            shell.Close()
-        End Using
+        InContactsType(0,
+            Sub(grid)
+                Dim list As ComboBox = DirectCast(grid.EditingControl, ComboBox)
+                Dim shown As Integer = list.SelectedIndex
+                Press(grid, Keys.Down)
+                Assert.Equal(New Drawing.Point(grid.Columns("grdContactTypeCd").Index, 0), grid.CurrentCellAddress)
+                Assert.Equal(shown + 1, list.SelectedIndex)
+                Press(grid, Keys.Alt Or Keys.Down)
+                Assert.Equal(0, grid.CurrentCellAddress.Y)
+                Assert.True(list.DroppedDown)
+                list.DroppedDown = False
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -243,16 +237,13 @@ Public Class DemographicsTests
     ''' </summary>
     <Fact>
     Public Sub EndInAContactsClosedTypeListMovesAndKeepsTheType()
-        Dim root As New WorkItem()
-        Dim shell = StartShell(root)
-        Dim grid = EditContactsType(shell, root, 1)
-        Dim type As Object = grid.CurrentCell.Value
-        Press(grid, Keys.End)
-        Assert.Equal("grdAddressTypeCd", grid.CurrentCell.OwningColumn.Name)
-        Assert.Equal(type, grid.Rows(1).Cells("grdContactTypeCd").Value)
-        Using New MessageBoxAnswers(DialogResult.No)
-            shell.Close()
-        End Using
+        InContactsType(1,
+            Sub(grid)
+                Dim type As Object = grid.CurrentCell.Value
+                Press(grid, Keys.End)
+                Assert.Equal("grdAddressTypeCd", grid.CurrentCell.OwningColumn.Name)
+                Assert.Equal(type, grid.Rows(1).Cells("grdContactTypeCd").Value)
+            End Sub)
     End Sub
 
     ''' <summary>
@@ -262,42 +253,45 @@ Public Class DemographicsTests
     ''' </summary>
     <Fact>
     Public Sub AfterEscapeOrAltDownInAContactsCellTheGridKeepsTheKeys()
-        Dim root As New WorkItem()
-        Dim shell = StartShell(root)
-        Dim grid = EditContactsType(shell, root, 0)
-        grid.CurrentCell = grid.Rows(0).Cells("grdLastName")
-        grid.BeginEdit(True)
-        grid.EditingControl.Focus()
-        Press(grid, Keys.Escape)
-        Assert.False(grid.IsCurrentCellInEditMode)
-        Assert.True(grid.Focused)
-        grid.CurrentCell = grid.Rows(0).Cells("grdBusinessPhoneNumber")
-        Press(grid, Keys.Down)
-        Assert.Equal(1, grid.CurrentCellAddress.Y)
-        Press(grid, Keys.Escape)
-        Assert.True(grid.Focused)
-        grid.CurrentCell = grid.Rows(0).Cells("grdContactTitle")
-        Press(grid, Keys.Alt Or Keys.Down)
-        Assert.True(grid.ContainsFocus)
-        Press(grid, Keys.Down)
-        Assert.Equal(1, grid.CurrentCellAddress.Y)
-        Using New MessageBoxAnswers(DialogResult.No)
-            shell.Close()
-        End Using
+        InContactsType(0,
+            Sub(grid)
+                grid.CurrentCell = grid.Rows(0).Cells("grdLastName")
+                grid.BeginEdit(True)
+                grid.EditingControl.Focus()
+                Press(grid, Keys.Escape)
+                Assert.False(grid.IsCurrentCellInEditMode)
+                Assert.True(grid.Focused)
+                grid.CurrentCell = grid.Rows(0).Cells("grdBusinessPhoneNumber")
+                Press(grid, Keys.Down)
+                Assert.Equal(1, grid.CurrentCellAddress.Y)
+                Press(grid, Keys.Escape)
+                Assert.True(grid.Focused)
+                grid.CurrentCell = grid.Rows(0).Cells("grdContactTitle")
+                Press(grid, Keys.Alt Or Keys.Down)
+                Assert.True(grid.ContainsFocus)
+                Press(grid, Keys.Down)
+                Assert.Equal(1, grid.CurrentCellAddress.Y)
+            End Sub)
     End Sub
 
     ''' <summary>
-    ''' Vendor 10001's Demographics with the Type cell of its contact row being edited.
+    ''' Vendor 10001's Demographics with the Type cell of its contact row being edited; the shell is
+    ''' closed afterwards without saving.
     ''' </summary>
-    Private Shared Function EditContactsType(ByVal shell As TALMEBEX.Shell.ShellForm, ByVal root As WorkItem, ByVal row As Integer) As DataGridView
+    Private Shared Sub InContactsType(ByVal row As Integer, ByVal test As Action(Of DataGridView))
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
         DataService(root).GetVendor(FreshWay101)
         Dim view = Open(Of DemographicsView)(shell, "nodeVendorDemographics")
         Dim grid = Find(Of DataGridView)(view, "grdContactInformation")
         grid.Focus()
         grid.CurrentCell = grid.Rows(row).Cells("grdContactTypeCd")
         grid.BeginEdit(False)
-        Return grid
-    End Function
+        test(grid)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
 
     ''' <summary>
     ''' Vendor 10001's Demographics with a contact row added, named, and its phone cell being edited.
