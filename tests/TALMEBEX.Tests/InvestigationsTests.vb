@@ -660,6 +660,25 @@ Public Class InvestigationsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Home from a violation's last cell, which scrolled the grid, shows the Date's editor in its
+    ''' cell, so the keys change a date that is seen.
+    ''' </summary>
+    <Fact>
+    Public Sub HomeFromAViolationsLastCellShowsTheDateEditorInItsCell()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As ComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
+            NavigatorClick(view.NavigatorControl, "Edit")
+            Dim violations As DataGridView = Find(Of DataGridView)(view, "grdViolation")
+            violations.Focus()
+            violations.CurrentCell = violations.Rows(0).Cells("colNonNotification")
+            Press(violations, Keys.Home)
+            Assert.Equal(violations.GetCellDisplayRectangle(0, 0, False).Location, violations.EditingControl.Location)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ABuysListsShowItsRowsAfterAnInvestigationWithoutBuysWasShownFirst()
         Dim program As New ProgramFixture()

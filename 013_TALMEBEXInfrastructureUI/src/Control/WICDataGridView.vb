@@ -388,6 +388,22 @@ Namespace Control
         End Sub
 
         ''' <summary>
+        ''' The editor of the cell being edited is placed on the cell again when the grid scrolls, as
+        ''' the framework's grid places it, so what the keys change is seen (Mono's places it only when
+        ''' the edit begins: a move by Home or a Tab to a cell out of view began the edit before the
+        ''' grid scrolled to the cell, and the editor, placed on no cell, was not shown but took the
+        ''' keys).
+        ''' </summary>
+        Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
+            MyBase.OnScroll(e)
+            Dim cell As DataGridViewCell = Me.CurrentCell
+            If Me.EditingControl IsNot Nothing AndAlso Me.IsCurrentCellInEditMode Then
+                cell.PositionEditingControl(True, True, Me.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False), Me.Bounds, cell.InheritedStyle, _
+                                            False, False, cell.OwningColumn.DisplayIndex = 0, cell.RowIndex = 0)
+            End If
+        End Sub
+
+        ''' <summary>
         ''' True when a click or a key of the user would make another row current while the current
         ''' row fails its checks (RowValid False): the row is kept, with its messages, so it is not
         ''' saved until it is completed or removed (Mono's grid raises no RowValidating to refuse the
