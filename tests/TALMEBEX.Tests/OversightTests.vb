@@ -343,20 +343,22 @@ Public Class OversightTests
     End Sub
 
     ''' <summary>
-    ''' After Escape in a risk's date editor the grid keeps the keys, and Alt+Down in the editor
-    ''' opens its calendar.
+    ''' After Escape in a risk's date editor the grid keeps the keys, F4 opening no calendar for the
+    ''' hidden editor, and Alt+Down in the editor opens its calendar.
     ''' </summary>
     <Fact>
     Public Sub AfterEscapeInARisksDateTheGridKeepsTheKeysAndAltDownOpensTheCalendar()
         InRisksDate(0,
             Sub(program, grid)
+                Dim calendar As Control = DirectCast(GetType(DateTimePicker).GetField("month_calendar", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(grid.EditingControl), Control)
                 Press(grid, Keys.Escape)
+                Press(grid, Keys.F4)
+                Assert.False(calendar.Visible)
                 Assert.True(grid.Focused)
                 Press(grid, Keys.Down)
                 Assert.Equal(1, grid.CurrentCellAddress.Y)
                 grid.BeginEdit(False)
                 Press(grid, Keys.Alt Or Keys.Down)
-                Dim calendar As Control = DirectCast(GetType(DateTimePicker).GetField("month_calendar", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(grid.EditingControl), Control)
                 Assert.True(calendar.Visible)
                 calendar.Hide()
             End Sub)

@@ -467,16 +467,29 @@ Namespace Control
         ''' Home, End, Page Up and Page Down while a drop-down cell is edited with its list closed
         ''' move in the grid, and the list does not take them, as the framework's list editor leaves
         ''' them to the grid (Mono's grid handed them to the list first, which changed the value the
-        ''' move then stored).
+        ''' move then stored). While no cell is edited, a key or character that begins no edit is the
+        ''' grid's alone, as in the framework's grid (Mono's handed it to the hidden editor of the last
+        ''' edit as well: F4 after Escape in a date cell opened a calendar for no cell, which then
+        ''' kept the keys).
         ''' </summary>
         Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
+            Dim key As New KeyEventArgs(CType(m.WParam.ToInt32(), Keys) Or ModifierKeys)
+            If (m.Msg = &H100 OrElse m.Msg = &H102) AndAlso Me.EditingControl IsNot Nothing AndAlso Not Me.IsCurrentCellInEditMode _
+                AndAlso (Me.CurrentCell Is Nothing OrElse Not Me.CurrentCell.KeyEntersEditMode(key)) Then
+                If m.Msg = &H102 Then
+                    Dim pressed As New KeyPressEventArgs(ChrW(m.WParam.ToInt32()))
+                    OnKeyPress(pressed)
+                    Return pressed.Handled
+                End If
+                OnKeyDown(key)
+                Return key.Handled
+            End If
             Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
             If m.Msg = &H100 AndAlso picker IsNot Nothing AndAlso Me.IsCurrentCellInEditMode AndAlso Not picker.DroppedDown Then
-                Dim e As New KeyEventArgs(CType(m.WParam.ToInt32(), Keys) Or ModifierKeys)
-                Select Case e.KeyCode
+                Select Case key.KeyCode
                     Case Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
-                        OnKeyDown(e)
-                        Return e.Handled
+                        OnKeyDown(key)
+                        Return key.Handled
                 End Select
             End If
             Return MyBase.ProcessKeyEventArgs(m)
