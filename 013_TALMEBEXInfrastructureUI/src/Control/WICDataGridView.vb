@@ -396,8 +396,8 @@ Namespace Control
         ''' </summary>
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
             MyBase.OnScroll(e)
-            Dim cell As DataGridViewCell = Me.CurrentCell
             If Me.EditingControl IsNot Nothing AndAlso Me.IsCurrentCellInEditMode Then
+                Dim cell As DataGridViewCell = Me.CurrentCell
                 cell.PositionEditingControl(True, True, Me.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False), Me.Bounds, cell.InheritedStyle, _
                                             False, False, cell.OwningColumn.DisplayIndex = 0, cell.RowIndex = 0)
             End If
