@@ -679,6 +679,34 @@ Public Class InvestigationsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' After a violation's Date was edited and left with Escape, End reaches a check box that the
+    ''' keys leave again: Home goes back to the Date, and Add Row from the box makes its new row
+    ''' current and checks it, so the empty row is not saved.
+    ''' </summary>
+    <Fact>
+    Public Sub AfterADateEditTheKeysLeaveAViolationsCheckBoxAndAddRowChecksTheNewRow()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As ComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
+            NavigatorClick(view.NavigatorControl, "Edit")
+            Dim violations As WICDataGridView = Find(Of WICDataGridView)(view, "grdViolation")
+            violations.Focus()
+            violations.CurrentCell = violations.Rows(0).Cells(0)
+            Press(violations, Keys.Escape)
+            Press(violations, Keys.End)
+            Assert.Equal("colNonNotification", violations.CurrentCell.OwningColumn.Name)
+            Press(violations, Keys.Home)
+            Assert.Equal(New Drawing.Point(0, 0), violations.CurrentCellAddress)
+            Press(violations, Keys.Escape)
+            Press(violations, Keys.End)
+            violations.AddRowButton.PerformClick()
+            Assert.Equal(1, violations.CurrentCellAddress.Y)
+            Assert.False(violations.AddRowButton.Enabled)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ABuysListsShowItsRowsAfterAnInvestigationWithoutBuysWasShownFirst()
         Dim program As New ProgramFixture()

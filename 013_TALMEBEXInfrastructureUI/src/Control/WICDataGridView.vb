@@ -582,11 +582,14 @@ Namespace Control
         End Sub
 
         ''' <summary>
-        ''' A text column's cells are TextCells, which write nothing from an editor that was not changed.
+        ''' A text column's cells are TextCells, which write nothing from an editor that was not changed;
+        ''' a check box column's are CheckCells, whose edit is their own value.
         ''' </summary>
         Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
             If e.Column.CellType Is GetType(DataGridViewTextBoxCell) Then
                 e.Column.CellTemplate = New TextCell()
+            ElseIf e.Column.CellType Is GetType(DataGridViewCheckBoxCell) Then
+                e.Column.CellTemplate = New CheckCell()
             End If
             MyBase.OnColumnAdded(e)
         End Sub
@@ -612,6 +615,25 @@ Namespace Control
 
             Protected Overrides Function SetValue(ByVal rowIndex As Integer, ByVal value As Object) As Boolean
                 Return Not EditedTextCell.EditorUnchanged(Me) AndAlso MyBase.SetValue(rowIndex, value)
+            End Function
+        End Class
+
+        ''' <summary>
+        ''' A check box cell's edit ends with the box's own ticked or cleared value, as in the framework's
+        ''' grid, where a check box has no editing control. Mono's read the edited value from the editor
+        ''' of the last other cell's edit, which it keeps: its text was not a check value, the edit did not
+        ''' end, and no key or click left the box, while Add Row put in a row that was never checked.
+        ''' </summary>
+        Private Class CheckCell
+            Inherits DataGridViewCheckBoxCell
+
+            Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, _
+                                                          ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, _
+                                                          ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
+                If Me.IsInEditMode Then
+                    formattedValue = Me.EditingCellFormattedValue
+                End If
+                Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
             End Function
         End Class
 
