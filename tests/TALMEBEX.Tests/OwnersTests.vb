@@ -161,6 +161,41 @@ Public Class OwnersTests
     End Sub
 
     ''' <summary>
+    ''' The Title editor of a contact scrolled out of view is hidden, and a key typed in it brings
+    ''' the contact back into view first, so what is typed is seen in its own row.
+    ''' </summary>
+    <Fact>
+    Public Sub AContactsTitleEditorIsHiddenWhileScrolledAwayAndATypedKeyBringsItBack()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Dim owner = root.Services.Get(Of Context)(True).Data.cVendorOwnerList.Single(Function(o) o.Name = "FreshWay Holdings Inc")
+        For Each name As String In {"Ann", "Bob"}
+            owner.cOwnerContactList.Add(New cOwnerContact With {.ID = Guid.NewGuid(), .VOwn_id = owner.ID, .FirstName = name, .LastName = "Lee", _
+                                                                .AddressTypeCd = owner.cOwnerContactList(0).AddressTypeCd})
+        Next
+        Dim chooser As New ChooserAnswer("Newark")
+        Dim view = DirectCast(Open(shell, "nodeOwnerContacts"), OwnerContacts)
+        NavigatorClick(view.NavigatorControl, "Edit")
+        Dim grid = Find(Of DataGridView)(view, "grdContact")
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(0).Cells("grdContactTitle")
+        grid.BeginEdit(True)
+        Dim editor As Control = grid.EditingControl
+        editor.Focus()
+        ' One notch of the mouse wheel down scrolls the first contact out of view.
+        GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 50, -120)})
+        Assert.False(editor.Visible)
+        Press(editor, Keys.B)
+        Assert.True(grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, 0, False).Contains(editor.Location))
+        Assert.True(editor.Visible)
+        Assert.Equal("b", editor.Text)
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+        chooser.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' After an owner with an address, an owner without one shows no address and offers none to
     ''' edit or delete.
     ''' </summary>
