@@ -27,6 +27,24 @@ Public Class DemographicsTests
     Private Shared ReadOnly NewCastleCountyWic As New Guid("10000000-0000-0000-0000-000000000002")
     Private Shared ReadOnly SussexCountyWic As New Guid("10000000-0000-0000-0000-000000000003")
 
+    ''' <summary>
+    ''' Until a vendor is loaded, a click on the Demographics node opens no screen, and the shell
+    ''' says so in its status bar.
+    ''' </summary>
+    <Fact>
+    Public Sub DemographicsOpenOnlyOnceAVendorIsLoaded()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Dim tree = Find(Of TreeView)(shell, "tvNavigation")
+        Dim node As TreeNode = tree.Nodes.Find("nodeVendorDemographics", True)(0)
+        GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tree, New Object() {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0)})
+        Assert.Equal(0, shell.MainWorkspace.Controls.Count)
+        Assert.Equal("Demographics shows a vendor: load one in Vendor Search first.", Find(Of StatusStrip)(shell, "ssStatus").Items("lblStatus").Text)
+        DataService(root).GetVendor(FreshWay101)
+        Assert.Equal("FreshWay Market #101", Find(Of TextBox)(Open(Of DemographicsView)(shell, "nodeVendorDemographics"), "txtVendorName").Text)
+        shell.Close()
+    End Sub
+
     <Fact>
     Public Sub DemographicsOfALoadedVendorAreEditedAndSavedWithTheirAddressesAndContacts()
         Dim root As New WorkItem()
