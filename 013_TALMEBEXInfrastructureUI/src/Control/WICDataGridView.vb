@@ -206,9 +206,8 @@ Namespace Control
         ''' <summary>
         ''' A check box the user clicks is committed at once: the screens commit it when the cell
         ''' turns dirty, which Mono never reports, and a cell left in edit mode breaks when the bound
-        ''' list is replaced. After another cell's edit Mono still holds that cell's editor, and its
-        ''' EndEdit would commit the editor's value to the box, which fails: the box's own value is
-        ''' written instead. Only the current cell's content takes a click, as in the framework's grid:
+        ''' list is replaced (the box's edit ends with its own value: CheckCell). Only the current
+        ''' cell's content takes a click, as in the framework's grid:
         ''' Mono's passes it to the cell under the mouse, also on the mouse-up of a click whose
         ''' mouse-down closed a date editor's drop-down calendar, and the box then showed a tick that
         ''' was never saved.
@@ -219,15 +218,7 @@ Namespace Control
             End If
             MyBase.OnCellContentClick(e)
             If TypeOf Me.CurrentCell Is DataGridViewCheckBoxCell AndAlso Me.IsCurrentCellInEditMode Then
-                If Me.EditingControl Is Nothing Then
-                    Me.EndEdit()
-                Else
-                    Dim check As DataGridViewCell = Me.CurrentCell
-                    Dim ticked As Object = check.ParseFormattedValue(DirectCast(check, IDataGridViewEditingCell).EditingCellFormattedValue, check.InheritedStyle, Nothing, Nothing)
-                    Me.CancelEdit()
-                    check.Value = ticked
-                    OnCellEndEdit(New DataGridViewCellEventArgs(check.ColumnIndex, check.RowIndex))
-                End If
+                Me.EndEdit()
             End If
         End Sub
 
