@@ -390,7 +390,8 @@ Public Class InvestigationsTests
 
     ''' <summary>
     ''' CMP Details' Remove Row follows the current payment: off for the paid one, on for an unpaid
-    ''' one, also once a row was removed and when the row is checked again.
+    ''' one, also for a paid one that takes the place of a removed one and when the row is checked
+    ''' again.
     ''' </summary>
     <Fact>
     Public Sub CmpDetailsRemoveRowFollowsTheCurrentPaymentAlsoAfterARemoval()
@@ -403,6 +404,11 @@ Public Class InvestigationsTests
                 Find(Of Button)(cmp, "btnAddRow").PerformClick()
                 GiveTheNewPaymentItsDue(cmp, grid)
                 removable.Add(remove.Enabled)
+                Find(Of Button)(cmp, "btnAddRow").PerformClick()
+                GiveTheNewPaymentItsDue(cmp, grid)
+                Dim paid As cCivilMoneyPenalty = DirectCast(grid.CurrentRow.DataBoundItem, cCivilMoneyPenalty)
+                paid.PaidAmt = 500D
+                paid.PaidDt = Date.Today
                 grid.CurrentCell = grid(1, 0)
                 removable.Add(remove.Enabled)
                 grid.CurrentCell = grid(1, 1)
@@ -411,7 +417,6 @@ Public Class InvestigationsTests
                     remove.PerformClick()
                 End Using
                 removable.Add(remove.Enabled)
-                grid.CurrentCell = grid(1, 0)
                 DirectCast(GetField(cmp, "bsCivilMoneyPenalty"), BindingSource).ResetCurrentItem()
                 removable.Add(remove.Enabled)
                 Find(Of Button)(cmp, "btnClose").PerformClick()

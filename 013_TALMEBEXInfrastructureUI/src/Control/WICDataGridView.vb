@@ -23,6 +23,7 @@ Namespace Control
         Private _movingByKey As Boolean
         Private _rowKept As Boolean
         Private _removeRowRefused As Boolean
+        Private _enterAfterRemoval As Boolean
 
         ''' <summary>
         ''' The grid shows the columns the screen gives it, none generated from the bound list.
@@ -143,14 +144,30 @@ Namespace Control
         ''' <summary>
         ''' Remove Row follows the row made current: it is turned on as the grid's rules allow before
         ''' the screen's RowEnter handlers run, and one that turns it off for the row (a payment
-        ''' already paid) keeps it off while the row stays current, also when the row is checked.
+        ''' already paid) keeps it off while the row stays current, also when the row is checked. The
+        ''' row made current as the current row is removed from the bound list is entered once it is
+        ''' gone, under its new index, as in the framework's grid (Mono's entered it before, under the
+        ''' index it had, and the screens read another record, or none, at that index).
         ''' </summary>
         Protected Overrides Sub OnRowEnter(ByVal e As DataGridViewCellEventArgs)
+            If _boundSource IsNot Nothing AndAlso Me.Rows.Count - If(Me.AllowUserToAddRows, 1, 0) > _boundSource.Count Then
+                _enterAfterRemoval = True
+                Return
+            End If
             _removeRowRefused = False
             UpdateRowButtons()
             Dim allowed As Boolean = _removeRowButton IsNot Nothing AndAlso _removeRowButton.Enabled
             MyBase.OnRowEnter(e)
             _removeRowRefused = allowed AndAlso Not _removeRowButton.Enabled
+        End Sub
+
+        Protected Overrides Sub OnRowsRemoved(ByVal e As DataGridViewRowsRemovedEventArgs)
+            MyBase.OnRowsRemoved(e)
+            Dim entered As Boolean = _enterAfterRemoval
+            _enterAfterRemoval = False
+            If entered AndAlso Me.CurrentCell IsNot Nothing Then
+                OnRowEnter(New DataGridViewCellEventArgs(Me.CurrentCell.ColumnIndex, Me.CurrentCell.RowIndex))
+            End If
         End Sub
 
         Protected Overrides Sub OnReadOnlyChanged(ByVal e As EventArgs)
