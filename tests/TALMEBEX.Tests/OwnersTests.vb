@@ -166,6 +166,41 @@ Public Class OwnersTests
     ''' </summary>
     <Fact>
     Public Sub AContactsTitleEditorIsHiddenWhileScrolledAwayAndATypedKeyBringsItBack()
+        InContactsOfThreeRows("grdContactTitle",
+            Sub(grid)
+                grid.BeginEdit(True)
+                Dim editor As Control = grid.EditingControl
+                editor.Focus()
+                TurnTheWheelDown(grid)
+                Assert.False(editor.Visible)
+                Press(editor, Keys.B)
+                Assert.True(grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, 0, False).Contains(editor.Location))
+                Assert.True(editor.Visible)
+                Assert.Equal("b", editor.Text)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A letter typed on a contact's Type scrolled out of view, not in edit, brings the contact back
+    ''' into view before it picks a type.
+    ''' </summary>
+    <Fact>
+    Public Sub AKeyOnAContactsTypeScrolledAwayBringsItBackFirst()
+        InContactsOfThreeRows("grdContactTypeCd",
+            Sub(grid)
+                Dim shown As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, 0, False)
+                TurnTheWheelDown(grid)
+                Press(grid, Keys.P)
+                Assert.Equal(shown, grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, 0, False))
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Owner Contacts of FreshWay Holdings Inc in Edit, its first address with Ann and Bob added
+    ''' (three contacts, two shown), the first contact's cell of the column current in the focused
+    ''' grid: the action is given the grid.
+    ''' </summary>
+    Private Shared Sub InContactsOfThreeRows(ByVal columnName As String, ByVal action As Action(Of DataGridView))
         Dim root As New WorkItem()
         Dim shell = StartShell(root)
         Dim owner = root.Services.Get(Of Context)(True).Data.cVendorOwnerList.Single(Function(o) o.Name = "FreshWay Holdings Inc")
@@ -178,21 +213,19 @@ Public Class OwnersTests
         NavigatorClick(view.NavigatorControl, "Edit")
         Dim grid = Find(Of DataGridView)(view, "grdContact")
         grid.Focus()
-        grid.CurrentCell = grid.Rows(0).Cells("grdContactTitle")
-        grid.BeginEdit(True)
-        Dim editor As Control = grid.EditingControl
-        editor.Focus()
-        ' One notch of the mouse wheel down scrolls the first contact out of view.
-        GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 50, -120)})
-        Assert.False(editor.Visible)
-        Press(editor, Keys.B)
-        Assert.True(grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, 0, False).Contains(editor.Location))
-        Assert.True(editor.Visible)
-        Assert.Equal("b", editor.Text)
+        grid.CurrentCell = grid.Rows(0).Cells(columnName)
+        action(grid)
         Using New MessageBoxAnswers(DialogResult.No)
             shell.Close()
         End Using
         chooser.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' One notch of the mouse wheel down over the grid: its first row scrolls out of view.
+    ''' </summary>
+    Private Shared Sub TurnTheWheelDown(ByVal grid As DataGridView)
+        GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 50, -120)})
     End Sub
 
     ''' <summary>

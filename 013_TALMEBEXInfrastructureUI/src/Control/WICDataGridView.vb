@@ -401,33 +401,41 @@ Namespace Control
         ''' the edit begins: a move by Home or a Tab to a cell out of view began the edit before the
         ''' grid scrolled to the cell, and the editor, placed on no cell, was not shown but took the
         ''' keys). While its cell is out of view the editor is hidden (Mono gives a row scrolled away
-        ''' a place under the last row, where the editor was drawn), and a key typed in it brings the
-        ''' cell back into view first (ProcessKeyPreview).
+        ''' a place under the last row, where the editor was drawn).
         ''' </summary>
         Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
             MyBase.OnScroll(e)
             If Me.EditingControl IsNot Nothing AndAlso Me.IsCurrentCellInEditMode AndAlso Me.CurrentCell.EditType Is Me.EditingControl.GetType() Then
                 Dim cell As DataGridViewCell = Me.CurrentCell
-                Dim shown As Rectangle = Me.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False)
-                Dim rowsArea As Rectangle = Me.ClientRectangle
-                If Me.HorizontalScrollBar.Visible Then rowsArea.Height -= Me.HorizontalScrollBar.Height
-                If Me.VerticalScrollBar.Visible Then rowsArea.Width -= Me.VerticalScrollBar.Width
-                cell.PositionEditingControl(True, True, shown, Me.Bounds, cell.InheritedStyle, _
+                cell.PositionEditingControl(True, True, Me.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False), Me.Bounds, cell.InheritedStyle, _
                                             False, False, cell.OwningColumn.DisplayIndex = 0, cell.RowIndex = 0)
-                Me.EditingControl.Visible = shown.Width > 0 AndAlso shown.Height > 0 AndAlso rowsArea.IntersectsWith(shown)
+                Me.EditingControl.Visible = IsShown(cell)
             End If
         End Sub
 
         ''' <summary>
-        ''' A key typed in the editor of a cell scrolled out of view scrolls the cell back into view
-        ''' before the key reaches the editor, so no key changes a value that is not shown.
+        ''' Whether the cell is in the rows area: its place is not empty and meets the grid's client
+        ''' area without the scroll bars.
         ''' </summary>
-        Protected Overrides Function ProcessKeyPreview(ByRef m As Message) As Boolean
-            If (m.Msg = &H100 OrElse m.Msg = &H102 OrElse m.Msg = &H104) AndAlso Me.IsCurrentCellInEditMode _
-                AndAlso Me.EditingControl IsNot Nothing AndAlso Me.EditingControl.ContainsFocus AndAlso Not Me.EditingControl.Visible Then
+        Private Function IsShown(ByVal cell As DataGridViewCell) As Boolean
+            Dim shown As Rectangle = Me.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, False)
+            Dim rowsArea As Rectangle = Me.ClientRectangle
+            If Me.HorizontalScrollBar.Visible Then rowsArea.Height -= Me.HorizontalScrollBar.Height
+            If Me.VerticalScrollBar.Visible Then rowsArea.Width -= Me.VerticalScrollBar.Width
+            Return shown.Width > 0 AndAlso shown.Height > 0 AndAlso rowsArea.IntersectsWith(shown)
+        End Function
+
+        ''' <summary>
+        ''' A key pressed in the grid or in its editor while the current cell is scrolled out of view
+        ''' (by the mouse wheel or the scroll bars) brings the cell back into view before the key acts,
+        ''' so no key changes a value that is not shown (Mono's moved on from the cell, changed its
+        ''' text or its list's pick, or toggled its box, unseen).
+        ''' </summary>
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If Me.CurrentCell IsNot Nothing AndAlso Not IsShown(Me.CurrentCell) Then
                 Me.CurrentCell = Me.CurrentCell
             End If
-            Return MyBase.ProcessKeyPreview(m)
+            Return MyBase.ProcessCmdKey(msg, keyData)
         End Function
 
         ''' <summary>
