@@ -144,17 +144,6 @@ Public Class DemographicsTests
         shell.Close()
     End Sub
 
-    ''' <summary>
-    ''' A mouse-down on the control as the program's message loop passes it on.
-    ''' </summary>
-    Private Shared Sub Click(ByVal control As Control)
-        Dim down As Message = Message.Create(control.Handle, &H201, New IntPtr(1), New IntPtr(&H50005))
-        If Not Application.FilterMessage(down) Then
-            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {down})
-        End If
-        Application.DoEvents()
-    End Sub
-
     <Fact>
     Public Sub AContactsPhoneEditCancelledWithEscapeClosesItsBoxAndTheNextEditIsKept()
         Dim root As New WorkItem()

@@ -196,6 +196,21 @@ Public Class OwnersTests
     End Sub
 
     ''' <summary>
+    ''' A click on the contacts' scroll bar leaves the focus in the Title editor, so the keys stay
+    ''' with the contact being edited.
+    ''' </summary>
+    <Fact>
+    Public Sub AClickOnTheContactsScrollBarLeavesTheFocusInTheEditor()
+        InContactsOfThreeRows("grdContactTitle",
+            Sub(grid)
+                grid.BeginEdit(True)
+                grid.EditingControl.Focus()
+                Click(grid.Controls.OfType(Of VScrollBar)().Single())
+                Assert.True(grid.EditingControl.Focused)
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Owner Contacts of FreshWay Holdings Inc in Edit, its first address with Ann and Bob added
     ''' (three contacts, two shown), the first contact's cell of the column current in the focused
     ''' grid: the action is given the grid.

@@ -71,6 +71,20 @@ Friend Module TestHelpers
     End Sub
 
     ''' <summary>
+    ''' A click of the mouse near the control's top left corner, as the program's message loop
+    ''' passes its button's down and up on.
+    ''' </summary>
+    Public Sub Click(ByVal control As Control)
+        For Each kind As Integer In {&H201, &H202}
+            Dim m As Message = Message.Create(control.Handle, kind, New IntPtr(If(kind = &H201, 1, 0)), New IntPtr(&H50005))
+            If Not Application.FilterMessage(m) Then
+                GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, New Object() {m})
+            End If
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
     ''' Adds a contact row with the screen's Add Row button, edits the new row's Type and leaves it
     ''' with Tab; returns the text the Type editor showed.
     ''' </summary>
