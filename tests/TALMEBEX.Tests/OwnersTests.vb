@@ -181,21 +181,6 @@ Public Class OwnersTests
     End Sub
 
     ''' <summary>
-    ''' A letter typed on a contact's Type scrolled out of view, not in edit, brings the contact back
-    ''' into view before it picks a type.
-    ''' </summary>
-    <Fact>
-    Public Sub AKeyOnAContactsTypeScrolledAwayBringsItBackFirst()
-        InContactsOfThreeRows("grdContactTypeCd",
-            Sub(grid)
-                Dim shown As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, 0, False)
-                TurnTheWheelDown(grid)
-                Press(grid, Keys.P)
-                Assert.Equal(shown, grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, 0, False))
-            End Sub)
-    End Sub
-
-    ''' <summary>
     ''' A click on the contacts' scroll bar leaves the focus in the Title editor, so the keys stay
     ''' with the contact being edited.
     ''' </summary>

@@ -394,6 +394,29 @@ Public Class PriceSurveysTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Space on a list's Include box that the mouse wheel scrolled out of view brings the box back
+    ''' into view before it ticks it.
+    ''' </summary>
+    <Fact>
+    Public Sub SpaceOnAnIncludeBoxScrolledAwayBringsItBackBeforeTickingIt()
+        Using app As New PriceSurveyProgram()
+            Dim view As Form = app.Open("nodeSurveyList")
+            Navigate(view, "Edit")
+            Dim grid As DataGridView = DirectCast(FindControl(view, "grdDetail"), DataGridView)
+            grid.Focus()
+            grid.CurrentCell = RowOf(grid, Function(d As cSurveyListDetail) d.DP_ID.Equals(CornFlakes)).Cells("grdInclude")
+            For notch As Integer = 1 To 3
+                GetType(Control).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 50, -120)})
+            Next
+            Assert.Equal(0, grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, grid.CurrentCell.RowIndex, False).Height)
+            TestHelpers.Press(grid, Keys.Space)
+            Dim shown As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, grid.CurrentCell.RowIndex, False)
+            Assert.True(shown.Height > 0 AndAlso grid.ClientRectangle.Contains(shown))
+            Assert.True(CBool(grid.CurrentCell.Value))
+        End Using
+    End Sub
+
 #End Region
 
 #Region " Driving the screens "

@@ -436,10 +436,18 @@ Namespace Control
         ''' A key pressed in the grid or in its editor while the current cell is scrolled out of view
         ''' (by the mouse wheel or the scroll bars) brings the cell back into view before the key acts,
         ''' so no key changes a value that is not shown (Mono's moved on from the cell, changed its
-        ''' text or its list's pick, or toggled its box, unseen).
+        ''' text or its list's pick, or toggled its box, unseen). The scroll bar is first set to the
+        ''' top of the first row shown, from which Mono's grid counts the rows to scroll back (the
+        ''' wheel takes it past that row on the last page, and the cell came back only part of the way).
         ''' </summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
             If Me.CurrentCell IsNot Nothing AndAlso Not IsShown(Me.CurrentCell) Then
+                Dim offset As Integer = 0
+                For Each row As DataGridViewRow In Me.Rows
+                    If row.Visible AndAlso Me.GetRowDisplayRectangle(row.Index, False).Height > 0 Then Exit For
+                    If row.Visible Then offset += row.Height
+                Next
+                Me.VerticalScrollBar.Value = Math.Min(offset, Me.VerticalScrollBar.Maximum)
                 Me.CurrentCell = Me.CurrentCell
             End If
             Return MyBase.ProcessCmdKey(msg, keyData)
