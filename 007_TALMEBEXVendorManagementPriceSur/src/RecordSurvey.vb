@@ -369,7 +369,7 @@ Public Class RecordSurvey
     Private Sub PopulateGrid()
 
         ' Make sure the IncludedSurveyVendorList object is populated.
-        Me._presenter.InitializeIncludedSurveyVendorList()
+        Me._presenter.InitializeIncludedSurveyVendorList(Me.CurrentPriceSurvey, True)
 
         ' Binding to bsPriceSurvey with a DataMember makes the vendor list follow the current
         ' survey.

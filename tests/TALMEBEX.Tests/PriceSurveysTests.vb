@@ -417,6 +417,39 @@ Public Class PriceSurveysTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' After a vendor's popup saved the survey on Print and closed, Record Survey lists every vendor
+    ''' of the survey shown, also while the other surveys' lists are still being built.
+    ''' </summary>
+    <Fact>
+    Public Sub TheSurveysVendorsAreListedWhenAVendorsPopupClosesAfterItsPrintSavedTheSurvey()
+        Using app As New PriceSurveyProgram()
+            Dim view As Form = app.Open("nodeRecordSurvey")
+            Dim navigator As NavigatorUserControl = NavigatorOf(view)
+            navigator.BindingSource.Position = navigator.BindingSource.IndexOf(navigator.BindingSource.Cast(Of cPriceSurvey)().Single(Function(s) s.ID.Equals(AnnualSurvey)))
+            Pump()
+            ' The lists built in the background are built only once the popup has closed, as on a
+            ' busy machine.
+            Dim background As New HeldTasks()
+            Using popup As New PopupActor(
+                Sub(dialog As Form)
+                    PickDate(dialog, "dtmReceivedDate", Date.Today.AddDays(-2))
+                    PickDate(dialog, "dtmEnteredDate", Date.Today.AddDays(-1))
+                    Try
+                        Press(dialog, "btnPrint")
+                    Catch ex As Drawing.Printing.InvalidPrinterException
+                        ' No printer here; the survey was saved before the report was printed.
+                    End Try
+                    Press(dialog, "btnClose")
+                End Sub)
+                background.Run(Sub() ClickLink(view, "grdVendor", "grdName", Function(v As cSurveyVendor) v.FFVendorID = 10003))
+                Assert.True(popup.Done)
+            End Using
+            Assert.Equal({10001, 10002, 10003}, GridItems(Of cSurveyVendor)(view, "grdVendor").Select(Function(v) v.FFVendorID).OrderBy(Function(id) id))
+            background.RunHeld()
+        End Using
+    End Sub
+
 #End Region
 
 #Region " Driving the screens "
@@ -745,6 +778,41 @@ Public Class PriceSurveysTests
             _timer.Stop()
             _timer.Dispose()
         End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' Runs work as the scheduler of the tasks it starts, and holds those back until RunHeld, as a
+    ''' thread pool busy elsewhere would.
+    ''' </summary>
+    Private NotInheritable Class HeldTasks
+        Inherits Threading.Tasks.TaskScheduler
+
+        Private ReadOnly _held As New List(Of Threading.Tasks.Task)
+
+        Public Sub Run(ByVal work As Action)
+            Dim task As New Threading.Tasks.Task(work)
+            task.RunSynchronously(Me)
+            task.Wait()
+        End Sub
+
+        Public Sub RunHeld()
+            For Each task As Threading.Tasks.Task In _held.ToList()
+                TryExecuteTask(task)
+            Next
+        End Sub
+
+        Protected Overrides Sub QueueTask(ByVal task As Threading.Tasks.Task)
+            _held.Add(task)
+        End Sub
+
+        Protected Overrides Function TryExecuteTaskInline(ByVal task As Threading.Tasks.Task, ByVal taskWasPreviouslyQueued As Boolean) As Boolean
+            Return Not taskWasPreviouslyQueued AndAlso TryExecuteTask(task)
+        End Function
+
+        Protected Overrides Function GetScheduledTasks() As IEnumerable(Of Threading.Tasks.Task)
+            Return _held
+        End Function
 
     End Class
 
