@@ -222,13 +222,6 @@ Public Class OwnersTests
     End Sub
 
     ''' <summary>
-    ''' One notch of the mouse wheel down over the grid: its first row scrolls out of view.
-    ''' </summary>
-    Private Shared Sub TurnTheWheelDown(ByVal grid As DataGridView)
-        GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 50, -120)})
-    End Sub
-
-    ''' <summary>
     ''' After an owner with an address, an owner without one shows no address and offers none to
     ''' edit or delete.
     ''' </summary>

@@ -407,7 +407,7 @@ Public Class PriceSurveysTests
             grid.Focus()
             grid.CurrentCell = RowOf(grid, Function(d As cSurveyListDetail) d.DP_ID.Equals(CornFlakes)).Cells("grdInclude")
             For notch As Integer = 1 To 3
-                GetType(Control).GetMethod("OnMouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 50, -120)})
+                TurnTheWheelDown(grid)
             Next
             Assert.Equal(0, grid.GetCellDisplayRectangle(grid.CurrentCell.ColumnIndex, grid.CurrentCell.RowIndex, False).Height)
             TestHelpers.Press(grid, Keys.Space)

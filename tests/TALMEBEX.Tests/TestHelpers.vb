@@ -71,6 +71,13 @@ Friend Module TestHelpers
     End Sub
 
     ''' <summary>
+    ''' One notch of the mouse wheel down over the grid.
+    ''' </summary>
+    Public Sub TurnTheWheelDown(ByVal grid As DataGridView)
+        GetType(Control).GetMethod("OnMouseWheel", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, New Object() {New MouseEventArgs(MouseButtons.None, 0, 10, 50, -120)})
+    End Sub
+
+    ''' <summary>
     ''' A click of the mouse near the control's top left corner, as the program's message loop
     ''' passes its button's down and up on.
     ''' </summary>
