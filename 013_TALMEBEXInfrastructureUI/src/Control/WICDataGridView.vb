@@ -26,6 +26,12 @@ Namespace Control
         Private _enterAfterRemoval As Boolean
 
         ''' <summary>
+        ''' The runtime's setter of a control's styles, for the grid's own scroll bars.
+        ''' </summary>
+        Private Shared ReadOnly _setStyle As Reflection.MethodInfo = _
+            GetType(System.Windows.Forms.Control).GetMethod("SetStyle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+        ''' <summary>
         ''' The grid shows the columns the screen gives it, none generated from the bound list. Its
         ''' scroll bars take no focus, as in the framework's grid (Mono's took it on a click, and the
         ''' keys then left the grid: arrows moved on to the screen's next control, letters pressed
@@ -34,9 +40,8 @@ Namespace Control
         Public Sub New()
             MyBase.New()
             Me.AutoGenerateColumns = False
-            Dim setStyle As Reflection.MethodInfo = GetType(System.Windows.Forms.Control).GetMethod("SetStyle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             For Each bar As ScrollBar In {Me.HorizontalScrollBar, Me.VerticalScrollBar}
-                setStyle.Invoke(bar, New Object() {ControlStyles.Selectable, False})
+                _setStyle.Invoke(bar, New Object() {ControlStyles.Selectable, False})
             Next
         End Sub
 
