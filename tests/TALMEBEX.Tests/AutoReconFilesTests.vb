@@ -298,6 +298,37 @@ Public Class AutoReconFilesTests
         Assert.Equal(id, made.Vend_ID)
     End Sub
 
+    ''' <summary>
+    ''' A D4 line's Adj box scrolled out of view sideways, by the arrows of the grid's horizontal
+    ''' scroll bar, comes back into view before a key acts on it: Space ticks it where it is seen,
+    ''' and Left from the PAN moves to it and shows it.
+    ''' </summary>
+    <Fact>
+    Public Sub AnAdjBoxScrolledAwaySidewaysComesBackBeforeAKeyActsOnIt()
+        Dim program As ProgramFixture = Offline(New ProgramFixture())
+        LoadRSR(program, 10001)
+        Using host As New ScreenHost(program, "RSR", New Drawing.Size(1200, 800), True)
+            Dim view As Recon.AutoReconFiles = host.Open(Of Recon.AutoReconFiles)("NodeAutoReconFiles", "Auto Recon")
+            MoveTo(view.NavigatorControl.BindingSource, FileWithoutAdjustment)
+            NavigatorButton(view, "Edit").PerformClick()
+            Dim d4 As DataGridView = Find(Of DataGridView)(view, "grdD4Records")
+            Dim adj As Integer = d4.Columns("ColAdj").Index
+            d4.Focus()
+            d4.CurrentCell = d4.Rows(0).Cells(adj)
+            ScrollToTheRight(d4)
+            Assert.Equal(0, d4.GetCellDisplayRectangle(adj, 0, False).Width)
+            TestHelpers.Press(d4, Keys.Space)
+            Assert.True(d4.GetCellDisplayRectangle(adj, 0, False).Width > 0)
+            Assert.True(CBool(d4.CurrentCell.Value))
+
+            d4.CurrentCell = d4.Rows(0).Cells(adj + 1)
+            ScrollToTheRight(d4)
+            TestHelpers.Press(d4, Keys.Left)
+            Assert.Equal(adj, d4.CurrentCellAddress.X)
+            Assert.True(d4.GetCellDisplayRectangle(adj, 0, False).Width > 0)
+        End Using
+    End Sub
+
 #Region " Helpers "
 
     ''' <summary>
@@ -393,6 +424,17 @@ Public Class AutoReconFilesTests
         box.Text = text
         For Each binding As Binding In box.DataBindings
             binding.WriteValue()
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks on the right arrow of the grid's horizontal scroll bar, to its end.
+    ''' </summary>
+    Private Shared Sub ScrollToTheRight(ByVal grid As DataGridView)
+        Dim bar As HScrollBar = grid.Controls.OfType(Of HScrollBar)().Single()
+        For click As Integer = 1 To 6
+            GetType(ScrollBar).GetMethod("SmallIncrement", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, Nothing)
         Next
         Application.DoEvents()
     End Sub

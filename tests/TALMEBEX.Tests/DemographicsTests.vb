@@ -282,6 +282,36 @@ Public Class DemographicsTests
     End Sub
 
     ''' <summary>
+    ''' After Remove Row on the first of three contacts, what was typed in it goes with it, and the
+    ''' next contact takes its place: it is the current contact, edited in its own row, what is typed
+    ''' goes into it, and the next Remove Row removes it.
+    ''' </summary>
+    <Fact>
+    Public Sub AfterRemoveRowTheNextContactIsCurrentAndEditedInItsOwnRow()
+        Dim root As New WorkItem()
+        Dim shell = StartShell(root)
+        Dim grid = EditNewContactsPhone(shell, root)
+        Dim view = DirectCast(grid.FindForm(), DemographicsView)
+        grid.CurrentCell = grid.Rows(0).Cells("grdFirstName")
+        Press(grid, Keys.Q)
+        Using New MessageBoxAnswers(DialogResult.Yes, DialogResult.Yes)
+            Find(Of Button)(view, "btnRemoveRow").PerformClick()
+            Assert.Equal(New Drawing.Point(grid.Columns("grdFirstName").Index, 0), grid.CurrentCellAddress)
+            Assert.Equal("Paul", view.CurrentContact.FirstName)
+            Assert.Equal("Paul", grid.EditingControl.Text)
+            Assert.True(grid.GetCellDisplayRectangle(grid.CurrentCellAddress.X, 0, False).Contains(grid.EditingControl.Location))
+            Press(grid, Keys.X)
+            grid.EndEdit()
+            Assert.Equal({"x", "Rita"}, view.CurrentVendor.cVendorContactList.Select(Function(c) c.FirstName).ToArray())
+            Find(Of Button)(view, "btnRemoveRow").PerformClick()
+        End Using
+        Assert.Equal({"Rita"}, view.CurrentVendor.cVendorContactList.Select(Function(c) c.FirstName).ToArray())
+        Using New MessageBoxAnswers(DialogResult.No)
+            shell.Close()
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Vendor 10001's Demographics with the Type cell of its contact row being edited; the shell is
     ''' closed afterwards without saving.
     ''' </summary>

@@ -157,12 +157,15 @@ Namespace Control
         ''' Remove Row follows the row made current: it is turned on as the grid's rules allow before
         ''' the screen's RowEnter handlers run, and one that turns it off for the row (a payment
         ''' already paid) keeps it off while the row stays current, also when the row is checked. The
-        ''' row made current as the current row is removed from the bound list is entered once it is
-        ''' gone, under its new index, as in the framework's grid (Mono's entered it before, under the
-        ''' index it had, and the screens read another record, or none, at that index).
+        ''' row made current as the current row is removed from the bound list takes the removed row's
+        ''' place once it is gone, as in the framework's grid: it is the current record, and it is
+        ''' entered and edited under its new index (Mono's made it current before the removal, under
+        ''' the index it had: the grid kept that index as the current cell's address and the bound
+        ''' list's position, which then stood for the next row, and the edit began there, showing and
+        ''' storing the next row's value, while the screens read another record, or none, at it).
         ''' </summary>
         Protected Overrides Sub OnRowEnter(ByVal e As DataGridViewCellEventArgs)
-            If _boundSource IsNot Nothing AndAlso Me.Rows.Count - If(Me.AllowUserToAddRows, 1, 0) > _boundSource.Count Then
+            If RowRemovedFromList() Then
                 _enterAfterRemoval = True
                 Return
             End If
@@ -173,12 +176,27 @@ Namespace Control
             _removeRowRefused = allowed AndAlso Not _removeRowButton.Enabled
         End Sub
 
+        ''' <summary>
+        ''' Whether the grid still shows a row that its bound list no longer holds: Mono's grid makes
+        ''' another row current before it removes the row of a record removed from the list.
+        ''' </summary>
+        Private Function RowRemovedFromList() As Boolean
+            Return _boundSource IsNot Nothing AndAlso Me.Rows.Count - If(Me.AllowUserToAddRows, 1, 0) > _boundSource.Count
+        End Function
+
         Protected Overrides Sub OnRowsRemoved(ByVal e As DataGridViewRowsRemovedEventArgs)
             MyBase.OnRowsRemoved(e)
             Dim entered As Boolean = _enterAfterRemoval
             _enterAfterRemoval = False
             If entered AndAlso Me.CurrentCell IsNot Nothing Then
+                Dim editing As Boolean = Me.IsCurrentCellInEditMode
+                Me.CancelEdit()
+                Me.CurrentCell = Me.CurrentCell
+                _boundSource.Position = Me.CurrentCell.RowIndex
                 OnRowEnter(New DataGridViewCellEventArgs(Me.CurrentCell.ColumnIndex, Me.CurrentCell.RowIndex))
+                If editing Then
+                    Me.BeginEdit(True)
+                End If
             End If
         End Sub
 
@@ -358,13 +376,18 @@ Namespace Control
         ''' the edit then lands in whatever record the row shows next). A drop-down cell being edited
         ''' ends its edit first, OnDataError storing the pick, as the framework's grid commits the
         ''' pick and moves on (Mono's EndEdit reports the text shown as not parsed, and the move, as
-        ''' by the Tab after a pick, was refused).
+        ''' by the Tab after a pick, was refused). An edit of a row whose record was removed from the
+        ''' bound list goes with it (Mono's ended it as it moved off the row, once the record was gone,
+        ''' and stored what was typed in the record that then stood at the row's index).
         ''' </summary>
         Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, _
                                                                ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
             If _movingByKey AndAlso KeepsFailingRow(rowIndex) Then
                 _rowKept = True
                 Return False
+            End If
+            If Me.IsCurrentCellInEditMode AndAlso RowRemovedFromList() Then
+                Me.CancelEdit()
             End If
             If TypeOf Me.EditingControl Is ComboBox AndAlso Me.IsCurrentCellInEditMode AndAlso Me.CurrentCellAddress <> New Point(columnIndex, rowIndex) Then
                 Me.EndEdit()
@@ -439,20 +462,29 @@ Namespace Control
 
         ''' <summary>
         ''' A key pressed in the grid or in its editor while the current cell is scrolled out of view
-        ''' (by the mouse wheel or the scroll bars) brings the cell back into view before the key acts,
-        ''' so no key changes a value that is not shown (Mono's moved on from the cell, changed its
-        ''' text or its list's pick, or toggled its box, unseen). The scroll bar is first set to the
-        ''' top of the first row shown, from which Mono's grid counts the rows to scroll back (the
-        ''' wheel takes it past that row on the last page, and the cell came back only part of the way).
+        ''' (by the mouse wheel or the scroll bars, down or sideways) brings the cell back into view
+        ''' before the key acts, so no key changes a value that is not shown (Mono's moved on from the
+        ''' cell, changed its text or its list's pick, or toggled its box, unseen). The scroll bars are
+        ''' first set to the top of the first row and the left of the first column shown, from which
+        ''' Mono's grid counts the rows and columns to scroll back to a cell (the wheel on the last
+        ''' page and the arrows of the horizontal bar take them past it, and the cell, as one the key
+        ''' moved to, came back only part of the way, or not at all).
         ''' </summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            If Me.CurrentCell IsNot Nothing AndAlso Not IsShown(Me.CurrentCell) Then
+            Dim first As HitTestInfo = Me.HitTest(If(Me.RowHeadersVisible, Me.RowHeadersWidth, 0) + 1, If(Me.ColumnHeadersVisible, Me.ColumnHeadersHeight, 0) + 1)
+            If first.Type = DataGridViewHitTestType.Cell Then
                 Dim offset As Integer = 0
-                For Each row As DataGridViewRow In Me.Rows
-                    If row.Visible AndAlso Me.GetRowDisplayRectangle(row.Index, False).Height > 0 Then Exit For
-                    If row.Visible Then offset += row.Height
+                For index As Integer = 0 To first.RowIndex - 1
+                    If Me.Rows(index).Visible Then offset += Me.Rows(index).Height
                 Next
                 Me.VerticalScrollBar.Value = Math.Min(offset, Me.VerticalScrollBar.Maximum)
+                offset = 0
+                For index As Integer = 0 To first.ColumnIndex - 1
+                    offset += Me.Columns(index).Width
+                Next
+                Me.HorizontalScrollBar.Value = Math.Min(offset, Me.HorizontalScrollBar.Maximum)
+            End If
+            If Me.CurrentCell IsNot Nothing AndAlso Not IsShown(Me.CurrentCell) Then
                 Me.CurrentCell = Me.CurrentCell
             End If
             Return MyBase.ProcessCmdKey(msg, keyData)
