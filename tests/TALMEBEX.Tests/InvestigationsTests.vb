@@ -666,6 +666,33 @@ Public Class InvestigationsTests
     End Sub
 
     ''' <summary>
+    ''' Left in a transaction, whose first columns and its Trace are hidden, moves to the previous
+    ''' cell shown and leaves the grid where it is: from the Claim Amt clicked to Time, PAN still the
+    ''' first column shown, and from Exp Amt past the Trace to the Terminal.
+    ''' </summary>
+    <Fact>
+    Public Sub LeftInATransactionMovesToThePreviousCellShownAndLeavesTheGridWhereItIs()
+        Dim program As New ProgramFixture()
+        program.DataService.GetVendor(program.VendorId(10001))
+        Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
+            Dim view As ComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
+            Dim transactions As DataGridView = Find(Of DataGridView)(view, "grdTransaction")
+            transactions.Focus()
+            Dim claim As Drawing.Rectangle = transactions.GetCellDisplayRectangle(transactions.Columns("colClaimAmt").Index, 0, False)
+            For Each name As String In {"OnMouseDown", "OnMouseUp"}
+                Invoke(transactions, name, New MouseEventArgs(MouseButtons.Left, 1, claim.X + 5, claim.Y + 5, 0))
+            Next
+            Press(transactions, Keys.Left)
+            Assert.Equal("colTime", transactions.CurrentCell.OwningColumn.Name)
+            Dim firstShown As DataGridView.HitTestInfo = transactions.HitTest(transactions.RowHeadersWidth + 1, transactions.ColumnHeadersHeight + 1)
+            Assert.Equal("colPAN", transactions.Columns(firstShown.ColumnIndex).Name)
+            transactions.CurrentCell = transactions.Rows(0).Cells("colExpAmt")
+            Press(transactions, Keys.Left)
+            Assert.Equal("colTerminal", transactions.CurrentCell.OwningColumn.Name)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Home from a violation's last cell, which scrolled the grid, shows the Date's editor in its
     ''' cell, so the keys change a date that is seen.
     ''' </summary>

@@ -181,6 +181,24 @@ Public Class OwnersTests
     End Sub
 
     ''' <summary>
+    ''' Once the contacts left after Remove Row all fit the grid, it shows them from the first: the
+    ''' contact above the rows the wheel scrolled to is not hidden as if it were removed.
+    ''' </summary>
+    <Fact>
+    Public Sub AfterRemoveRowTheContactsLeftAreShownFromTheFirst()
+        InContactsOfThreeRows("grdContactTitle",
+            Sub(grid)
+                TurnTheWheelDown(grid)
+                Dim firstShown As Func(Of Integer) = Function() grid.HitTest(grid.RowHeadersWidth + 1, grid.ColumnHeadersHeight + 1).RowIndex
+                grid.CurrentCell = grid.Rows(2).Cells("grdContactTitle")
+                Using New MessageBoxAnswers(DialogResult.Yes)
+                    Find(Of Button)(grid.FindForm(), "btnRemoveRow").PerformClick()
+                End Using
+                Assert.Equal(0, firstShown())
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' A click on the contacts' scroll bar leaves the focus in the Title editor, so the keys stay
     ''' with the contact being edited.
     ''' </summary>

@@ -32,6 +32,18 @@ Namespace Control
             GetType(System.Windows.Forms.Control).GetMethod("SetStyle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
 
         ''' <summary>
+        ''' Mono's grid's first row and first column, from which it shows its rows and columns (hidden
+        ''' ones skipped), and its setting of its scroll bars, shown only while the rows or columns
+        ''' do not fit.
+        ''' </summary>
+        Private Shared ReadOnly _firstRow As Reflection.FieldInfo = _
+            GetType(DataGridView).GetField("first_row_index", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly _firstColumn As Reflection.FieldInfo = _
+            GetType(DataGridView).GetField("first_col_index", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Private Shared ReadOnly _refreshScrollBars As Reflection.MethodInfo = _
+            GetType(DataGridView).GetMethod("RefreshScrollBars", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+
+        ''' <summary>
         ''' The grid shows the columns the screen gives it, none generated from the bound list. Its
         ''' scroll bars take no focus, as in the framework's grid (Mono's took it on a click, and the
         ''' keys then left the grid: arrows moved on to the screen's next control, letters pressed
@@ -184,8 +196,21 @@ Namespace Control
             Return _boundSource IsNot Nothing AndAlso Me.Rows.Count - If(Me.AllowUserToAddRows, 1, 0) > _boundSource.Count
         End Function
 
+        ''' <summary>
+        ''' Once the rows left after a removal all fit, the grid shows them from the first, with no
+        ''' scroll bar, as the framework's grid does (Mono's kept showing them from the first row shown
+        ''' before, and hid its scroll bar: the rows above stayed out of sight, as if removed).
+        ''' </summary>
         Protected Overrides Sub OnRowsRemoved(ByVal e As DataGridViewRowsRemovedEventArgs)
             MyBase.OnRowsRemoved(e)
+            If CInt(_firstRow.GetValue(Me)) > 0 Then
+                _refreshScrollBars.Invoke(Me, Nothing)
+                If Not Me.VerticalScrollBar.Visible Then
+                    Me.VerticalScrollBar.Value = 0
+                    _firstRow.SetValue(Me, 0)
+                    OnScroll(New ScrollEventArgs(ScrollEventType.ThumbPosition, 0, ScrollOrientation.VerticalScroll))
+                End If
+            End If
             Dim entered As Boolean = _enterAfterRemoval
             _enterAfterRemoval = False
             If entered AndAlso Me.CurrentCell IsNot Nothing Then
@@ -465,10 +490,12 @@ Namespace Control
         ''' (by the mouse wheel or the scroll bars, down or sideways) brings the cell back into view
         ''' before the key acts, so no key changes a value that is not shown (Mono's moved on from the
         ''' cell, changed its text or its list's pick, or toggled its box, unseen). The scroll bars are
-        ''' first set to the top of the first row and the left of the first column shown, from which
-        ''' Mono's grid counts the rows and columns to scroll back to a cell (the wheel on the last
-        ''' page and the arrows of the horizontal bar take them past it, and the cell, as one the key
-        ''' moved to, came back only part of the way, or not at all).
+        ''' first set to the top of the first row shown and the left of the grid's first column, from
+        ''' which Mono's grid counts the rows and columns to scroll back to a cell (the wheel on the
+        ''' last page and the arrows of the horizontal bar take them past it, and the cell, as one the
+        ''' key moved to, came back only part of the way, or not at all). Mono's first column may be a
+        ''' hidden one before the first shown, and counts with its width, as all hidden ones before it
+        ''' (set from the first shown, a key scrolled a grid whose first columns are hidden sideways).
         ''' </summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
             Dim first As HitTestInfo = Me.HitTest(If(Me.RowHeadersVisible, Me.RowHeadersWidth, 0) + 1, If(Me.ColumnHeadersVisible, Me.ColumnHeadersHeight, 0) + 1)
@@ -479,7 +506,7 @@ Namespace Control
                 Next
                 Me.VerticalScrollBar.Value = Math.Min(offset, Me.VerticalScrollBar.Maximum)
                 offset = 0
-                For index As Integer = 0 To first.ColumnIndex - 1
+                For index As Integer = 0 To CInt(_firstColumn.GetValue(Me)) - 1
                     offset += Me.Columns(index).Width
                 Next
                 Me.HorizontalScrollBar.Value = Math.Min(offset, Me.HorizontalScrollBar.Maximum)
@@ -514,9 +541,21 @@ Namespace Control
         ''' cell is edited, handed the key to the list and then also moved to another row or cell,
         ''' ending the edit (and gave the list no Alt key at all). After Escape has cancelled an edit,
         ''' the grid keeps the keys, whatever the editor (Mono's CancelEdit gives the focus back to
-        ''' nothing: a text editor took it away, and a hidden phone or date editor kept it).
+        ''' nothing: a text editor took it away, and a hidden phone or date editor kept it). Left and
+        ''' Shift+Tab move to the previous column shown, past hidden ones, as in the framework's grid
+        ''' (Mono's moved to the hidden column and from it on to the next one shown: the same cell).
         ''' </summary>
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+            If Me.CurrentCell IsNot Nothing AndAlso ((e.KeyCode = Keys.Left AndAlso e.Modifiers = Keys.None) OrElse (e.KeyCode = Keys.Tab AndAlso e.Modifiers = Keys.Shift)) Then
+                Dim place As Integer = Me.CurrentCell.OwningColumn.DisplayIndex
+                Dim previous As DataGridViewColumn = (From column As DataGridViewColumn In Me.Columns
+                                                      Where column.Visible AndAlso column.DisplayIndex < place
+                                                      Order By column.DisplayIndex).LastOrDefault()
+                If previous IsNot Nothing AndAlso previous.DisplayIndex < place - 1 Then
+                    Me.CurrentCell = Me.CurrentRow.Cells(previous.Index)
+                    Return True
+                End If
+            End If
             Dim picker As ComboBox = TryCast(Me.EditingControl, ComboBox)
             If picker IsNot Nothing AndAlso Me.IsCurrentCellInEditMode Then
                 Select Case e.KeyCode
