@@ -189,12 +189,11 @@ Public Class OwnersTests
         InContactsOfThreeRows("grdContactTitle",
             Sub(grid)
                 TurnTheWheelDown(grid)
-                Dim firstShown As Func(Of Integer) = Function() grid.HitTest(grid.RowHeadersWidth + 1, grid.ColumnHeadersHeight + 1).RowIndex
                 grid.CurrentCell = grid.Rows(2).Cells("grdContactTitle")
                 Using New MessageBoxAnswers(DialogResult.Yes)
                     Find(Of Button)(grid.FindForm(), "btnRemoveRow").PerformClick()
                 End Using
-                Assert.Equal(0, firstShown())
+                Assert.Equal(0, grid.HitTest(grid.RowHeadersWidth + 1, grid.ColumnHeadersHeight + 1).RowIndex)
             End Sub)
     End Sub
 

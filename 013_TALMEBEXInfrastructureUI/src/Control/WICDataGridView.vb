@@ -490,27 +490,24 @@ Namespace Control
         ''' (by the mouse wheel or the scroll bars, down or sideways) brings the cell back into view
         ''' before the key acts, so no key changes a value that is not shown (Mono's moved on from the
         ''' cell, changed its text or its list's pick, or toggled its box, unseen). The scroll bars are
-        ''' first set to the top of the first row shown and the left of the grid's first column, from
-        ''' which Mono's grid counts the rows and columns to scroll back to a cell (the wheel on the
-        ''' last page and the arrows of the horizontal bar take them past it, and the cell, as one the
-        ''' key moved to, came back only part of the way, or not at all). Mono's first column may be a
-        ''' hidden one before the first shown, and counts with its width, as all hidden ones before it
-        ''' (set from the first shown, a key scrolled a grid whose first columns are hidden sideways).
+        ''' first set to the top of Mono's first row and the left of its first column, from which it
+        ''' counts the rows and columns to scroll back to a cell (the wheel on the last page and the
+        ''' arrows of the horizontal bar take them past it, and the cell, as one the key moved to, came
+        ''' back only part of the way, or not at all). Mono counts the widths of hidden columns, and
+        ''' its first column may be a hidden one before the first shown (set from the first shown, a
+        ''' key scrolled a grid whose first columns are hidden sideways).
         ''' </summary>
         Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-            Dim first As HitTestInfo = Me.HitTest(If(Me.RowHeadersVisible, Me.RowHeadersWidth, 0) + 1, If(Me.ColumnHeadersVisible, Me.ColumnHeadersHeight, 0) + 1)
-            If first.Type = DataGridViewHitTestType.Cell Then
-                Dim offset As Integer = 0
-                For index As Integer = 0 To first.RowIndex - 1
-                    If Me.Rows(index).Visible Then offset += Me.Rows(index).Height
-                Next
-                Me.VerticalScrollBar.Value = Math.Min(offset, Me.VerticalScrollBar.Maximum)
-                offset = 0
-                For index As Integer = 0 To CInt(_firstColumn.GetValue(Me)) - 1
-                    offset += Me.Columns(index).Width
-                Next
-                Me.HorizontalScrollBar.Value = Math.Min(offset, Me.HorizontalScrollBar.Maximum)
-            End If
+            Dim offset As Integer = 0
+            For index As Integer = 0 To Math.Min(CInt(_firstRow.GetValue(Me)), Me.Rows.Count) - 1
+                If Me.Rows(index).Visible Then offset += Me.Rows(index).Height
+            Next
+            Me.VerticalScrollBar.Value = Math.Min(offset, Me.VerticalScrollBar.Maximum)
+            offset = 0
+            For index As Integer = 0 To CInt(_firstColumn.GetValue(Me)) - 1
+                offset += Me.Columns(index).Width
+            Next
+            Me.HorizontalScrollBar.Value = Math.Min(offset, Me.HorizontalScrollBar.Maximum)
             If Me.CurrentCell IsNot Nothing AndAlso Not IsShown(Me.CurrentCell) Then
                 Me.CurrentCell = Me.CurrentCell
             End If
