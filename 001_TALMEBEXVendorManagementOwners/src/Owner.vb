@@ -495,8 +495,8 @@ Public Class Owner
     Private Sub PhoneNumber_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
                                                         Handles txtBusinessPhoneNumber.TextChanged, txtBusinessFaxNumber.TextChanged
         ' Skips the handler until the presenter has been injected, because CurrentItem and the
-        ' record are not available before then.
-        If _presenter Is Nothing Then
+        ' record are not available before then, and while no record is current.
+        If _presenter Is Nothing OrElse CurrentItem Is Nothing Then
             Exit Sub
         End If
         Select Case True
