@@ -579,7 +579,8 @@ Public Class CivilMoneyPenalty
 
                 Case "C"
                     Dim chain As TALMEBEX.VendorManagementController.Interface.BusinessEntities.cVendorChainReadOnly
-                    chain = _presenter.GetVendorchain(CurrentVendor.Chain_ID.Value)
+                    chain = Nothing
+                    If CurrentVendor.Chain_ID.HasValue Then chain = _presenter.GetVendorchain(CurrentVendor.Chain_ID.Value)
 
                     If chain IsNot Nothing Then
 
@@ -600,7 +601,8 @@ Public Class CivilMoneyPenalty
                 Case "O"
 
                     Dim owner As TALMEBEX.VendorManagementController.Interface.BusinessEntities.cVendorOwnerReadOnly
-                    owner = _presenter.GetVendorOwner(CurrentVendor.VOwn_ID.Value)
+                    owner = Nothing
+                    If CurrentVendor.VOwn_ID.HasValue Then owner = _presenter.GetVendorOwner(CurrentVendor.VOwn_ID.Value)
 
                     If owner IsNot Nothing Then
 
