@@ -98,6 +98,7 @@ Public Class InvestigationPresenter
     End Function
     Public Function SaveValues() As Boolean
         Me.DataService.SaveVendor()
+        Return True
     End Function
 
     Friend Function Validate(ByVal investigation As cVendorInvestigation, ByVal currentObject As cWICBusinessObject) As Boolean
