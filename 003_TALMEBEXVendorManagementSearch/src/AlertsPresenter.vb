@@ -145,7 +145,7 @@ Public Class AlertsPresenter
         '' Put the counts in for active vendors on the 1st of the federal fiscal month.
         Dim oRow As DataRow = oDt.NewRow
 
-        If (Not (String.IsNullOrWhiteSpace(CStr(oSysParam.IntegerValue.Value)))) Then
+        If (oSysParam.IntegerValue.HasValue) Then
             ' GetMonthName accepts only 1 to 13, so the parameter must hold a month number. For
             ' example, 10 gives "October" in en-US.
             _federalFiscalMonth = CultureInfo.CurrentCulture.DateTimeFormat.GetMonthName(oSysParam.IntegerValue.Value)
