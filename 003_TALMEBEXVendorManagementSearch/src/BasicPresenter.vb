@@ -428,7 +428,8 @@ eSearch:    OnSendMessages(Me, New EventArgs(Of ClientList(Of cErrorMessage))(er
             End If
 
         Catch ex As Exception
-
+            DisplayStatusMessage("Ready", Cursors.Default)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
@@ -498,7 +499,8 @@ eSearch:    OnSendMessages(Me, New EventArgs(Of ClientList(Of cErrorMessage))(er
                 OnSimulateNodeClick(nodeName, "Guid", vendorID)
             End If
         Catch ex As Exception
-
+            DisplayStatusMessage("Ready", Cursors.Default)
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
