@@ -458,7 +458,10 @@ Public Class VendorList
                                       ' before the rebind reads this list.
                                       _presenter.ListSearch = myClientList   ' buffer this in case a sort happens before the call is complete 
                                   End If
-                              End Sub).ContinueWith(AddressOf OncompletedAsync)
+                              End Sub).ContinueWith(Sub(t As Task)
+                                                        If t.IsFaulted Then Me.Invoke(Sub() MessageBox.Show(t.Exception.GetBaseException().Message))
+                                                        OncompletedAsync()
+                                                    End Sub)
     End Sub
 
     ''' <summary>
@@ -547,6 +550,7 @@ Public Class VendorList
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
