@@ -105,10 +105,10 @@ Public Class VendorListPresenter
     ''' </summary>
     Public ReadOnly Property AEligFoodStampsFDPIRDisplay As String
         Get
-            If String.IsNullOrWhiteSpace(_aEligFoodStampsFDPIRDisplay) Then
+            If String.IsNullOrWhiteSpace(_aEligFoodStampsFDPIRDisplay) AndAlso _sysParamService IsNot Nothing Then
                 Dim inst As cSystemParameter = _sysParamService.GetSystemParameter("ClinicServices.AEligFoodStampsFDPIRDisplay")
 
-                If Not String.IsNullOrWhiteSpace(inst.CharacterValue) Then
+                If inst IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(inst.CharacterValue) Then
                     _aEligFoodStampsFDPIRDisplay = inst.CharacterValue
                 End If
             End If
@@ -317,6 +317,8 @@ Public Class VendorListPresenter
                 End If
             End If
         Catch ex As Exception
+            DisplayStatusMessage("Ready", Cursors.Default)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -390,6 +392,8 @@ Public Class VendorListPresenter
             OnSimulateNodeClick(currentNodeName, "Guid", vendorID)
 
         Catch ex As Exception
+            DisplayStatusMessage("Ready", Cursors.Default)
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
