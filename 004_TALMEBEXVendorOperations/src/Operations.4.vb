@@ -72,11 +72,13 @@ Partial Public Class Operations
 
         ' Every operation in the vendor's list gets a Parent when it lacks one, not only the
         ' current operation.
-        For Each itm As cVendorOperations In CurrentVendor.cVendorOperationsList
-            If itm.Parent Is Nothing Then
-                itm.Parent = CurrentVendor
-            End If
-        Next
+        If CurrentVendor IsNot Nothing Then
+            For Each itm As cVendorOperations In CurrentVendor.cVendorOperationsList
+                If itm.Parent Is Nothing Then
+                    itm.Parent = CurrentVendor
+                End If
+            Next
+        End If
 
         ' A new operation is validated as soon as it becomes current.
         If Not CurrentVendor Is Nothing AndAlso CurrentOperation IsNot Nothing AndAlso CurrentOperation.isNew Then
