@@ -628,14 +628,22 @@ Public Class Feedback
         ' The action and violation rights are stored in shared Presenter flags. MakeReadOnly
         ' and OnAddingNewFeedback read these flags, so this must run before either of them.
         ' When no access is returned, the flag is set to False.
-        lAccess = _presenter.GetAccess("VM", "FB Actions", CurrentVendor.LA_ID)
+        If CurrentVendor IsNot Nothing Then
+            lAccess = _presenter.GetAccess("VM", "FB Actions", CurrentVendor.LA_ID)
+        Else
+            lAccess = Nothing
+        End If
         If Not lAccess Is Nothing Then
             TALMEBEX.VMViewModule.Constants.Presenter.ActionsCanExecute = lAccess.CanExecute
         Else
             TALMEBEX.VMViewModule.Constants.Presenter.ActionsCanExecute = False
         End If
 
-        lAccess = _presenter.GetAccess("VM", "FB Violations", CurrentVendor.LA_ID)
+        If CurrentVendor IsNot Nothing Then
+            lAccess = _presenter.GetAccess("VM", "FB Violations", CurrentVendor.LA_ID)
+        Else
+            lAccess = Nothing
+        End If
         If Not lAccess Is Nothing Then
             TALMEBEX.VMViewModule.Constants.Presenter.ViolationsCanExecute = lAccess.CanExecute
         Else
