@@ -216,9 +216,8 @@ Public Class ARFE2Popup
         Dim _SortingDirection As Integer
 
         If grdE2Records.RowCount > 0 Then
-            ' Index 1 is the Adj check box column in the designer order, so clicking its header
-            ' does not sort.
-            If e.ColumnIndex = 1 Then
+            ' Clicking the header of the Adj check box column does not sort.
+            If e.ColumnIndex = ColAdj.Index Then
             Else
                 currentColumn = e.ColumnIndex
                 dataProperty = grdE2Records.Columns(currentColumn).DataPropertyName
@@ -596,6 +595,7 @@ Public Class ARFE2Popup
         Dim adjustment As cVendorAdjustment = DirectCast(bsVendorAdjustment.Current, cVendorAdjustment)
         Dim delta As Decimal
         Dim errorCode As String
+        Dim mixedCodes As Boolean = False
 
         ' why double testing if we can't even pass here when adjustment is NULL
         ' for IncludedE2Records == 0, CalculateAdj is set to same routine as we used
@@ -620,10 +620,11 @@ Public Class ARFE2Popup
                 ' happen - if E2 is included then MRC is Disapprove and requires error code
                 ' may have defensive coding gone significantly mad if this is done twice
                 ' the second time it is done, a problem is being masked.  Good luck with that.
-                If String.IsNullOrEmpty(errorCode) OrElse errorCode = tmp_cARFE2.MRCCd Then
+                If Not mixedCodes AndAlso (String.IsNullOrEmpty(errorCode) OrElse errorCode = tmp_cARFE2.MRCCd) Then
                     errorCode = tmp_cARFE2.MRCCd
                 Else
                     errorCode = String.Empty
+                    mixedCodes = True
                 End If
             Next
 
