@@ -263,7 +263,7 @@ Partial Public Class AutoReconFiles : Inherits TALMEBEX.Infrastructure.Layout.Ba
    End Sub
 
    Private Sub grdD5Records_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles grdD5Records.CellFormatting
-      If e.ColumnIndex = Me.colMRCCd.Index Then
+      If Not Me.bsD5 Is Nothing AndAlso e.ColumnIndex = Me.colMRCCd.Index Then
          Dim d5 As cARFD5 = DirectCast(Me.bsD5.Item(e.RowIndex), cARFD5)
          If Not d5 Is Nothing Then
             Me.grdD5Records.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = d5.MRCCodeDescription
@@ -368,6 +368,7 @@ Partial Public Class AutoReconFiles : Inherits TALMEBEX.Infrastructure.Layout.Ba
          ' The Adj column is locked again on every file change. OnEditItemClick is what unlocks
          ' it.
          Me.ColAdj.ReadOnly = True
+         Me.lnlDetail.Visible = True
       Else
          Me.lblVersionValue.Text = String.Empty
          Me.lblForwardInstIdValue.Text = String.Empty
