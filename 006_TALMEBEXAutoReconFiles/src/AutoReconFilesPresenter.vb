@@ -72,8 +72,7 @@ Public Class AutoReconFilesPresenter
     End Function
 
     Friend Function IsOnlineEBT() As Boolean?
-        Dim isOnline As Boolean = Me.DataService.IsOnlineEBT.Value
-        Return isOnline
+        Return Me.DataService.IsOnlineEBT
     End Function
 
 
@@ -199,13 +198,14 @@ Public Class AutoReconFilesPresenter
         e = New EventArgs(Of cARF)()
         e.Data = arf
         If e.Data IsNot Nothing Then
-            ' The popup is raised only for a non-null record, but the new-adjustment check
-            ' below still reads arf.
+            ' The popup is raised only for a non-null record, and the new-adjustment check
+            ' below is likewise skipped when arf is Nothing.
             RaiseEvent LoadVendorARFAdj(Me, e)
         End If
 
         ' save vendorAdjustment record if it is new
-        If CType(arf, cARF).VendorAdjList IsNot Nothing AndAlso _
+        If arf IsNot Nothing AndAlso _
+         CType(arf, cARF).VendorAdjList IsNot Nothing AndAlso _
          CType(arf, cARF).VendorAdjList.Count > 0 AndAlso _
          CType(arf, cARF).VendorAdjList.Item(0).isNew Then
             MyBase.DisplayStatusMessage("Saving Vendor...", Cursors.WaitCursor)
