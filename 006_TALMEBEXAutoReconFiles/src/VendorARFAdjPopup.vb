@@ -64,6 +64,7 @@ Public Class VendorARFAdjPopup
         ' Clearing first lets BindData run more than once without adding a second binding to the
         ' same property.
         Me.txtDescription.DataBindings.Clear()
+        Me.cboMRCCode.DataBindings.Clear()
         Me.lblCalAmountValue.DataBindings.Clear()
         Me.txtMemo.DataBindings.Clear()
         Me.txtAmountValue.DataBindings.Clear()
