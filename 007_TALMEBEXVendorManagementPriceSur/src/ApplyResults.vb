@@ -31,17 +31,21 @@ Public Class ApplyResults
     Private Sub ApplyPrices()
         isAlive = True
         Dim keepThreadAlive As System.Threading.Thread = New System.Threading.Thread(AddressOf KeepAlive)
+        keepThreadAlive.IsBackground = True
         keepThreadAlive.Start()
-        ' This walks the survey result's full detail list, not the grouped grid list. The grid
-        ' shows only one row per group, so other members of a group are applied only if their own
-        ' Include flag is set.
-        For Each detail As cSurveyResultsDetail In CurrentSurveyResult.cSurveyResultsDetailList
-            If detail.Include Then
-                ApplyPrices(detail)
-            End If
-        Next
-        _presenter.DoSave()
-        isAlive = False
+        Try
+            ' This walks the survey result's full detail list, not the grouped grid list. The grid
+            ' shows only one row per group, so other members of a group are applied only if their own
+            ' Include flag is set.
+            For Each detail As cSurveyResultsDetail In CurrentSurveyResult.cSurveyResultsDetailList
+                If detail.Include Then
+                    ApplyPrices(detail)
+                End If
+            Next
+            _presenter.DoSave()
+        Finally
+            isAlive = False
+        End Try
     End Sub
 
     ''' <summary>
@@ -319,6 +323,7 @@ Public Class ApplyResults
         Dim surveyResultsDetailListAveraged As ClientList(Of cSurveyResultsDetail) = New ClientList(Of cSurveyResultsDetail)
         Dim keepThreadAlive As System.Threading.Thread = New System.Threading.Thread(AddressOf KeepAlive)
         isAlive = True
+        keepThreadAlive.IsBackground = True
         keepThreadAlive.Start()
         ' The grid is unbound first and rebound below only when there is at least one row. An
         ' empty result therefore leaves the grid with no data source.
