@@ -178,6 +178,7 @@ Public Class RecordSurvey
                 ' the session.
                 Me.isAlive = True
                 Dim keepThread As Thread = New Thread(AddressOf KeepAlive)
+                keepThread.IsBackground = True
                 keepThread.Start()
                 Me._presenter.CreateSurveyResult(Me.CurrentPriceSurvey)
                 Me.isAlive = False
@@ -307,39 +308,43 @@ Public Class RecordSurvey
                                Where thisvendor.ID.Equals(currentSurveyVendor.ID)).FirstOrDefault
         Dim keepThread As New Thread(AddressOf KeepAlive)
         Me.isAlive = True
+        keepThread.IsBackground = True
         keepThread.Start()
-        If realSurveyVendor IsNot Nothing Then
-            With realSurveyVendor
-                .Completeddt = currentSurveyVendor.Completeddt
-                .ReceivedDt = currentSurveyVendor.ReceivedDt
-            End With
-        End If
+        Try
+            If realSurveyVendor IsNot Nothing Then
+                With realSurveyVendor
+                    .Completeddt = currentSurveyVendor.Completeddt
+                    .ReceivedDt = currentSurveyVendor.ReceivedDt
+                End With
+            End If
 
-        If currentSurveyVendor.UpdateAssociatedChainVendors Then
-            ' we don't need a recursive funciton here because if the current vendor is not a 
-            ' chain vendor then initialized survey products (in UpdateAssociatedChainVendors)
-            ' will be false hence we won't end up in an infinite loop.
-            Me.CurrentPriceSurvey.IncludedSurveyVendorList.ForEach(Sub(thisVendor As cSurveyVendor)
-                                                                        ' Each vendor is compared by reference to skip the
-                                                                        ' edited vendor, and by Chain_ID to limit copying to
-                                                                        ' the same chain.
-                                                                        If thisVendor IsNot currentSurveyVendor AndAlso thisVendor.Chain_ID.Equals(currentSurveyVendor.Chain_ID) Then
-                                                                            realSurveyVendor = (From theVendor In Me.CurrentPriceSurvey.cSurveyVendorList _
-                                                                                                Where theVendor.ID.Equals(thisVendor.ID)).FirstOrDefault
-                                                                            Me.UpdateAssociatedChainVendors(currentSurveyVendor, realSurveyVendor)
-                                                                        End If
-                                                                    End Sub)
-        End If
+            If currentSurveyVendor.UpdateAssociatedChainVendors Then
+                ' we don't need a recursive funciton here because if the current vendor is not a 
+                ' chain vendor then initialized survey products (in UpdateAssociatedChainVendors)
+                ' will be false hence we won't end up in an infinite loop.
+                Me.CurrentPriceSurvey.IncludedSurveyVendorList.ForEach(Sub(thisVendor As cSurveyVendor)
+                                                                            ' Each vendor is compared by reference to skip the
+                                                                            ' edited vendor, and by Chain_ID to limit copying to
+                                                                            ' the same chain.
+                                                                            If thisVendor IsNot currentSurveyVendor AndAlso thisVendor.Chain_ID.Equals(currentSurveyVendor.Chain_ID) Then
+                                                                                realSurveyVendor = (From theVendor In Me.CurrentPriceSurvey.cSurveyVendorList _
+                                                                                                    Where theVendor.ID.Equals(thisVendor.ID)).FirstOrDefault
+                                                                                Me.UpdateAssociatedChainVendors(currentSurveyVendor, realSurveyVendor)
+                                                                            End If
+                                                                        End Sub)
+            End If
 
-        ' The count labels are re-read from the survey so they reflect the dates just copied.
-        If Me.lblReceivedCount.DataBindings IsNot Nothing AndAlso Me.lblReceivedCount.DataBindings.Count > 0 Then
-            Me.lblReceivedCount.DataBindings.Item(0).ReadValue()
-        End If
+            ' The count labels are re-read from the survey so they reflect the dates just copied.
+            If Me.lblReceivedCount.DataBindings IsNot Nothing AndAlso Me.lblReceivedCount.DataBindings.Count > 0 Then
+                Me.lblReceivedCount.DataBindings.Item(0).ReadValue()
+            End If
 
-        If Me.lblEnteredCount.DataBindings IsNot Nothing AndAlso Me.lblEnteredCount.DataBindings.Count > 0 Then
-            Me.lblEnteredCount.DataBindings.Item(0).ReadValue()
-        End If
-        Me.isAlive = False
+            If Me.lblEnteredCount.DataBindings IsNot Nothing AndAlso Me.lblEnteredCount.DataBindings.Count > 0 Then
+                Me.lblEnteredCount.DataBindings.Item(0).ReadValue()
+            End If
+        Finally
+            Me.isAlive = False
+        End Try
     End Sub
 
     Private Sub UpdateAssociatedChainVendors(ByVal sourceVendor As cSurveyVendor, ByVal destVendor As cSurveyVendor)
