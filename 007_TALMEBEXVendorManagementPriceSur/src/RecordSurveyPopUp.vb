@@ -607,7 +607,7 @@ Partial Public Class RecordSurveyPopUp
     Friend Class PriceCompareReport
         Friend Data As ClientList(Of cSurveyProduct)
         Private _footerImage As cUIOutputImage
-        Private _headerImage As New cUIOutputImage
+        Private _headerImage As cUIOutputImage
         Private WithEvents _printDocument As New PrintDocument
         Private _nRowPos As Short
         Private _totalNoOfPages As Double = 1
@@ -624,10 +624,11 @@ Partial Public Class RecordSurveyPopUp
             ' row and page position must not carry over between jobs.
             _nRowPos = 0
             _iCurrentPage = 1
-            ' Page count is rows divided by _nRowsPerPage, rounded up. For example, 50 rows at 24
+            ' Page count is rows, less the grid's empty new row that is not printed, divided by
+            ' _nRowsPerPage, rounded up. For example, 50 rows at 24
             ' per page gives 3 pages. An empty grid would give 0, so it is raised to 1 below so
             ' the footer never reads "of 0".
-            _totalNoOfPages = Convert.ToInt32(Math.Ceiling(Convert.ToDouble(_grid.Rows.Count) / _nRowsPerPage))
+            _totalNoOfPages = Convert.ToInt32(Math.Ceiling(Convert.ToDouble(_grid.Rows.Count - 1) / _nRowsPerPage))
             If _totalNoOfPages = 0 Then _totalNoOfPages = 1
         End Sub
         Private Sub DrawBodyText(ByVal nStart As Integer, ByVal nWidth As Short, ByVal nTop As Short, ByVal CellValue As String, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -660,6 +661,9 @@ Partial Public Class RecordSurveyPopUp
                 CellValue = String.Empty
             End If
             e.Graphics.DrawString(CellValue.ToString(), MyFont, MyBrush, MyRectangleF, MyStringFormat)
+            MyStringFormat.Dispose()
+            MyBrush.Dispose()
+            MyFont.Dispose()
         End Sub
         Private Sub DrawFooter(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal iCurrentPage As Integer)
             Call DrawFooterImage(e)
@@ -670,8 +674,10 @@ Partial Public Class RecordSurveyPopUp
             Dim myTopMargin As Single = 925
             Dim myWidth As Single = 200
             Dim myHeight As Single = 50
-            If (Not (FooterImage Is Nothing)) Then
-                e.Graphics.DrawImage(FooterImage, myLeftMargin, myTopMargin, myWidth, myHeight)
+            Dim MyImage As System.Drawing.Image = FooterImage
+            If (Not (MyImage Is Nothing)) Then
+                e.Graphics.DrawImage(MyImage, myLeftMargin, myTopMargin, myWidth, myHeight)
+                MyImage.Dispose()
             End If
         End Sub
         Private Sub DrawFooterPages(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal currentPage As Integer)
@@ -727,8 +733,10 @@ Partial Public Class RecordSurveyPopUp
             Dim myTopMargin As Single = 100 - e.PageSettings.HardMarginY
             Dim myWidth As Single = 75
             Dim myHeight As Single = 75
-            If (Not (HeaderImage Is Nothing)) Then
-                e.Graphics.DrawImage(HeaderImage, myLeftMargin, myTopMargin, myWidth, myHeight)
+            Dim MyImage As System.Drawing.Image = HeaderImage
+            If (Not (MyImage Is Nothing)) Then
+                e.Graphics.DrawImage(MyImage, myLeftMargin, myTopMargin, myWidth, myHeight)
+                MyImage.Dispose()
             End If
         End Sub
         Private Sub DrawHeaderPeerGroupName(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -777,7 +785,7 @@ Partial Public Class RecordSurveyPopUp
                 If (_footerImage Is Nothing) Then
                     Call PrepareImages()
                 End If
-                If (Not (_footerImage Is Nothing)) Then
+                If (Not (_footerImage Is Nothing)) AndAlso _footerImage.OutputImage IsNot Nothing Then
                     ' Each read builds a new Image from the stored bytes.
                     Return Image.FromStream(New MemoryStream(_footerImage.OutputImage))
                 Else
@@ -982,7 +990,7 @@ Partial Public Class RecordSurveyPopUp
             ' Rows stop one short of Rows.Count because the grid keeps AllowUserToAddRows at its
             ' default, so its empty new row is last; the total row before it still prints. nBottom
             ' restarts at zero on each page, while _nRowPos carries over from the previous page.
-            While nBottom <= _nRowsPerPage And _nRowPos < _grid.Rows.Count - 1
+            While nBottom < _nRowsPerPage And _nRowPos < _grid.Rows.Count - 1
                 nTop = nTop + 15
                 Dim row As DataGridViewRow = _grid.Rows(_nRowPos)
                 For Each cell As DataGridViewCell In row.Cells
