@@ -890,7 +890,10 @@ Public Class SurveyBasePresenter(Of TView)
     ''' </summary>
     Public Sub PopulateSurveyListDetails(ByVal surveyList As VendorManagement.PriceSurveys.Interface.BusinessEntities.cSurveyList)
         'To be run in Background Thread
-        System.Threading.SpinWait.SpinUntil(Function() IsGettingDPDone())
+        System.Threading.SpinWait.SpinUntil(Function() IsGettingDPDone() OrElse (Not _dptask Is Nothing AndAlso _dptask.IsFaulted))
+        If _dptask.IsFaulted Then
+            Throw _dptask.Exception.Flatten()
+        End If
 
         If Not surveyList Is Nothing AndAlso surveyList.cSurveyListDetailList.Count > 0 Then
             surveyList.cSurveyListDetailList.ForEach(Sub(surveyDetail)
@@ -1000,6 +1003,9 @@ Public Class SurveyBasePresenter(Of TView)
             Dim dpSupplements As IEnumerable(Of FoodRuleController.Interface.BusinessEntities.cDPSupplement)
             ' Uses the supplements loaded by GetDetailProducts when present; otherwise asks the
             ' food rule service for just these detail products.
+            If Not _dptask Is Nothing Then
+                System.Threading.SpinWait.SpinUntil(Function() _dptask.IsCompleted)
+            End If
             If Not _dpSupplements Is Nothing Then
                 dpSupplements = From dp In _dpSupplements, dpId In surveyContainerPGIds
                                 Where dp.DPId.Equals(dpId)
