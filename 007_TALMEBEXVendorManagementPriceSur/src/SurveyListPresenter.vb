@@ -212,6 +212,9 @@ Partial Public Class SurveyListPresenter
                     currentItem.cSurveyListDetailList.Add(surveyItem)
                     currentItem.IncludedSurveyListDetails.Add(surveyItem)
                 End If
+                If currentItem.SavedSurveyListDetails.Count > 0 Then
+                    currentItem.SavedSurveyListDetails.Add(surveyItem)
+                End If
             Else
                 Dim surveyItem = currentItem.cSurveyListDetailList.FirstOrDefault(Function(detail) detail.DP_ID.Equals(item.DP_ID))
                 If surveyItem IsNot Nothing Then
@@ -228,6 +231,10 @@ Partial Public Class SurveyListPresenter
                 surveyItem = currentItem.IncludedSurveyListDetails.FirstOrDefault(Function(detail) detail.DP_ID.Equals(item.DP_ID))
                 If surveyItem IsNot Nothing Then
                     currentItem.IncludedSurveyListDetails.Remove(surveyItem)
+                End If
+                surveyItem = currentItem.SavedSurveyListDetails.FirstOrDefault(Function(detail) detail.DP_ID.Equals(item.DP_ID))
+                If surveyItem IsNot Nothing Then
+                    currentItem.SavedSurveyListDetails.Remove(surveyItem)
                 End If
 
             End If
@@ -300,8 +307,9 @@ Partial Public Class SurveyListPresenter
             End If
 
 
-            surveyList.IncludedSurveyListDetails.Clear()
             If currentSurveyListDetaiList IsNot Nothing Then
+                surveyList.IncludedSurveyListDetails.Clear()
+                surveyList.SavedSurveyListDetails.Clear()
                 surveyList.IncludedSurveyListDetails.AddRange(currentSurveyListDetaiList)
             End If
         End If
