@@ -30,4 +30,24 @@ Public Class CivilMoneyPenalties
         _parent.HandlePropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs("PaidAmt"))
     End Sub
 
+    Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As cCivilMoneyPenalty)
+        ' The old item's handler is detached and the new item takes its place in both lists.
+        RemoveHandler Me.Item(index).PropertyChanged, AddressOf _parent.HandlePropertyChanged
+        Dim parentIndex As Integer = _parent.cCivilMoneyPenaltyList.IndexOf(Me.Item(index))
+        If parentIndex >= 0 Then _parent.cCivilMoneyPenaltyList(parentIndex) = item Else _parent.cCivilMoneyPenaltyList.Add(item)
+        AddHandler item.PropertyChanged, AddressOf _parent.HandlePropertyChanged
+        MyBase.SetItem(index, item)
+        _parent.HandlePropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs("PaidAmt"))
+    End Sub
+
+    Protected Overrides Sub ClearItems()
+        ' Handlers are detached and the items leave the parent's list before this list is emptied.
+        For Each item As cCivilMoneyPenalty In Me
+            RemoveHandler item.PropertyChanged, AddressOf _parent.HandlePropertyChanged
+            _parent.cCivilMoneyPenaltyList.Remove(item)
+        Next
+        MyBase.ClearItems()
+        _parent.HandlePropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs("PaidAmt"))
+    End Sub
+
 End Class
