@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports TALMEBEX.Infrastructure.[Interface].BusinessEntities
 
 ''' <summary>
@@ -222,7 +223,7 @@ Public Class cEducationalBuyTransaction
                     If Me._LocalTxnDtTime.HasValue Then
                         ' Clearing the time keeps the stored date at midnight instead of clearing
                         ' the whole value.
-                        Me._LocalTxnDtTime = New DateTimeOffset(Me._LocalTxnDtTime.Value.Date, New DateTimeOffset().Offset)
+                        Me._LocalTxnDtTime = New DateTimeOffset(Me._LocalTxnDtTime.Value.Date, Me._LocalTxnDtTime.Value.Offset)
                     Else
                         'don't set time since date is null
 
@@ -276,10 +277,10 @@ Public Class cEducationalBuyTransaction
             If Me.ManualIn.GetValueOrDefault() Then
                 If Not String.IsNullOrEmpty(value) Then
                     Dim decimalResult As Decimal
-                    ' Decimal.TryParse with default styles accepts a sign, thousands separators
-                    ' and a decimal point, but no currency symbol. Text that fails to parse clears
-                    ' the amount instead of keeping the old one.
-                    If Decimal.TryParse(value, decimalResult) Then
+                    ' Decimal.TryParse with currency styles accepts a sign, thousands separators,
+                    ' a decimal point and the current culture's currency symbol. Text that fails to
+                    ' parse clears the amount instead of keeping the old one.
+                    If Decimal.TryParse(value, NumberStyles.Currency, CultureInfo.CurrentCulture, decimalResult) Then
                         Me._ClaimAmt = decimalResult
                     Else
                         Me._ClaimAmt = Nothing
@@ -329,7 +330,7 @@ Public Class cEducationalBuyTransaction
             If Me.ManualIn.GetValueOrDefault() Then
                 If Not String.IsNullOrEmpty(value) Then
                     Dim decimalResult As Decimal
-                    If Decimal.TryParse(value, decimalResult) Then
+                    If Decimal.TryParse(value, NumberStyles.Currency, CultureInfo.CurrentCulture, decimalResult) Then
                         Me._PaidAmt = decimalResult
                     Else
                         Me._PaidAmt = Nothing
@@ -379,7 +380,7 @@ Public Class cEducationalBuyTransaction
             If Me.ManualIn.GetValueOrDefault() Then
                 If Not String.IsNullOrEmpty(value) Then
                     Dim decimalResult As Decimal
-                    If Decimal.TryParse(value, decimalResult) Then
+                    If Decimal.TryParse(value, NumberStyles.Currency, CultureInfo.CurrentCulture, decimalResult) Then
                         Me._DiscountAmt = decimalResult
                     Else
                         Me._DiscountAmt = Nothing
@@ -531,7 +532,7 @@ Public Class cEducationalBuyTransaction
         Me._POSCC = String.Empty
         Me._MRCCd = String.Empty
         Me._MRCCodeDescription = String.Empty
-        Me._nullableDate = Date.MinValue
+        Me._nullableDate = Nothing
         Me._PANAsString = String.Empty
         Me._NullableTraceNr = Nothing
         Me._Terminal = String.Empty
@@ -753,7 +754,7 @@ Public Class cEducationalBuyTransaction
     Public Property CardNumber() As String
         Get
             If Me._cardNumber.Length > 0 Then
-                Return Convert.ToDecimal(Me._cardNumber).ToString("########-########")
+                Return Convert.ToDecimal(Me._cardNumber.Replace("-", "")).ToString("########-########")
             Else
                 Return String.Empty
             End If
