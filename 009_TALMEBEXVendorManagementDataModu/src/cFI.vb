@@ -911,10 +911,12 @@ Public Class cFI
             ' given, with no check for Nothing or duplicates.
             OriginalFINr = origFI.FI_Nr
 
-            ' Unlike CloneMe, the participant entries are not cloned here; origFI's list is
-            ' assigned as it is. The vendor list stays the empty list from its field
+            ' As in CloneMe, the participant entries are copied through their own CloneMe.
+            ' The vendor list stays the empty list from its field
             ' initializer.
-            _cFIParticipantInfoList = origFI.cFIParticipantInfoList
+            For Each currChild As cFIParticipantInfo In origFI.cFIParticipantInfoList
+                _cFIParticipantInfoList.Add(currChild.CloneMe)
+            Next
 
         End If
 
