@@ -141,7 +141,7 @@ Partial Public Class cFIVendorInfo
     Public ReadOnly Property VendorUsesAch As String
         Get
             Dim usesAch As String = String.Empty
-            If Me.VendorAchIn.Value Then
+            If Me.VendorAchIn.GetValueOrDefault() Then
                 usesAch = AchInfoYes
             Else
                 usesAch = AchInfoNo
