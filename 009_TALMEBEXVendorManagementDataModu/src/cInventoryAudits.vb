@@ -32,5 +32,22 @@ Public Class cInventoryAudits
         _parentList.Remove(MyBase.Item(index))
         MyBase.RemoveItem(index)
     End Sub
+
+    Protected Overrides Sub ClearItems()
+        Dim removed As New List(Of cVendorInvestActivity)(Me)
+        MyBase.ClearItems()
+        For Each audit As cVendorInvestActivity In removed
+            _parentList.Remove(audit)
+        Next
+    End Sub
+
+    Protected Overrides Sub SetItem(ByVal index As Integer, ByVal item As cVendorInvestActivity)
+        Dim oldItem As cVendorInvestActivity = MyBase.Item(index)
+        MyBase.SetItem(index, item)
+        _parentList.Remove(oldItem)
+        If Not _parentList.Contains(item) Then
+            _parentList.Add(item)
+        End If
+    End Sub
   
 End Class
