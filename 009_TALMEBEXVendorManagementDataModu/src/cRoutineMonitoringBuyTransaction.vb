@@ -276,9 +276,8 @@ Public Class cRoutineMonitoringBuyTransaction
         Get
             If _cardNumber.Length > 0 Then
                 ' Fills from the right around a dash, so "1234567812345678" displays as
-                ' "12345678-12345678". _cardNumber must hold digits only, or Convert.ToDecimal
-                ' throws.
-                Return Convert.ToDecimal(_cardNumber).ToString("########-########")
+                ' "12345678-12345678". Dashes already in _cardNumber are ignored.
+                Return Convert.ToDecimal(_cardNumber.Replace("-", "")).ToString("########-########")
             End If
             Return String.Empty
         End Get
@@ -441,9 +440,9 @@ Public Class cRoutineMonitoringBuyTransaction
 #Region " Methods "
     Public Property TransactionNumber() As String
         Get
-            ' TransactionNr must not be Nothing here. Only the isNew constructor and this
-            ' setter make it an empty string.
-            Return TransactionNr.Trim
+            ' Nothing in TransactionNr reads as an empty string. Only the isNew constructor
+            ' and this setter make it an empty string.
+            Return If(TransactionNr, String.Empty).Trim
         End Get
         Set(ByVal value As String)
             If value Is Nothing Then
@@ -689,7 +688,7 @@ Public Class cRoutineMonitoringBuyTransaction
                     Dim amount As Decimal
                     ' Text that does not parse clears the amount instead of keeping the
                     ' previous one. The same rule holds for the paid and discount amounts.
-                    If Decimal.TryParse(value, amount) Then
+                    If Decimal.TryParse(value, System.Globalization.NumberStyles.Currency, System.Globalization.CultureInfo.CurrentCulture, amount) Then
                         _ClaimAmt = amount
                     Else
                         _ClaimAmt = Nothing
@@ -700,7 +699,7 @@ Public Class cRoutineMonitoringBuyTransaction
             Else
                 If Not String.IsNullOrEmpty(value) Then
                     Dim amount As Decimal
-                    If Decimal.TryParse(value, amount) Then
+                    If Decimal.TryParse(value, System.Globalization.NumberStyles.Currency, System.Globalization.CultureInfo.CurrentCulture, amount) Then
                         _NullableClaimedAmt = amount
                     Else
                         _NullableClaimedAmt = Nothing
@@ -730,7 +729,7 @@ Public Class cRoutineMonitoringBuyTransaction
             If ManualIn Then
                 If Not String.IsNullOrEmpty(value) Then
                     Dim amount As Decimal
-                    If Decimal.TryParse(value, amount) Then
+                    If Decimal.TryParse(value, System.Globalization.NumberStyles.Currency, System.Globalization.CultureInfo.CurrentCulture, amount) Then
                         _PaidAmt = amount
                     Else
                         _PaidAmt = Nothing
@@ -741,7 +740,7 @@ Public Class cRoutineMonitoringBuyTransaction
             Else
                 If Not String.IsNullOrEmpty(value) Then
                     Dim amount As Decimal
-                    If Decimal.TryParse(value, amount) Then
+                    If Decimal.TryParse(value, System.Globalization.NumberStyles.Currency, System.Globalization.CultureInfo.CurrentCulture, amount) Then
                         _NullablePaidAmt = amount
                     Else
                         _NullablePaidAmt = Nothing
@@ -771,7 +770,7 @@ Public Class cRoutineMonitoringBuyTransaction
             If ManualIn Then
                 If Not String.IsNullOrEmpty(value) Then
                     Dim amount As Decimal
-                    If Decimal.TryParse(value, amount) Then
+                    If Decimal.TryParse(value, System.Globalization.NumberStyles.Currency, System.Globalization.CultureInfo.CurrentCulture, amount) Then
                         _DiscountAmt = amount
                     Else
                         _DiscountAmt = Nothing
@@ -782,7 +781,7 @@ Public Class cRoutineMonitoringBuyTransaction
             Else
                 If Not String.IsNullOrEmpty(value) Then
                     Dim amount As Decimal
-                    If Decimal.TryParse(value, amount) Then
+                    If Decimal.TryParse(value, System.Globalization.NumberStyles.Currency, System.Globalization.CultureInfo.CurrentCulture, amount) Then
                         _NullableDiscountAmt = amount
                     Else
                         _NullableDiscountAmt = Nothing
