@@ -109,8 +109,8 @@ Public Class cRoutineMonitoringViolation
    ''' <summary>
    ''' The window runs from 1 October of last year to 1 October of this year. It moves on one year
    ''' once now is past 1 October. Example: through September of year N the window is October N-1
-   ''' to October N, and later in year N it is October N to October N+1. Both bounds are exclusive
-   ''' and include the time of day.
+   ''' to October N, and later in year N it is October N to October N+1. The start bound is
+   ''' inclusive and the end bound exclusive; both include the time of day.
    ''' </summary>
    Public Function IsInCurrentFederalFiscalYear() As Boolean
        ' With no violation date, MaxValue lies after every window, so the result is False.
@@ -123,7 +123,7 @@ Public Class cRoutineMonitoringViolation
            currentStartDate = currentStartDate.AddYears(1)
            currentEndDate = currentEndDate.AddYears(1)
        End If
-       Return (violationDate > currentStartDate AndAlso violationDate < currentEndDate)
+       Return (violationDate >= currentStartDate AndAlso violationDate < currentEndDate)
 
    End Function
 
