@@ -1579,9 +1579,8 @@ Public Class cVendor
     ''' <summary>
     ''' There are four outcomes. The vendor is either authorized or reauthorized, and either
     ''' approved or rejected. Reauthorization is decided by whether the current authorization
-    ''' already has an AuthorizationDt, not by the application passed in. At least one application
-    ''' must exist, because IsReauthorizing reads GetCurrentApplication's Item(0) even when
-    ''' MayBeAuthorized returned False.
+    ''' already has an AuthorizationDt, not by the application passed in. With no application at
+    ''' all, the vendor is rejected as a first authorization.
     ''' </summary>
     Public Sub Authorize(ByVal years As Integer, ByVal currentApplication As cVendorApplication)
         ' AuthorizationWasAttemptedInThisSession always returns False, so this guard never blocks.
@@ -1594,7 +1593,7 @@ Public Class cVendor
                     DoAuthorize(years, currentApplication)
                 End If
             Else
-                If IsReauthorizing(currentApplication) Then
+                If Me.cVendorApplicationList.Count > 0 AndAlso IsReauthorizing(currentApplication) Then
                     RejectReauthorization()
                 Else
                     RejectAuthorization()
@@ -1751,7 +1750,8 @@ Public Class cVendor
     ''' <summary>
     ''' The window is the federal fiscal year, from 1 October to 30 September. A risk counts if its
     ''' EffectiveDt is on or after the start and before 30 September, or if its EndDt is after the
-    ''' start and before 30 September.
+    ''' start and before 30 September, or if it starts before the start and ends on or after 30
+    ''' September.
     ''' </summary>
     Public ReadOnly Property IsFFYHighRisk() As String
         Get
@@ -1772,6 +1772,9 @@ Public Class cVendor
                     status = "Yes"
                     Exit For
                 ElseIf pRisk.EndDt.Date > ffyRiskStartDate AndAlso pRisk.EndDt.Date < ffyRiskEndDate Then
+                    status = "Yes"
+                    Exit For
+                ElseIf pRisk.EffectiveDt.Date < ffyRiskStartDate AndAlso Not pRisk.EndDt.Date < ffyRiskEndDate Then
                     status = "Yes"
                     Exit For
                 End If
@@ -2089,9 +2092,9 @@ Public Class cVendor
 
         stat.StatusChgReasonCd = "R".AssignCode
         stat.VendorStatusCd = "A".AssignCode
-        ' VendorApp is dereferenced here, so it must not be Nothing. The Active status takes the
-        ' application's RecordedDt rather than the current time.
-        stat.RecordedDt = VendorApp.RecordedDt
+        ' The Active status takes the application's RecordedDt rather than the current time, or
+        ' the current time when there is no application.
+        stat.RecordedDt = If(VendorApp Is Nothing, Date.Now, VendorApp.RecordedDt)
         Me.cVendorStatusList.Add(stat)   ' Add Active Status
         If Not VendorApp Is Nothing Then
             endDate = Me.GetCurrentAuthorization.ContractEndDt
@@ -2262,9 +2265,9 @@ Public Class cVendor
                 If selectionCriteriaList.Count > 0 Then
                     selectionCriteriaList.SortList("LocalModifiedDt", System.ComponentModel.ListSortDirection.Descending)
                     If CType(selectionCriteriaList.Item(0), cSelectionCriteriaChecklist).LocalModifiedDt > modifiedDt Then
-                        modifiedDt = application.LocalModifiedDt
-                        modifiedUser = application.ModifiedUserName
-                        localModifiedDate = application.LocalModifiedDate
+                        modifiedDt = CType(selectionCriteriaList.Item(0), cSelectionCriteriaChecklist).LocalModifiedDt
+                        modifiedUser = CType(selectionCriteriaList.Item(0), cSelectionCriteriaChecklist).ModifiedUserName
+                        localModifiedDate = CType(selectionCriteriaList.Item(0), cSelectionCriteriaChecklist).LocalModifiedDate
                     End If  ' If sc.modifydt
                 End If  ' If the list > 0 then sort the list
 
@@ -2275,9 +2278,9 @@ Public Class cVendor
                 If ineligibleList.Count > 0 Then
                     ineligibleList.SortList("LocalModifiedDt", System.ComponentModel.ListSortDirection.Descending)
                     If CType(ineligibleList.Item(0), cVendorIneligibleReason).LocalModifiedDt > modifiedDt Then
-                        modifiedDt = application.LocalModifiedDt
-                        modifiedUser = application.ModifiedUserName
-                        localModifiedDate = application.LocalModifiedDate
+                        modifiedDt = CType(ineligibleList.Item(0), cVendorIneligibleReason).LocalModifiedDt
+                        modifiedUser = CType(ineligibleList.Item(0), cVendorIneligibleReason).ModifiedUserName
+                        localModifiedDate = CType(ineligibleList.Item(0), cVendorIneligibleReason).LocalModifiedDate
                     End If  ' If il.modifydt
                 End If  ' If the list > 0 then sort the list
 
@@ -2288,9 +2291,9 @@ Public Class cVendor
                 If limitingCriteriaList.Count > 0 Then
                     limitingCriteriaList.SortList("LocalModifiedDt", System.ComponentModel.ListSortDirection.Descending)
                     If CType(limitingCriteriaList.Item(0), cLimitingCriteriaChecklist).LocalModifiedDt > modifiedDt Then
-                        modifiedDt = application.LocalModifiedDt
-                        modifiedUser = application.ModifiedUserName
-                        localModifiedDate = application.LocalModifiedDate
+                        modifiedDt = CType(limitingCriteriaList.Item(0), cLimitingCriteriaChecklist).LocalModifiedDt
+                        modifiedUser = CType(limitingCriteriaList.Item(0), cLimitingCriteriaChecklist).ModifiedUserName
+                        localModifiedDate = CType(limitingCriteriaList.Item(0), cLimitingCriteriaChecklist).LocalModifiedDate
                     End If  ' If limiting criteria modifydt
                 End If  ' If the list > 0 then sort the list
 
@@ -2302,9 +2305,9 @@ Public Class cVendor
                 If milestonesList.Count > 0 Then
                     milestonesList.SortList("LocalModifiedDt", System.ComponentModel.ListSortDirection.Descending)
                     If CType(milestonesList.Item(0), cApplicationMilestone).LocalModifiedDt > modifiedDt Then
-                        modifiedDt = application.LocalModifiedDt
-                        modifiedUser = application.ModifiedUserName
-                        localModifiedDate = application.LocalModifiedDate
+                        modifiedDt = CType(milestonesList.Item(0), cApplicationMilestone).LocalModifiedDt
+                        modifiedUser = CType(milestonesList.Item(0), cApplicationMilestone).ModifiedUserName
+                        localModifiedDate = CType(milestonesList.Item(0), cApplicationMilestone).LocalModifiedDate
                     End If  ' If milestone modifydt
                 End If  ' If the list > 0 then sort the list
 
