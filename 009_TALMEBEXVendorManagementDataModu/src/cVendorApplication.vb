@@ -289,7 +289,7 @@ Public Class cVendorApplication
                                                         "Current Authorization Date"}, _
                             "9022", _
                             Me, _
-                            "Contract End Date", _
+                            "Contract Start Date", _
                             Nothing, _
                             Nothing))
                 End If
