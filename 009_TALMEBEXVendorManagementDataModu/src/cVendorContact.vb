@@ -240,7 +240,7 @@ Public Class cVendorContact
         End If
         If Me.EmailAddress IsNot Nothing Then
             Dim emailRegex As String = "^([a-zA-Z0-9_\-\.]+)@(" & _
-                "(\[[0-9]{1,3} \.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))" & _
+                "(\[[0-9]{1,3}\.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))" & _
                 "([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)$"
 
 
