@@ -1,6 +1,7 @@
 Imports TALMEBEX.Infrastructure.Interface.BusinessEntities
 Imports Microsoft.Practices.EnterpriseLibrary.Validation
 Imports Microsoft.Practices.EnterpriseLibrary.Validation.Validators
+Imports System.Globalization
 
 ''' <summary>
 ''' A feedback or complaint record for a vendor, with child action and violation lists and lists of
@@ -42,9 +43,15 @@ Public Class cVendorFeedback
             Return RecordedDt.ToString("MM/dd/yyyy")
         End Get
         Set(ByVal value As String)
-            ' DateTime.Parse uses the current culture and throws FormatException on unreadable
-            ' text.
-            RecordedDt = DateTime.Parse(value)
+            ' Text in the display format is read back with that format. Other text goes to
+            ' DateTime.Parse, which uses the current culture and throws FormatException on
+            ' unreadable text.
+            Dim parsed As DateTime
+            If DateTime.TryParseExact(value, "MM/dd/yyyy", CultureInfo.CurrentCulture, DateTimeStyles.None, parsed) Then
+                RecordedDt = parsed
+            Else
+                RecordedDt = DateTime.Parse(value)
+            End If
         End Set
     End Property
 
