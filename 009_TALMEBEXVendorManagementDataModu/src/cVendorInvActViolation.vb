@@ -199,7 +199,7 @@ Public Class cVendorInvActViolation
     Public Function IsInCurrentFederalFiscalYear() As Boolean
         ' This function returns True if ViolationDt() is within the Federal Fiscal Year of the current date.
         ' This is done by determining the starting and ending dates of the fiscal year.
-        ' The actual range check is then performed by an exclusive "between" check.
+        ' The actual range check is then performed by a "between" check that includes the start date.
 
         Dim dtChkDate As Date = Date.MaxValue
         Dim dtRngMin As Date
@@ -217,8 +217,8 @@ Public Class cVendorInvActViolation
         ' 1 of Y+1.
         If Date.Now > dtRngMax Then dtRngMin = dtRngMin.AddYears(1) : dtRngMax = dtRngMax.AddYears(1)
 
-        ' Check whether or not our date is in the target range. (Range check is exclusive.)
-        Return ((dtChkDate > dtRngMin) AndAlso (dtChkDate < dtRngMax))
+        ' Check whether or not our date is in the target range. (Start date included, end date excluded.)
+        Return ((dtChkDate >= dtRngMin) AndAlso (dtChkDate < dtRngMax))
     End Function
 
     Public Property PtsEndDtDisplay() As Nullable(Of Date)
