@@ -593,9 +593,13 @@ Public Class cVendorInvestActivity
             Return strDate
         End Get
         Set(ByVal value As String)
-            ' Empty or unparseable text throws rather than clearing BuyDt, and parsing follows the
-            ' current culture.
-            BuyDt = Date.Parse(value)
+            ' Empty text clears BuyDt. Other text is parsed with the current culture, and
+            ' unparseable text throws.
+            If value Is Nothing OrElse value.Trim().Length = 0 Then
+                BuyDt = Nothing
+            Else
+                BuyDt = Date.Parse(value)
+            End If
         End Set
     End Property
 
