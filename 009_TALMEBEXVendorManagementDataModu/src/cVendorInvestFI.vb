@@ -107,9 +107,9 @@ Public Class cVendorInvestFI
         Set(ByVal Value As String)
             Dim claimedAmt As Decimal
             If Not String.IsNullOrEmpty(Value) Then
-                ' This expects a plain number. Default number styles accept no currency
-                ' symbol, so text in the getter's own "c" format parses as Nothing.
-                If Decimal.TryParse(Value, claimedAmt) Then
+                ' Currency number styles accept a plain number as well as text in the
+                ' getter's own "c" format.
+                If Decimal.TryParse(Value, System.Globalization.NumberStyles.Currency, System.Globalization.CultureInfo.CurrentCulture, claimedAmt) Then
                     _NullableClaimedAmt = claimedAmt
                 Else
                     _NullableClaimedAmt = Nothing
@@ -135,7 +135,7 @@ Public Class cVendorInvestFI
         Set(ByVal Value As String)
             Dim paidAmt As Decimal
             If Not String.IsNullOrEmpty(Value) Then
-                If Decimal.TryParse(Value, paidAmt) Then
+                If Decimal.TryParse(Value, System.Globalization.NumberStyles.Currency, System.Globalization.CultureInfo.CurrentCulture, paidAmt) Then
                     _NullablePaidAmt = paidAmt
                 Else
                     _NullablePaidAmt = Nothing
@@ -158,7 +158,7 @@ Public Class cVendorInvestFI
         Set(ByVal Value As String)
             Dim discAmt As Decimal
             If Not String.IsNullOrEmpty(Value) Then
-                If Decimal.TryParse(Value, discAmt) Then
+                If Decimal.TryParse(Value, System.Globalization.NumberStyles.Currency, System.Globalization.CultureInfo.CurrentCulture, discAmt) Then
                     _NullableDiscountAmt = discAmt
                 Else
                     _NullableDiscountAmt = Nothing
