@@ -771,6 +771,7 @@ Public Class cVendorInvestigation
         End Get
         Set(ByVal value As Nullable(Of Byte))
             Me.CMPDisqMonthNr = value
+            Me.CalculateAssessedAmount()
         End Set
     End Property
 
@@ -861,11 +862,12 @@ Public Class cVendorInvestigation
         End Get
         Set(ByVal Value As Boolean)
             ' Only a real change does anything. Turning the waiver on clears the reason,
-            ' assessment date and months. Turning it off clears nothing and leaves the
+            ' assessment date, months and assessed amount. Turning it off clears nothing and leaves the
             ' assessed amount as it is.
             If Not Value.Equals(CMPWaiverIn) Then
                 CMPWaiverIn = Value
                 If Value Then
+                    Me.CalculateAssessedAmount()
                     CMPReasonCd = String.Empty
                     CMPAssessmentDt = Nothing
                     CMPDisqMonthNr = Nothing
@@ -956,8 +958,8 @@ Public Class cVendorInvestigation
     End Function
 
     ''' <summary>
-    ''' The federal fiscal year here runs from 1 October to the next 1 October, and both bounds
-    ''' are exclusive. An open investigation has no ClosedDt and is treated as Date.MaxValue, so
+    ''' The federal fiscal year here runs from 1 October to the next 1 October; the start is
+    ''' inclusive and the end exclusive. An open investigation has no ClosedDt and is treated as Date.MaxValue, so
     ''' it is never in range.
     ''' </summary>
     Private Function IsClosedInCurrentFederalFiscalYear() As Boolean
@@ -977,7 +979,7 @@ Public Class cVendorInvestigation
             fedFiscalYearEndDate = fedFiscalYearEndDate.AddYears(1)
         End If
 
-        Return closedDate > fedFiscalYearStartDate AndAlso closedDate < fedFiscalYearEndDate
+        Return closedDate >= fedFiscalYearStartDate AndAlso closedDate < fedFiscalYearEndDate
 
     End Function
 
