@@ -628,9 +628,7 @@ Public Class cVendorOperations
 
     Public Property BusinessEndDtDisplay() As String
         Get
-            Dim tmp As String = Me.BusinessYearEndDt.ToString
-            Format(tmp, "M")
-            Return tmp
+            Return Format(BusinessYearEndDt, "MM/dd")
         End Get
         Set(ByVal value As String)
             ' Do nothing.
@@ -903,8 +901,8 @@ Public Class cVendorOperations
 
     ''' <summary>
     ''' Returns the digit that makes the weighted sum of all nine digits a multiple of 10, or "-1"
-    ''' when Number is not 8 characters long. A non-digit character makes CInt raise an exception
-    ''' rather than produce a mismatch.
+    ''' when Number is not 8 characters long or contains a non-digit character, so such input
+    ''' produces a mismatch.
     ''' </summary>
     Private Function GetCheckDigit(ByVal Number As String) As String
         Dim EightDigit As String = String.Empty, cc As String()
@@ -914,7 +912,7 @@ Public Class cVendorOperations
         Dim tmp As String = Number.Substring(1, 1)
 
         ' Routing numbers must be numeric and 8 digits in length.
-        If (Not String.IsNullOrEmpty(Number) AndAlso Number.Length = 8) Then
+        If (Not String.IsNullOrEmpty(Number) AndAlso Number.Length = 8 AndAlso Number.All(Function(c) c >= "0"c AndAlso c <= "9"c)) Then
             Total = 0
 
             ' Calculate the total of the first 8 digits. The digits are weighted 3, 7 and 1 in turn.
