@@ -421,10 +421,16 @@ Public Class cVendorRoutineMonitoring
             Return retVal
         End Get
         Set(ByVal value As String)
-            ' Parsed with the current culture. Text that is not a date raises FormatException,
+            ' Text in the display format is read month first; other text is parsed with the
+            ' current culture. Text that is not a date raises FormatException,
             ' and Nothing raises ArgumentNullException. The setter does not check ID, so the
             ' value reads back empty while ID is Guid.Empty.
-            RecordedDt = DateTime.Parse(value)
+            Dim parsed As Date
+            If DateTime.TryParseExact(value, "MM/dd/yyyy", System.Globalization.CultureInfo.CurrentCulture, System.Globalization.DateTimeStyles.None, parsed) Then
+                RecordedDt = parsed
+            Else
+                RecordedDt = DateTime.Parse(value)
+            End If
         End Set
     End Property        
 
