@@ -460,9 +460,8 @@ Public Class cVendorTraining
         End Get
         Set(ByVal value As Nullable(Of DateTime))
             If value.HasValue Then
-                ' Formats and re-parses to drop the time part. CDate reads the text with the
-                ' current culture.
-                PlannedDt = CDate(value.Value.ToString("MM/dd/yyyy"))
+                ' Keeps only the date part, dropping the time.
+                PlannedDt = value.Value.Date
             Else
                 PlannedDt = value
             End If
