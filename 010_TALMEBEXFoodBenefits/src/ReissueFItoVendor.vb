@@ -208,7 +208,6 @@ Imports System.ComponentModel
         Dim newFI As New cFI
         newFI = _presenter.CreatenewFI
         e.NewObject = newFI
-        Me.bsFIList.Add(e.NewObject)
     End Sub
 
     Private Sub txtFINumber_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFINumber.LostFocus
