@@ -1134,10 +1134,10 @@ Public Class Demographics
       With CType(Me.grdContactInformation.EditingControl, ComboBox)
         ' The column lists every code so existing rows still display. The editing combo switches
         ' to the list also used as MyActiveList. A current item whose Status is "D" is not carried
-        ' over, and the first entry is selected instead.
+        ' over, nor is no item, and the first entry is selected instead.
         _curValueContactType = .SelectedItem
         .DataSource = _presenter.ContactTypeCodes(True, True)
-        If _curValueContactType.Status <> "D" Then
+        If _curValueContactType IsNot Nothing AndAlso _curValueContactType.Status <> "D" Then
           .SelectedValue = _curValueContactType.AssignedCd
         Else
           .SelectedIndex = 0
@@ -1149,10 +1149,10 @@ Public Class Demographics
     If grdContactInformation.CurrentCell.ColumnIndex = grdAddressTypeCd.Index Then
 
       With CType(Me.grdContactInformation.EditingControl, ComboBox)
-        ' Same rule as the contact type: "D" items fall back to index 0 when the cell is edited.
+        ' Same rule as the contact type: "D" items, or none, fall back to index 0 when the cell is edited.
         _curValueAddressType = .SelectedItem
         .DataSource = _presenter.AddressTypeCodes(True, True)
-        If _curValueAddressType.Status <> "D" Then
+        If _curValueAddressType IsNot Nothing AndAlso _curValueAddressType.Status <> "D" Then
           .SelectedValue = _curValueAddressType.AssignedCd
         Else
           .SelectedIndex = 0
