@@ -410,7 +410,7 @@ Namespace Global.TALMEBEX.VendorManagement.Owners.Interface.BusinessEntities
         ''' The email pattern the vendor contacts use.
         ''' </summary>
         Friend Const EmailPattern As String = "^([a-zA-Z0-9_\-\.]+)@(" & _
-            "(\[[0-9]{1,3} \.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))" & _
+            "(\[[0-9]{1,3}\.[0-9]{1,3}\.[0-9]{1,3}\.)|(([a-zA-Z0-9\-]+\.)+))" & _
             "([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)$"
 
 #End Region
