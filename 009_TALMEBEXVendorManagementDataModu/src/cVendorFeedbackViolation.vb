@@ -44,9 +44,9 @@ Public Class cVendorFeedbackViolation
       _beginFedFiscYear = _beginFedFiscYear.AddYears(1)
       _endFedFiscYear = _endFedFiscYear.AddYears(1)
     End If
-    ' Both bounds are exclusive and time of day counts. A violation stamped exactly midnight on
-    ' 1 October falls inside neither window.
-    If violationFedFiscYr > _beginFedFiscYear AndAlso violationFedFiscYr < _endFedFiscYear Then
+    ' The start bound is inclusive and the end bound exclusive, and time of day counts. A
+    ' violation stamped exactly midnight on 1 October falls inside the window that starts then.
+    If violationFedFiscYr >= _beginFedFiscYear AndAlso violationFedFiscYr < _endFedFiscYear Then
       Return True
     Else
       Return False
