@@ -126,7 +126,7 @@ Partial Public Class SurveyListPresenter
                 _tokenSource.Cancel()
             End If
 
-            SpinWait.SpinUntil(Function() (IsGettingDPDone()))
+            SpinWait.SpinUntil(Function() (IsGettingDPDone() OrElse _dptask.IsFaulted))
             _dptask.Dispose()
             _dptask = Nothing
         End If
