@@ -649,9 +649,8 @@ Public Class cRoutineMonitoringBuyTransaction
                         _LocalTxnDtTime = New DateTimeOffset(_LocalTxnDtTime.Value.Date + value.Value.TimeOfDay, _LocalTxnDtTime.Value.Offset)
                     End If
                 ElseIf _LocalTxnDtTime.HasValue Then
-                    ' Clearing the time keeps the date at midnight and resets the offset to
-                    ' zero. The previous offset is lost.
-                    _LocalTxnDtTime = New DateTimeOffset(_LocalTxnDtTime.Value.Date, TimeSpan.Zero)
+                    ' Clearing the time keeps the date at midnight and the previous offset.
+                    _LocalTxnDtTime = New DateTimeOffset(_LocalTxnDtTime.Value.Date, _LocalTxnDtTime.Value.Offset)
                 End If
             Else
                 If value.HasValue AndAlso Not String.IsNullOrEmpty(CStr(value.Value)) AndAlso value.HasValue Then
