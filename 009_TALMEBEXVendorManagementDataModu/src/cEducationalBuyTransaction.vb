@@ -920,7 +920,8 @@ Public Class cEducationalBuyTransaction
     Public Property TransactionNumber() As String
         Get
             ' Reads are trimmed, so a number made only of spaces counts as empty in Validate.
-            Return Me.TransactionNr.Trim
+            ' Nothing reads as an empty string.
+            Return If(Me.TransactionNr, String.Empty).Trim
         End Get
         Set(ByVal Value As String)
             If Value Is Nothing Then

@@ -558,9 +558,9 @@ Public Class cVendorInvestFI
 
     Public Property TransactionNumber() As String
         Get
-            ' TransactionNr must not be Nothing here. New entries get String.Empty from
+            ' Nothing in TransactionNr reads as an empty string. New entries get String.Empty from
             ' SetDefaultValues, and the setter turns Nothing into String.Empty.
-            Return Me.TransactionNr.Trim
+            Return If(Me.TransactionNr, String.Empty).Trim
         End Get
         Set(ByVal Value As String)
 
