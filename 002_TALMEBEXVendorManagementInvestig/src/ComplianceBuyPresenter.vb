@@ -204,9 +204,9 @@ Public Class ComplianceBuyPresenter
                                 ' These assignments match the ones in OnARFD4Selected. Keep
                                 ' both lists of fields in step.
                                 ti.DisplayPAN = d4.CardNr.ToString()
-                                ' Formatting and parsing back drops the time part. The time is
-                                ' kept separately in DisplayTime.
-                                ti.DisplayDate = CDate(d4.LocalTxnDtTimeAsSaved.ToString("MM/dd/yyyy"))
+                                ' The date part drops the time. The time is kept separately in
+                                ' DisplayTime.
+                                ti.DisplayDate = d4.LocalTxnDtTimeAsSaved.Date
                                 ti.ARFD4 = d4
                                 ti.ARFD4_ID = d4.ID
                                 ti.DisplayTime = d4.LocalTxnDtTimeAsSaved.ToString("hh:mm:ss tt")
@@ -323,7 +323,7 @@ Public Class ComplianceBuyPresenter
             Dim rec As cVendorInvestFI = View.CurrentTransaction
             If Not rec Is Nothing Then
                 rec.DisplayPAN = item.CardNr.ToString()
-                rec.DisplayDate = CDate(item.LocalTxnDtTimeAsSaved.ToString("MM/dd/yyyy"))
+                rec.DisplayDate = item.LocalTxnDtTimeAsSaved.Date
                 rec.ARFD4_ID = item.ID
                 rec.ARFD4 = item
                 rec.DisplayTime = item.LocalTxnDtTimeAsSaved.ToString("hh:mm:ss tt")

@@ -95,7 +95,7 @@ Public Class RoutineMonitoringPresenter
 				' Every display field is copied from the chosen D4 so the grid row matches it,
 				' and then the row is redrawn.
 				buytransaction.DisplayPAN = _arfd4.CardNr.ToString()
-				buytransaction.DisplayDate = CType(_arfd4.LocalTxnDtTimeAsSaved.ToString("MM/dd/yyyy"), Date)
+				buytransaction.DisplayDate = _arfd4.LocalTxnDtTimeAsSaved.Date
 				buytransaction.ARFD4 = _arfd4
 				buytransaction.ARFD4_ID = _arfd4.ID
 				buytransaction.DisplayTime = CType(_arfd4.LocalTxnDtTimeAsSaved.ToString("hh:mm:ss tt"), Date)
