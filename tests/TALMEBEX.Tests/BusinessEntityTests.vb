@@ -5,8 +5,8 @@ Imports TALMEBEX.VendorManagement.DataModule.Interface.BusinessEntities
 
 ''' <summary>
 ''' The rules of the vendor business entities (part 009) that the screens and the data module rest on:
-''' new/changed state and the save protocol, self-validation and its message codes, the civil money
-''' penalty amounts, and vendor authorization.
+''' new/changed state and the save protocol, self-validation and its message codes, a manual transaction's
+''' time, the civil money penalty amounts, and vendor authorization.
 ''' </summary>
 Public Class BusinessEntityTests
 
@@ -121,6 +121,9 @@ Public Class BusinessEntityTests
         Assert.Equal("29671", wrongDigit.Message)
         ' The message shows the number entered and the digit it should end with.
         Assert.Equal(New String() {"011000016", "5"}, wrongDigit.Parameters)
+        ' A letter in the number, pasted past the box's filter, gives the same message.
+        operation.ACHRoutingNumber = "0110a0015"
+        Assert.Equal("29671", Validation.Validate(operation).Cast(Of WICValidationResult)().Single().Message)
 
         ' Bank details are checked only for the vendor's own ACH data.
         operation.ACHDataCd = "C"
@@ -158,6 +161,18 @@ Public Class BusinessEntityTests
 
 #End Region
 
+#Region "Transactions"
+
+    <Fact>
+    Public Sub ClearingTheTimeOfAManualTransactionKeepsItsOffset()
+        Dim transaction As New cRoutineMonitoringBuyTransaction(True, Guid.NewGuid()) With {.ManualIn = True}
+        transaction.LocalTxnDtTime = New DateTimeOffset(2024, 5, 1, 14, 30, 0, TimeSpan.FromHours(-5))
+        transaction.DisplayTime = Nothing
+        Assert.Equal(New DateTimeOffset(2024, 5, 1, 0, 0, 0, TimeSpan.FromHours(-5)), transaction.LocalTxnDtTime.Value)
+    End Sub
+
+#End Region
+
 #Region "Civil money penalty"
 
     ''' <summary>
@@ -183,6 +198,10 @@ Public Class BusinessEntityTests
 
         investigation.ResultingSanctionCdDisplay = "C"
         Assert.Equal(420D, investigation.CMPAssessmentAmt.Value)
+
+        ' A waived penalty has no amount.
+        investigation.CMPWaiverInDisplay = True
+        Assert.Null(investigation.CMPAssessmentAmt)
 
         ' Any other sanction drops the amount.
         investigation.ResultingSanctionCdDisplay = "WIC"

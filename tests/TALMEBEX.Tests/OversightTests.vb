@@ -521,6 +521,14 @@ Public Class OversightTests
             transactions.BeginEdit(True)
             transactions.CurrentCell = transactions.Rows(row).Cells("colpaidAmt")
             Assert.Equal("$5.40", TransactionOf(transactions, row).DisplayClaimedAmt)
+            ' A digit typed after the dollar amount shown is kept with it.
+            transactions.CurrentCell = transactions.Rows(row).Cells("colclaimAmt")
+            transactions.BeginEdit(False)
+            Dim editor As TextBox = DirectCast(transactions.EditingControl, TextBox)
+            editor.SelectionStart = editor.Text.Length
+            TypeChars(editor, "5")
+            transactions.CurrentCell = transactions.Rows(row).Cells("colpaidAmt")
+            Assert.Equal(5.405D, TransactionOf(transactions, row).ClaimAmt)
         End Using
     End Sub
 

@@ -312,7 +312,7 @@ Public Class OwnersTests
             New String() {"txtVendorOwnerAliasName", "CORNER pantry ", "20001", ""}, _
             New String() {"txtVendorOwnerAliasName", "maria alvarez", "20002", ""}, _
             New String() {"txtBusinessPhoneNumber", "302555", "9055", "3025550201"}, _
-            New String() {"txtEmailAddress", "owner@", "9033", ""}}
+            New String() {"txtEmailAddress", "owner@", "9033", "owner@[10.0.0.1]"}}
         For Each rule In rules
             Enter(view, rule(0), rule(1))
             Assert.Equal({rule(2)}, Messages(shell))

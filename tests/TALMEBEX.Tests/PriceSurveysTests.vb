@@ -50,10 +50,16 @@ Public Class PriceSurveysTests
             Assert.True(app.Save())
             Assert.Equal({Cheddar, Mozzarella}, app.StoredList("Dairy check list").SurveyListDetailList.Select(Function(d) d.DP_ID).OrderBy(Function(id) id))
 
+            ' A category chosen in browse keeps the list's foods aside; an edit changes them too.
+            Choose(view, "cboCategory", CheeseCategory)
             Navigate(view, "Edit")
             TickInclude(view, "grdDetail", Function(d As cSurveyListDetail) d.DP_ID.Equals(Mozzarella))
             Choose(view, "cboCategory", MilkCategory)
             TickInclude(view, "grdDetail", Function(d As cSurveyListDetail) d.DP_ID.Equals(LowfatMilk))
+            Navigate(view, ">")
+            Navigate(view, "<")
+            Choose(view, "cboCategory", Guid.Empty)
+            Assert.Equal({LowfatMilk, Cheddar}, GridItems(Of cSurveyListDetail)(view, "grdDetail").Select(Function(d) d.DP_ID).OrderBy(Function(id) id))
             Assert.True(app.Save())
             Assert.Equal({LowfatMilk, Cheddar}, app.StoredList("Dairy check list").SurveyListDetailList.Select(Function(d) d.DP_ID).OrderBy(Function(id) id))
 
