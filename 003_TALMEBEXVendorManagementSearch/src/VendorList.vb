@@ -487,9 +487,8 @@ Public Class VendorList
             If Not (grdSearchResults Is Nothing) Then
                 BindList()
                 If Not grdSearchResults.DataSource Is Nothing AndAlso Not grdSearchResults.Rows Is Nothing AndAlso grdSearchResults.Rows.Count > 0 AndAlso grdSearchResults.Columns.Count > 0 Then
-                    ' Column 0 is grdVendorID, so this matches the Vendor ID ascending glyph set
-                    ' by ResetGridGlyphs.
-                    grdSearchResults.Sort(grdSearchResults.Columns(0), ComponentModel.ListSortDirection.Ascending)
+                    ' This matches the Vendor ID ascending glyph set by ResetGridGlyphs.
+                    grdSearchResults.Sort(grdVendorID, ComponentModel.ListSortDirection.Ascending)
                     grdSearchResults.Refresh()
                 End If
             End If

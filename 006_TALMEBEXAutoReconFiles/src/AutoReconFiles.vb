@@ -277,7 +277,7 @@ Partial Public Class AutoReconFiles : Inherits TALMEBEX.Infrastructure.Layout.Ba
          If Me._databind Then
             ' Before the E2 details open, the file name, version and acquiring institution are
             ' copied onto the D4.
-            If e.ColumnIndex = 0 Then
+            If e.ColumnIndex = colRecSeqNr.Index Then
                Dim d4 As cARFD4 = DirectCast(Me.bsD4.Item(e.RowIndex), cARFD4)
                If Not d4 Is Nothing Then
                   If Not Me.bsARF.Current Is Nothing Then
