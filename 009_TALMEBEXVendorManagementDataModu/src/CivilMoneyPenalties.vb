@@ -34,7 +34,11 @@ Public Class CivilMoneyPenalties
         ' The old item's handler is detached and the new item takes its place in both lists.
         RemoveHandler Me.Item(index).PropertyChanged, AddressOf _parent.HandlePropertyChanged
         Dim parentIndex As Integer = _parent.cCivilMoneyPenaltyList.IndexOf(Me.Item(index))
-        If parentIndex >= 0 Then _parent.cCivilMoneyPenaltyList(parentIndex) = item Else _parent.cCivilMoneyPenaltyList.Add(item)
+        If parentIndex >= 0 Then
+            _parent.cCivilMoneyPenaltyList(parentIndex) = item
+        Else
+            _parent.cCivilMoneyPenaltyList.Add(item)
+        End If
         AddHandler item.PropertyChanged, AddressOf _parent.HandlePropertyChanged
         MyBase.SetItem(index, item)
         _parent.HandlePropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs("PaidAmt"))

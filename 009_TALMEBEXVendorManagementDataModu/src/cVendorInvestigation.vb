@@ -862,8 +862,8 @@ Public Class cVendorInvestigation
         End Get
         Set(ByVal Value As Boolean)
             ' Only a real change does anything. Turning the waiver on clears the reason,
-            ' assessment date, months and assessed amount. Turning it off clears nothing and leaves the
-            ' assessed amount as it is.
+            ' assessment date, months and assessed amount. Turning it off clears nothing and leaves
+            ' the assessed amount as it is.
             If Not Value.Equals(CMPWaiverIn) Then
                 CMPWaiverIn = Value
                 If Value Then
@@ -959,8 +959,8 @@ Public Class cVendorInvestigation
 
     ''' <summary>
     ''' The federal fiscal year here runs from 1 October to the next 1 October; the start is
-    ''' inclusive and the end exclusive. An open investigation has no ClosedDt and is treated as Date.MaxValue, so
-    ''' it is never in range.
+    ''' inclusive and the end exclusive. An open investigation has no ClosedDt and is treated as
+    ''' Date.MaxValue, so it is never in range.
     ''' </summary>
     Private Function IsClosedInCurrentFederalFiscalYear() As Boolean
 

@@ -1133,8 +1133,8 @@ Public Class Demographics
 
       With CType(Me.grdContactInformation.EditingControl, ComboBox)
         ' The column lists every code so existing rows still display. The editing combo switches
-        ' to the list also used as MyActiveList. A current item whose Status is "D" is not carried
-        ' over, nor is no item, and the first entry is selected instead.
+        ' to the list also used as MyActiveList. A current item whose Status is "D", or no item at
+        ' all, is not carried over, and the first entry is selected instead.
         _curValueContactType = .SelectedItem
         .DataSource = _presenter.ContactTypeCodes(True, True)
         If _curValueContactType IsNot Nothing AndAlso _curValueContactType.Status <> "D" Then
@@ -1149,7 +1149,8 @@ Public Class Demographics
     If grdContactInformation.CurrentCell.ColumnIndex = grdAddressTypeCd.Index Then
 
       With CType(Me.grdContactInformation.EditingControl, ComboBox)
-        ' Same rule as the contact type: "D" items, or none, fall back to index 0 when the cell is edited.
+        ' Same rule as the contact type: a "D" item, or none, falls back to index 0 when the cell
+        ' is edited.
         _curValueAddressType = .SelectedItem
         .DataSource = _presenter.AddressTypeCodes(True, True)
         If _curValueAddressType IsNot Nothing AndAlso _curValueAddressType.Status <> "D" Then
