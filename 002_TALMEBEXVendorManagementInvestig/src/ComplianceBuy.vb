@@ -153,7 +153,7 @@ Public Class ComplianceBuy
         With colOutcome
             .ValueMember = "AssignedCd"
             .DisplayMember = "LongDc"
-            .DataSource = _Presenter.Codes(eCodeType.Outcome, True, True)
+            .DataSource = _Presenter.Codes(eCodeType.Outcome, False, True)
         End With
 
         ' The designer's type data source leaves the data members unset on this runtime. The first
@@ -734,12 +734,12 @@ Public Class ComplianceBuy
                     If (Not CurrentTransaction Is Nothing) Then
                         If (Not (CurrentTransaction.ARFD4 Is Nothing) Or (CurrentTransaction.ARFD4_ID.HasValue())) Then
                             ' AndAlso binds tighter than Or, so this reads as (PAN column and PAN
-                            ' changed) or (date column and date changed). Re-entering the same
-                            ' value keeps the looked-up record.
+                            ' changed) or (date column and date changed or cleared). Re-entering the
+                            ' same value keeps the looked-up record.
                             If (grdTransaction.CurrentCell.ColumnIndex = colPAN.Index) AndAlso _
                                 (CurrentTransaction.DisplayPAN <> _displayPAN) Or _
                                 (grdTransaction.CurrentCell.ColumnIndex = colEBTDate.Index) AndAlso _
-                                (CurrentTransaction.DisplayDate.Value.Date <> _displayDate) Then
+                                (Not CurrentTransaction.DisplayDate.HasValue OrElse CurrentTransaction.DisplayDate.Value.Date <> _displayDate) Then
 
                                 ' A changed PAN or date no longer matches the D4 record found
                                 ' earlier. Every field copied from that record is blanked here, so

@@ -554,6 +554,15 @@ Public Class InvestigationsTests
             Invoke(presenter, "SearchARFD4Popup", vendor.ID, "60105600-00000009", Date.Today.AddDays(-6))
             Assert.Equal("No PAN records were found for this transaction.", topics.Texts.Last())
             Assert.Equal(New Guid("82a10000-0000-0000-0000-000000000003"), transaction.ARFD4_ID.Value)
+
+            ' A date deleted in Edit unlinks the line, as a changed date does.
+            NavigatorClick(GetNavigator(view), "Edit")
+            Dim transactions As DataGridView = Find(Of DataGridView)(view, "grdTransaction")
+            transactions.CurrentCell = transactions.Rows(0).Cells("colEBTDate")
+            transactions.BeginEdit(True)
+            Press(transactions.EditingControl, Keys.Delete)
+            transactions.EndEdit()
+            Assert.Equal(Guid.Empty, transaction.ARFD4_ID.Value)
         End Using
     End Sub
 
@@ -605,6 +614,10 @@ Public Class InvestigationsTests
         Dim program As New ProgramFixture()
         Dim vendor As cVendor = program.DataService.GetVendor(program.VendorId(10001))
         vendor.cVendorInvestigationList.Single(Function(i) i.ID = CompletedId).cVendorInvestActivityList.Clear()
+        ' The outcome stored on the buy's transaction, FAIL, is no longer active.
+        Dim codes As Object = program.Root.Services.Get(Of TALMEBEX.CodeController.Interface.Services.ICodeService)()
+        Invoke(codes, "GetCodeList", 37)
+        DirectCast(GetField(codes, "_tables"), Dictionary(Of Integer, List(Of cCode)))(37).Single(Function(c) c.AssignedCd = "FAIL").Status = "I"
         Using host As New ScreenHost(program, "Vendors", New Drawing.Size(1100, 750))
             Dim view As IComplianceBuy = host.Open(Of ComplianceBuy)("nodeComplianceActivity", "Compliance Buy")
             Dim investigations As Object = GetField(view, "bngPrimary")
@@ -619,6 +632,7 @@ Public Class InvestigationsTests
             Assert.Equal(OngoingId, view.CurrentInvestigation.ID)
             Assert.Same(buy, view.CurrentComplianceBuy)
             Assert.Equal(buy.cVendorInvestFIList.Count, Find(Of DataGridView)(DirectCast(view, Control), "grdTransaction").Rows.Count)
+            Assert.Equal("Violation found", Find(Of DataGridView)(DirectCast(view, Control), "grdTransaction").Rows(0).Cells("colOutcome").FormattedValue)
         End Using
     End Sub
 
