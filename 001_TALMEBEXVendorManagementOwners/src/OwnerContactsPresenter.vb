@@ -251,15 +251,16 @@ Public Class OwnerContactsPresenter
     End Function
 
     ''' <summary>
-    ''' Only an input of exactly five characters is looked up. Anything else returns an empty
-    ''' lookup and leaves the cached lists alone. Convert.ToInt32 throws on non-digits and drops
-    ''' leading zeros, so "02134" is sent as 2134. zipCode must not be Nothing.
+    ''' Only a number of exactly five characters is looked up. Anything else, such as "1234.",
+    ''' returns an empty lookup and leaves the cached lists alone. The number drops leading
+    ''' zeros, so "02134" is sent as 2134. zipCode must not be Nothing.
     ''' </summary>
     Public Function GetZipCode(ByVal zipCode As String) As cZipCodeLookUp
         Dim returnValue As New cZipCodeLookUp
+        Dim zipNumber As Integer
 
-        If zipCode.Length = 5 Then
-            returnValue = _zipCodeService.GetZipCodeLookUp(Convert.ToInt32(zipCode))
+        If zipCode.Length = 5 AndAlso Integer.TryParse(zipCode, zipNumber) Then
+            returnValue = _zipCodeService.GetZipCodeLookUp(zipNumber)
             ' A successful lookup replaces what GetStateList and GetCountyList return.
             _stateList = returnValue.cStateList
             _countyList = returnValue.cCountyList

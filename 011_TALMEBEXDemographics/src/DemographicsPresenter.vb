@@ -478,11 +478,12 @@ Public Class DemographicsPresenter
 
         Dim zipCodeLookUp As cZipCodeLookUp = New cZipCodeLookUp
         If Not String.IsNullOrEmpty(zipCode) AndAlso Not String.IsNullOrEmpty(zipCode.Trim) Then
-            ' Only 5-character codes are looked up. Convert.ToInt32 drops leading zeros ("02134"
-            ' becomes 2134) and throws on non-digits such as "1234A". Other lengths return a fresh
-            ' lookup and leave the cached lists unchanged.
-            If zipCode.Length = 5 Then
-                zipCodeLookUp = Me._zipCodeService.GetZipCodeLookUp(Convert.ToInt32(zipCode))
+            ' Only 5-character numbers are looked up. The number drops leading zeros ("02134"
+            ' becomes 2134). Other input, such as "1234A", returns a fresh lookup and leaves the
+            ' cached lists unchanged.
+            Dim zipNumber As Integer
+            If zipCode.Length = 5 AndAlso Integer.TryParse(zipCode, zipNumber) Then
+                zipCodeLookUp = Me._zipCodeService.GetZipCodeLookUp(zipNumber)
 
                 ' Gets State & County lists
                 Me._stateList = zipCodeLookUp.cStateList

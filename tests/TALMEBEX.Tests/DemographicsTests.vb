@@ -543,6 +543,11 @@ Public Class DemographicsTests
         Assert.Equal("Fort Campbell", view.CurrentAddress.City)
         Assert.Equal("New Castle", view.CurrentAddress.CountyNm)
         Assert.Equal("DE", view.CurrentAddress.State)
+
+        ' A pasted ZIP code that is not a number finds nothing, as an unknown one does.
+        Enter(view, "txtZipCode", "1970A")
+        Validated(Find(Of TextBox)(view, "txtZipCode"))
+        Assert.Equal(String.Empty, view.CurrentAddress.City)
         Using New MessageBoxAnswers(DialogResult.No)
             shell.Close()
         End Using

@@ -78,6 +78,12 @@ Public Class OwnersTests
         ' focus moves in this test); its only county and state are filled in.
         Dim chooser As New ChooserAnswer("Wyoming")
         NavigatorClick(view.NavigatorControl, "Edit")
+        ' A ZIP code that is not a number finds nothing, as an unknown one does.
+        Find(Of TextBox)(view, "txtZipCode").Focus()
+        Enter(view, "txtZipCode", "1993.")
+        Find(Of TextBox)(view, "txtZipPlus4").Focus()
+        Application.DoEvents()
+        Assert.Equal(String.Empty, view.CurrentAddress.City)
         Find(Of TextBox)(view, "txtZipCode").Focus()
         Enter(view, "txtZipCode", "19934")
         Find(Of TextBox)(view, "txtZipPlus4").Focus()
