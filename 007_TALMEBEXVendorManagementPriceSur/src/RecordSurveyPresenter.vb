@@ -377,7 +377,8 @@ Public Class RecordSurveyPresenter
     ''' <summary>
     ''' In edit mode the current survey is left unfiltered. Other surveys are always filtered in
     ''' the background. _filterTask holds only the latest run, and it is the only one
-    ''' PrepareToClose waits for.
+    ''' PrepareToClose waits for. A run starts once the one before it has ended, as both use
+    ''' _filterTasks.
     ''' </summary>
     Public Sub FilterSurveyVendors(ByVal priceSurvey As cPriceSurvey, ByVal chainId As Guid, ByVal ownerId As Guid, ByVal editMode As Boolean)
 
@@ -386,7 +387,11 @@ Public Class RecordSurveyPresenter
             Me.FilterIncludedSurveyVendors(priceSurvey, chainId, ownerId)
         End If
 
-        Me._filterTask = Task.Factory.StartNew(Sub() Me.FilterAllSurveyVendors(priceSurvey, chainId, ownerId))
+        If Me._filterTask Is Nothing Then
+            Me._filterTask = Task.Factory.StartNew(Sub() Me.FilterAllSurveyVendors(priceSurvey, chainId, ownerId))
+        Else
+            Me._filterTask = Me._filterTask.ContinueWith(Sub(previous) Me.FilterAllSurveyVendors(priceSurvey, chainId, ownerId))
+        End If
     End Sub
 
     ''' <summary>

@@ -535,8 +535,13 @@ Partial Public Class SurveyListPresenter
         End If
 
         ' Only the current list is filtered synchronously. The other lists are filtered in the
-        ' background, and _filterTask always holds the most recent run.
-        _filterTask = Task.Factory.StartNew(Sub() FilterAllSurveyListDetail(currentSurveyList, categoryId, subCategoryId))
+        ' background, and _filterTask always holds the most recent run. A run starts once the one
+        ' before it has ended, as both use _filterTasks.
+        If _filterTask Is Nothing Then
+            _filterTask = Task.Factory.StartNew(Sub() FilterAllSurveyListDetail(currentSurveyList, categoryId, subCategoryId))
+        Else
+            _filterTask = _filterTask.ContinueWith(Sub(previous) FilterAllSurveyListDetail(currentSurveyList, categoryId, subCategoryId))
+        End If
 
     End Sub
 
@@ -574,6 +579,8 @@ Partial Public Class SurveyListPresenter
     ''' 9559 with the reason filled into its placeholder.
     ''' </summary>
     Public Sub waitUntilSurveyDataIsReady(ByVal surveyList As cSurveyList)
+        ' The background run must have started this list's filter before it can be waited for.
+        If _filterTask IsNot Nothing Then SpinWait.SpinUntil(Function() isFIlterTaskCompleted())
         If _tasks IsNot Nothing Then
             If _tasks.ContainsKey(surveyList.ID) AndAlso Not _tasks(surveyList.ID).IsCompleted Then
                 Dim msg As TALMEBEX.ErrorMessageController.Interface.BusinessEntities.cErrorMessage = WorkItem.Services.Get(Of TALMEBEX.ErrorMessageController.Interface.Services.IErrorMessageService)(True).GetErrorMessage(9559)

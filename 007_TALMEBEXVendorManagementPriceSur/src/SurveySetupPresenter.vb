@@ -463,8 +463,13 @@ Public Class SurveySetupPresenter
         End If
 
         ' The current survey is filtered synchronously; the others are filtered in the
-        ' background, and PrepareToSave and PrepareToClose wait for that pass.
-        _filterTask = Task.Factory.StartNew(Sub() FilterAllSurveyVendors(priceSurvey, agencyId, pgId))
+        ' background, and PrepareToSave and PrepareToClose wait for that pass. A pass starts once
+        ' the one before it has ended, as both use _filterTasks.
+        If _filterTask Is Nothing Then
+            _filterTask = Task.Factory.StartNew(Sub() FilterAllSurveyVendors(priceSurvey, agencyId, pgId))
+        Else
+            _filterTask = _filterTask.ContinueWith(Sub(previous) FilterAllSurveyVendors(priceSurvey, agencyId, pgId))
+        End If
     End Sub
 
     Public Function CreateNewSurveyVendor(ByVal item As cSurveyVendor) As cSurveyVendor
