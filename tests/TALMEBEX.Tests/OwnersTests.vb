@@ -74,9 +74,6 @@ Public Class OwnersTests
         Assert.Equal(FreshWay, view.CurrentOwner.ID)
         Assert.Equal("P", view.CurrentAddress.AddressTypeCd.Trim())
 
-        ' A ZIP code of several cities asks for one (each time the ZIP code box is left, as the
-        ' focus moves in this test); its only county and state are filled in.
-        Dim chooser As New ChooserAnswer("Wyoming")
         NavigatorClick(view.NavigatorControl, "Edit")
         ' A ZIP code that is not a number finds nothing, as an unknown one does.
         Find(Of TextBox)(view, "txtZipCode").Focus()
@@ -84,6 +81,10 @@ Public Class OwnersTests
         Find(Of TextBox)(view, "txtZipPlus4").Focus()
         Application.DoEvents()
         Assert.Equal(String.Empty, view.CurrentAddress.City)
+
+        ' A ZIP code of several cities asks for one (each time the ZIP code box is left, as the
+        ' focus moves in this test); its only county and state are filled in.
+        Dim chooser As New ChooserAnswer("Wyoming")
         Find(Of TextBox)(view, "txtZipCode").Focus()
         Enter(view, "txtZipCode", "19934")
         Find(Of TextBox)(view, "txtZipPlus4").Focus()
